@@ -3,7 +3,7 @@ Imports V30Address = DRADEVIO.bt.psa.v3.DataObjectV30.Device.Address
 Imports V32Common = DRADEVIO.bt.psa.v3.DataObjectV32.Device.Common
 Imports V32Address = DRADEVIO.bt.psa.v3.DataObjectV32.Device.Address
 Imports V32Parameter = DRADEVIO.bt.psa.v3.DataObjectV32.Device.Address.Parameter
-Imports DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V30toV32.Common
+Imports DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V30toV32.Common
 
 
 Namespace V30toV32.Address

@@ -24,14 +24,14 @@ Public Class CAuthSetting
 
         With dest
             ' Uses the GetEditFlag of the v3 converter, not the CCommon in this namespace.
-            .EditFlag = DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V30toV32.Common.CCommon.GetEditFlag(source.EditFlag)
+            .EditFlag = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V30toV32.Common.CCommon.GetEditFlag(source.EditFlag)
             'Authentication.Common
             With .CommonMode
                 .LimitAction = source.CommonMode.LimitAction
                 ' Flags arrive as text and go through ChengeBoolean, so an empty or missing value
                 ' becomes False, while LimitAction is copied as is.
-                .IsNoAuthPrintOn = DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.CommonMode.NoAuthPrintOn)
-                .IsNoAuthPullScanOn = DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.CommonMode.NoAuthPullScanOn)
+                .IsNoAuthPrintOn = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.CommonMode.NoAuthPrintOn)
+                .IsNoAuthPullScanOn = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.CommonMode.NoAuthPullScanOn)
             End With
 
             'Authentication.Authentication
@@ -40,19 +40,19 @@ Public Class CAuthSetting
                 ' ServerSetting, still reads the source auth type.
                 Dim AuthType = source.AuthMode.AuthType
                 .AuthType = source.AuthMode.AuthType
-                .IsListOn = DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.AuthMode.ListOn)
+                .IsListOn = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.AuthMode.ListOn)
                 .AssignedAuthUser = source.AuthMode.AssignedAuthUser
-                .IsPublicUser = DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.AuthMode.PublicUser)
-                .IsBoxAdmin = DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.AuthMode.BoxAdmin)
+                .IsPublicUser = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.AuthMode.PublicUser)
+                .IsBoxAdmin = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.AuthMode.BoxAdmin)
 
                 With .ServerSetting
                     With .FunctionLimit
-                        .IsEnablePrint = DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnablePrint)
-                        .IsEnableScan = DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnableScan)
-                        .IsEnableFaxSend = DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnableFaxSend)
-                        .IsEnableCopy = DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnableCopy)
-                        .IsEnablePrintSend = DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnablePrintSend)
-                        .IsEnableBox = DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnableBox)
+                        .IsEnablePrint = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnablePrint)
+                        .IsEnableScan = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnableScan)
+                        .IsEnableFaxSend = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnableFaxSend)
+                        .IsEnableCopy = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnableCopy)
+                        .IsEnablePrintSend = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnablePrintSend)
+                        .IsEnableBox = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnableBox)
                     End With
                     .ServerType = source.AuthMode.ServerSetting.ServerType
                     .ActiveDirectoryDomain = source.AuthMode.ServerSetting.ActiveDirectoryDomain
@@ -128,12 +128,11 @@ Public Class CAuthSetting
 
                 End With
 
-                ' The destination keeps track mode under AuthMode, while the source holds
-                ' TrackMode at the top level.
-                With .TrackMode
-                    .TrackType = source.TrackMode.TrackType
-                End With
+            End With
 
+            ' Both the source and the destination hold TrackMode at the top level.
+            With .TrackMode
+                .TrackType = source.TrackMode.TrackType
             End With
 
             'Authentication.PublicUser
@@ -148,30 +147,30 @@ Public Class CAuthSetting
                 .TrackID = source.PublicUserSetting.TrackID
                 .TrackName = source.PublicUserSetting.TrackName
                 With .FunctionLimit
-                    .IsEnablePrint = DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnablePrint)
-                    .IsEnableScan = DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnableScan)
-                    .IsEnablePrintSend = DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnablePrintSend)
-                    .IsEnableCopy = DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnableCopy)
-                    .IsEnableFaxSend = DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnableFaxSend)
-                    .IsEnableBox = DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnableBox)
+                    .IsEnablePrint = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnablePrint)
+                    .IsEnableScan = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnableScan)
+                    .IsEnablePrintSend = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnablePrintSend)
+                    .IsEnableCopy = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnableCopy)
+                    .IsEnableFaxSend = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnableFaxSend)
+                    .IsEnableBox = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnableBox)
                 End With
                 With .TotalPrint
                     ' Limits are copied as is; only the on/off flags are converted from text.
                     .Limit = source.PublicUserSetting.TotalPrint.Limit
-                    .IsLimitOn = DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.PublicUserSetting.TotalPrint.LimitOn)
+                    .IsLimitOn = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.PublicUserSetting.TotalPrint.LimitOn)
                 End With
                 With .BwPrint
-                    .IsLimitOn = DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.PublicUserSetting.BwPrint.LimitOn)
-                    .IsPrint = DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.PublicUserSetting.BwPrint.Print)
+                    .IsLimitOn = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.PublicUserSetting.BwPrint.LimitOn)
+                    .IsPrint = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.PublicUserSetting.BwPrint.Print)
                     .Limit = source.PublicUserSetting.BwPrint.Limit
                 End With
                 With .ColorPrint
-                    .IsLimitOn = DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.PublicUserSetting.ColorPrint.LimitOn)
-                    .IsPrint = DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.PublicUserSetting.ColorPrint.Print)
+                    .IsLimitOn = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.PublicUserSetting.ColorPrint.LimitOn)
+                    .IsPrint = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.PublicUserSetting.ColorPrint.Print)
                     .Limit = source.PublicUserSetting.ColorPrint.Limit
                 End With
                 With .ColorSend
-                    .IsSend = DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.PublicUserSetting.ColorSend.Send)
+                    .IsSend = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(source.PublicUserSetting.ColorSend.Send)
                 End With
             End With
 

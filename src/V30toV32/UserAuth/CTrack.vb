@@ -1,5 +1,5 @@
 #Region "Imports Statements"
-Imports DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V30toV32.Common
+Imports DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V30toV32.Common
 #End Region
 
 Namespace V30toV32.UserAuth

@@ -1,4 +1,4 @@
-Imports DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V30toV32.Common
+Imports DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V30toV32.Common
 
 
 Namespace V30toV32.UserAuth
@@ -227,7 +227,7 @@ Public Class CUser
 
             ' The V30 and V32 edit flags are different enum types, so the value is mapped through
             ' GetEditFlag instead of being assigned directly.
-            .EditFlag = DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V30toV32.Common.CCommon.GetEditFlag(source.EditFlag)
+            .EditFlag = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V30toV32.Common.CCommon.GetEditFlag(source.EditFlag)
             .IsExecuteCounterClear = source.IsExecuteCounterClear
         End With
 

@@ -273,13 +273,13 @@ Namespace V31toV32.Address
                             ' The V31 I-Fax capability and resolution values go through
                             ' CCommon.ChengeBoolean to fill the V32 Is-prefixed flags. Paper width
                             ' and compression flags are copied directly.
-                            .IsIfaxCapability = DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V31toV32.Common.CCommon.ChengeBoolean(source.FaxConfiguration.IfaxMode.Capability.IfaxCapability)
+                            .IsIfaxCapability = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V31toV32.Common.CCommon.ChengeBoolean(source.FaxConfiguration.IfaxMode.Capability.IfaxCapability)
                             With .ResolutionCapability
-                                .IsResol200_100 = DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V31toV32.Common.CCommon.ChengeBoolean(source.FaxConfiguration.IfaxMode.Capability.ResolutionCapability.Resol200_100)
-                                .IsResol200_200 = DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V31toV32.Common.CCommon.ChengeBoolean(source.FaxConfiguration.IfaxMode.Capability.ResolutionCapability.Resol200_200)
-                                .IsResol300_300 = DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V31toV32.Common.CCommon.ChengeBoolean(source.FaxConfiguration.IfaxMode.Capability.ResolutionCapability.Resol300_300)
-                                .IsResol400_400 = DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V31toV32.Common.CCommon.ChengeBoolean(source.FaxConfiguration.IfaxMode.Capability.ResolutionCapability.Resol400_400)
-                                .IsResol600_600 = DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V31toV32.Common.CCommon.ChengeBoolean(source.FaxConfiguration.IfaxMode.Capability.ResolutionCapability.Resol600_600)
+                                .IsResol200_100 = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V31toV32.Common.CCommon.ChengeBoolean(source.FaxConfiguration.IfaxMode.Capability.ResolutionCapability.Resol200_100)
+                                .IsResol200_200 = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V31toV32.Common.CCommon.ChengeBoolean(source.FaxConfiguration.IfaxMode.Capability.ResolutionCapability.Resol200_200)
+                                .IsResol300_300 = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V31toV32.Common.CCommon.ChengeBoolean(source.FaxConfiguration.IfaxMode.Capability.ResolutionCapability.Resol300_300)
+                                .IsResol400_400 = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V31toV32.Common.CCommon.ChengeBoolean(source.FaxConfiguration.IfaxMode.Capability.ResolutionCapability.Resol400_400)
+                                .IsResol600_600 = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V31toV32.Common.CCommon.ChengeBoolean(source.FaxConfiguration.IfaxMode.Capability.ResolutionCapability.Resol600_600)
                             End With
                             With .PaperCapability
                                 .IsFaxOriginalWidth1 = source.FaxConfiguration.IfaxMode.Capability.PaperCapability.IsFaxOriginalWidth1
@@ -298,7 +298,7 @@ Namespace V31toV32.Address
                 End With
 
                 'V20.40 SPLタグ対応
-                .EditFlag = DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V31toV32.Common.CCommon.GetEditFlag(source.EditFlag)
+                .EditFlag = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V31toV32.Common.CCommon.GetEditFlag(source.EditFlag)
 
             End With
             ' Returns the same object that dest holds, whether it was newly created or reused.

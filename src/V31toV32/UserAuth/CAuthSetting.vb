@@ -1,4 +1,4 @@
-Imports DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V31toV32.Common
+Imports DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V31toV32.Common
 Imports V31UserAuth = DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth
 Imports V32UserAuth = DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth
 Imports V31Parameter = DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.Parameter

@@ -187,7 +187,7 @@ Namespace V31toV32.UserAuth
 
                 ' The edit flag is mapped through GetEditFlag instead of being assigned, because
                 ' the V31 and V32 enum types differ.
-                .EditFlag = v3.DataConvertV32.UnityToUnity.V31toV32.Common.CCommon.GetEditFlag(source.EditFlag)
+                .EditFlag = v4.DataConvertV401.UnityToUnity.V31toV32.Common.CCommon.GetEditFlag(source.EditFlag)
                 ' A pending counter-clear request is carried over to the new record.
                 .IsExecuteCounterClear = source.IsExecuteCounterClear
             End With

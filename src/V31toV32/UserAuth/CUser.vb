@@ -1,4 +1,4 @@
-Imports DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V31toV32.Common
+Imports DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V31toV32.Common
 
 Namespace V31toV32.UserAuth
 Public Class CUser

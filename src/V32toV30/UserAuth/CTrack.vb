@@ -119,7 +119,7 @@ Public Class CTrack
             End If
 
             ' The flag mapping between the two formats is kept in the shared common converter.
-            .EditFlag = bt.psa.v3.DataConvertV32.UnityToUnity.V32toV30.Common.CCommon.GetEditFlag(source.EditFlag)
+            .EditFlag = bt.psa.v4.DataConvertV401.UnityToUnity.V32toV30.Common.CCommon.GetEditFlag(source.EditFlag)
             .IsExecuteCounterClear = source.IsExecuteCounterClear
         End With
 

@@ -4,7 +4,7 @@ Imports V32Common = DRADEVIO.bt.psa.v3.DataObjectV32.Device.Common
 Imports V30UserAuth = DRADEVIO.bt.psa.v3.DataObjectV30.Device.UserAuth
 Imports V30Parameter = DRADEVIO.bt.psa.v3.DataObjectV30.Device.UserAuth.Parameter
 Imports V30Common = DRADEVIO.bt.psa.v3.DataObjectV30.Device.Common
-Imports DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V32toV30.Common
+Imports DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V32toV30.Common
 
 Namespace V32toV30.UserAuth
 	Public Class CUser

@@ -240,7 +240,7 @@ Namespace V32toV31.Address
                 End With
                 ' Translates the newer edit flag into the older enum. MoveCollection callers rely
                 ' on this to keep the Update or Delete state.
-                .EditFlag = v3.DataConvertV32.UnityToUnity.V32toV31.Common.CCommon.GetEditFlag(source.EditFlag)
+                .EditFlag = v4.DataConvertV401.UnityToUnity.V32toV31.Common.CCommon.GetEditFlag(source.EditFlag)
             End With
             Return dest
         End Function

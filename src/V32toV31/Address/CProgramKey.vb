@@ -3,8 +3,8 @@ Namespace V32toV31.Address
         Public Shared Function Convert(ByVal sourceList As v3.DataObjectV32.Device.Address.CProgramKeyCollection) As v3.DataObjectV31.Device.Address.CProgramKeyCollection
             Dim destList As New v3.DataObjectV31.Device.Address.CProgramKeyCollection
             For Each v32 As v3.DataObjectV32.Device.Address.CProgramKey In sourceList
-                ' Each item goes through the v3 converter, not through the Convert overload below.
-                destList.Add(v3.DataConvertV32.UnityToUnity.V32toV31.Address.CProgramKey.Convert(v32))
+                ' Each item goes through the Convert overload below.
+                destList.Add(Convert(v32))
             Next v32
             Return destList
         End Function

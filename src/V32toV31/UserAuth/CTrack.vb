@@ -151,7 +151,7 @@ Public Class CTrack
 
             ' The flag is mapped through the shared helper rather than copied, because the two
             ' versions use separate enum types.
-            .EditFlag = DataConvertV32.UnityToUnity.V32toV31.Common.CCommon.GetEditFlag(source.EditFlag)
+            .EditFlag = v4.DataConvertV401.UnityToUnity.V32toV31.Common.CCommon.GetEditFlag(source.EditFlag)
 
             .IsExecuteCounterClear = source.IsExecuteCounterClear
 

@@ -196,7 +196,7 @@ Namespace V32toV31.UserAuth
 
                 ' The V3.2 and V3.1 edit flag enums are separate types, so the flag is mapped
                 ' rather than assigned.
-                .EditFlag = DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V32toV31.Common.CCommon.GetEditFlag(source.EditFlag)
+                .EditFlag = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V32toV31.Common.CCommon.GetEditFlag(source.EditFlag)
                 .IsExecuteCounterClear = source.IsExecuteCounterClear
 
             End With

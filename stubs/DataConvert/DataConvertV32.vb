@@ -1,0 +1,50 @@
+' Stand-in for the outside assembly DRADEVIO.bt.psa.v3.DataConvertV32 (an older converter of the same product line).
+' It holds only the members that this library calls; each builds the target object from the source by property name.
+
+Namespace DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V30toV32
+    Public Class CConvertDevice
+        Public Shared Function DeviceToV32(ByVal _Device As Global.DRADEVIO.bt.psa.v3.DataObjectV30.CDevice) As Global.DRADEVIO.bt.psa.v3.DataObjectV32.CDevice
+            Return CType(Global.Stubs.CMapByName.Fill(_Device, Nothing, GetType(Global.DRADEVIO.bt.psa.v3.DataObjectV32.CDevice)), Global.DRADEVIO.bt.psa.v3.DataObjectV32.CDevice)
+        End Function
+
+        Public Shared Function DataDataToV32(ByVal source As Global.DRADEVIO.bt.psa.v3.DataObjectV30.Device.CDeviceData) As Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.CDeviceData
+            Return CType(Global.Stubs.CMapByName.Fill(source, Nothing, GetType(Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.CDeviceData)), Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.CDeviceData)
+        End Function
+    End Class
+End Namespace
+
+Namespace DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V31toV32
+    Public Class CConvertDevice
+        Public Shared Function DeviceToV32(ByVal _Device As Global.DRADEVIO.bt.psa.v3.DataObjectV31.CDevice) As Global.DRADEVIO.bt.psa.v3.DataObjectV32.CDevice
+            Return CType(Global.Stubs.CMapByName.Fill(_Device, Nothing, GetType(Global.DRADEVIO.bt.psa.v3.DataObjectV32.CDevice)), Global.DRADEVIO.bt.psa.v3.DataObjectV32.CDevice)
+        End Function
+
+        Public Shared Function DataDataToV32(ByVal source As Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.CDeviceData) As Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.CDeviceData
+            Return CType(Global.Stubs.CMapByName.Fill(source, Nothing, GetType(Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.CDeviceData)), Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.CDeviceData)
+        End Function
+    End Class
+End Namespace
+
+Namespace DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V32toV30
+    Public Class CConvertDevice
+        Public Shared Function DeviceToV30(ByVal _Device As Global.DRADEVIO.bt.psa.v3.DataObjectV32.CDevice) As Global.DRADEVIO.bt.psa.v3.DataObjectV30.CDevice
+            Return CType(Global.Stubs.CMapByName.Fill(_Device, Nothing, GetType(Global.DRADEVIO.bt.psa.v3.DataObjectV30.CDevice)), Global.DRADEVIO.bt.psa.v3.DataObjectV30.CDevice)
+        End Function
+
+        Public Shared Function DataDataToV30(ByVal _DeviceData As Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.CDeviceData) As Global.DRADEVIO.bt.psa.v3.DataObjectV30.Device.CDeviceData
+            Return CType(Global.Stubs.CMapByName.Fill(_DeviceData, Nothing, GetType(Global.DRADEVIO.bt.psa.v3.DataObjectV30.Device.CDeviceData)), Global.DRADEVIO.bt.psa.v3.DataObjectV30.Device.CDeviceData)
+        End Function
+    End Class
+End Namespace
+
+Namespace DRADEVIO.bt.psa.v3.DataConvertV32.UnityToUnity.V32toV31
+    Public Class CConvertDevice
+        Public Shared Function DeviceToV31(ByVal _Device As Global.DRADEVIO.bt.psa.v3.DataObjectV32.CDevice) As Global.DRADEVIO.bt.psa.v3.DataObjectV31.CDevice
+            Return CType(Global.Stubs.CMapByName.Fill(_Device, Nothing, GetType(Global.DRADEVIO.bt.psa.v3.DataObjectV31.CDevice)), Global.DRADEVIO.bt.psa.v3.DataObjectV31.CDevice)
+        End Function
+
+        Public Shared Function DataDataToV31(ByVal _DeviceData As Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.CDeviceData) As Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.CDeviceData
+            Return CType(Global.Stubs.CMapByName.Fill(_DeviceData, Nothing, GetType(Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.CDeviceData)), Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.CDeviceData)
+        End Function
+    End Class
+End Namespace
