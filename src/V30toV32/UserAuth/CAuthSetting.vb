@@ -23,7 +23,7 @@ Public Class CAuthSetting
         If dest Is Nothing Then dest = New DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.CAuthSetting
 
         With dest
-            ' Uses the GetEditFlag of the v3 converter, not the CCommon in this namespace.
+            ' Uses the GetEditFlag of the CCommon in this namespace.
             .EditFlag = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V30toV32.Common.CCommon.GetEditFlag(source.EditFlag)
             'Authentication.Common
             With .CommonMode

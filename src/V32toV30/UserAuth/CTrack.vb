@@ -118,7 +118,7 @@ Public Class CTrack
                 End With
             End If
 
-            ' The flag mapping between the two formats is kept in the shared common converter.
+            ' The flag mapping between the two formats is kept in this folder's Common.CCommon.
             .EditFlag = bt.psa.v4.DataConvertV401.UnityToUnity.V32toV30.Common.CCommon.GetEditFlag(source.EditFlag)
             .IsExecuteCounterClear = source.IsExecuteCounterClear
         End With
