@@ -3,11 +3,35 @@
 
 Namespace DRADEVIO.bt.psa.v3.DataObjectV30
     Public Class CDevice
+        Public Property FWVersion As String
+        Public Property HostAddress As String
+        Public Property MacAddress As String
+        Public Property ModelName As String
+        Public Property SysName As String
+        Public Property SysObjectId As String
     End Class
 End Namespace
 
 Namespace DRADEVIO.bt.psa.v3.DataObjectV30.Device
+    Public Class CAddress
+        Public Property AbbrCollection As New Global.DRADEVIO.bt.psa.v3.DataObjectV30.Device.Address.CAbbrCollection
+    End Class
+
+    Public Class CAuthentication
+        Public Property AuthSetting As New Global.DRADEVIO.bt.psa.v3.DataObjectV30.Device.UserAuth.CAuthSetting
+        Public Property UserCollection As New Global.DRADEVIO.bt.psa.v3.DataObjectV30.Device.UserAuth.CUserInfoCollection
+        Public Property TrackCollection As New Global.DRADEVIO.bt.psa.v3.DataObjectV30.Device.UserAuth.CTrackInfoCollection
+    End Class
+
     Public Class CDeviceData
+        Public Property Address As New Global.DRADEVIO.bt.psa.v3.DataObjectV30.Device.CAddress
+        Public Property Authentication As New Global.DRADEVIO.bt.psa.v3.DataObjectV30.Device.CAuthentication
+    End Class
+
+    Public Class CTrack
+    End Class
+
+    Public Class CUser
     End Class
 End Namespace
 
@@ -389,33 +413,79 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v3.DataObjectV30.Device.Common
     Public Class CEnumDefine
         Public Enum EEditFlag
-            Add
+            [DEFAULT]
+            NONE
+            EDIT
+            ADD
+            INIT
+            DELETE
+            Authorality
+            [Mod]
+            DbClear
+            Del
+            FactoryDefault
+            ModAddDel
+            ModAdd
             NoEdit
             Modify
             DeleteAdd
             DeleteNoEdit
-            Delete
             Conflict
+            Show
+            Cancel
+            Disable
+            STRIDSET
+            Assign
+            Replace
+            ReEntry
+            [Get]
             HIDDEN
-            DEL
-            REPLACE
             READ_ONLY
             INVISIBLE
             INVALID
-            NoItem
             eAdd
             eChange
             eDelete
-            NoChange
+            NoItem
             Update
-            AddNew
+            NoChange
+            READY
+            Rewrite
+            DeletePermanent
+            [NEW]
+            Deleted
+            Updated
+            Create
+            CreateSecret
+            ChangeSecret
+            Duplication
+            NotEdited
             Modified
-            Edit
+            Added
+            AddNew
         End Enum
         Public Enum SendModeType
+            FAX
+            GROUP
+            UNKNOWN
             WsScan
             WpsPrint
             MsPrint
+            BoxMode
+            AbbrMode
+            GroupMode
+            SmbMode
+            FtpServerMode
+            SipFaxMode
+            IPAddressFaxMode
+            IfaxMode
+            FaxMode
+            EmailMode
+            Invalid
+            NotUse
+            ADDRESS_NONE
+            ADDRESS_GROUP
+            FORWARD_NONE
         End Enum
     End Class
 End Namespace

@@ -3,11 +3,35 @@
 
 Namespace DRADEVIO.bt.psa.v3.DataObjectV31
     Public Class CDevice
+        Public Property FWVersion As String
+        Public Property HostAddress As String
+        Public Property MacAddress As String
+        Public Property ModelName As String
+        Public Property SysName As String
+        Public Property SysObjectId As String
     End Class
 End Namespace
 
 Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device
+    Public Class CAddress
+        Public Property AbbrCollection As New Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.Address.CAbbrCollection
+    End Class
+
+    Public Class CAuthentication
+        Public Property AuthSetting As New Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.CAuthSetting
+        Public Property UserCollection As New Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.CUserInfoCollection
+        Public Property TrackCollection As New Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.CTrackInfoCollection
+    End Class
+
     Public Class CDeviceData
+        Public Property Address As New Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.CAddress
+        Public Property Authentication As New Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.CAuthentication
+    End Class
+
+    Public Class CTrack
+    End Class
+
+    Public Class CUser
     End Class
 End Namespace
 
@@ -59,6 +83,7 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.Address
         Public Property AbbrNo As String
         Public Property GroupAbbrNo As String
         Public Property SmimeSetting As New Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.Address.CSmimeSetting
+        Public Property SmimeData As String
     End Class
 
     Public Class CBoxMode
@@ -225,16 +250,16 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.Address
     End Class
 
     Public Class CResolutionCapability
-        Public Property IsResol200_100 As String
-        Public Property IsResol200_200 As String
-        Public Property IsResol300_300 As String
-        Public Property IsResol400_400 As String
-        Public Property IsResol600_600 As String
         Public Property Resol200_100 As String
         Public Property Resol200_200 As String
         Public Property Resol300_300 As String
         Public Property Resol400_400 As String
         Public Property Resol600_600 As String
+        Public Property IsResol200_100 As String
+        Public Property IsResol200_200 As String
+        Public Property IsResol300_300 As String
+        Public Property IsResol400_400 As String
+        Public Property IsResol600_600 As String
     End Class
 
     Public Class CSendConfiguration
@@ -439,13 +464,6 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.Common
     Public Class CEnumDefine
         Public Enum EEditFlag
-            CHANGE_NEED
-            CREATEALL_NEED
-            INVALID
-            USERAUTH_AUTHTYPE_ACTIVEDIRECTORY
-            MEMORY_RELEASE_NEED
-            FORMAT_NEED
-            UPDATE_NEED
             Add
             None
             Update
@@ -453,23 +471,84 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.Common
             All
             Report
             Restore
-            DELETED
-            MODIFIED
+            UPDATE_FLAG
+            ENTRY_FLAG
+            EDIT_FLAG
+            EDIT_FLAG_ENTRY
+            DELETE_FLAG
+            NO_UPDATE_FLAG
+            WRITE
+            DONE
+            EDITTING
+            GET_FROM_DEVICE
+            REGIST
+            SET_TO_DEVICE
+            UNDEFINED
+            Edit
+            Del
+            AddEditSkip
+            AddDeleteSkip
+            EditDeleteSkip
+            AddEditDeleteSkip
+            NEW_V2_0
+            OLD_V1_0
+            NORMAL
+            NOT_EDIT
+            CHANGE_NEED
+            CREATEALL_NEED
+            INVALID
+            USERAUTH_AUTHTYPE_ACTIVEDIRECTORY
+            MEMORY_RELEASE_NEED
+            FORMAT_NEED
+            UPDATE_NEED
             EDIT_UP
             EDIT_DOWN
             ORG_EDIT_UP
+            Modify
             [DEFAULT]
-            Change
             eEditAdd
             eEditChange
             eEditDelete
             eEditNon
             eEditReplace
+            NON
+            [MOD]
+            AddCause
+            EditCause
+            DeleteCauseMeNotice
+            EDIT_EDIT
+            EDIT_NEW
+            EDIT_RESET
+            Insert
+            Reset
+            Force
+            NODATA
+            ADDDATA
+            UPDDATA
+            Clean
+            [Nothing]
+            DeleteAll
+            DefValue
+            NoEdit
+            DELETED
+            MODIFIED
+            Change
         End Enum
         Public Enum SendModeType
             SuFaxCompositeMode
             SuFtpAndFaxCompoistMode
             SuSmbAndFaxCompoistMode
+            FolderPSA_Invalid
+            FolderREF_Invalid
+            GroupPSA_Cast
+            NONE
+            FaxDriver
+            BLANK
+            NONE_MODE
+            FACSIMILE
+            SERVER_FAX
+            FCode
+            SipRegistration
         End Enum
     End Class
 End Namespace
@@ -487,14 +566,14 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth
 
     Public Class CAuthMode
         Public Property AuthType As String
-        Public Property IsListOn As Boolean
-        Public Property AssignedAuthUser As String
-        Public Property IsPublicUser As Boolean
-        Public Property IsBoxAdmin As Boolean
-        Public Property ServerSetting As New Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.Parameter.CServerSetting
         Public Property ListOn As String
+        Public Property AssignedAuthUser As String
         Public Property PublicUser As String
         Public Property BoxAdmin As String
+        Public Property ServerSetting As New Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.Parameter.CServerSetting
+        Public Property IsListOn As Boolean
+        Public Property IsPublicUser As Boolean
+        Public Property IsBoxAdmin As Boolean
     End Class
 
     Public Class CAuthSetting
@@ -507,10 +586,10 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth
 
     Public Class CCommonMode
         Public Property LimitAction As String
-        Public Property IsNoAuthPrintOn As Boolean
-        Public Property IsNoAuthPullScanOn As Boolean
         Public Property NoAuthPrintOn As String
         Public Property NoAuthPullScanOn As String
+        Public Property IsNoAuthPrintOn As Boolean
+        Public Property IsNoAuthPullScanOn As Boolean
     End Class
 
     Public Class CPublicUserSetting
@@ -558,11 +637,20 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth
         Public Property TrackType As String
     End Class
 
+    Public Class CUserAuthData
+        Public Property DeviceAuthMethod As String
+        Public Property AuthNo As String
+        Public Property AuthDataSize As String
+        Public Property AuthData As String
+        Public Property CardType As String
+    End Class
+
     Public Class CUserInfo
         Public Property EditFlag As Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.Common.CEnumDefine.EEditFlag
         Public Property AuthUserSetting As New Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.Parameter.CAuthUserSetting
         Public Property AuthCounter As New Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.CAuthCounter
         Public Property IsExecuteCounterClear As String
+        Public Property UserAuthData As New Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.CUserAuthData
     End Class
 
     Public Class CUserInfoCollection
@@ -628,6 +716,7 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.Parameter
         Public Property ColorSend As New Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.Parameter.CColorSend
         Public Property BoxNumberLimit As New Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.Parameter.CBoxNumberLimit
         Public Property ReferLicence As New Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.Address.Parameter.CReferLicence
+        Public Property CardAuthData As String
     End Class
 
     Public Class CBoxNumberLimit
@@ -679,10 +768,10 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.Parameter
         Public Property NdsTree As String
         Public Property NdsContext As String
         Public Property NtlmDomain As String
+        Public Property FunctionLimit As New Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.Parameter.CFunctionLimit
         Public Property AuthenticationWithPassword As String
         Public Property DefaultActiveDirectoryDomain As String
         Public Property ActiveDirectoryDomainInfoList As New Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.Parameter.CActiveDirectoryDomainInfoList
-        Public Property FunctionLimit As New Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.Parameter.CFunctionLimit
     End Class
 
     Public Class CSizeCounter

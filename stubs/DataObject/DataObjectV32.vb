@@ -3,11 +3,35 @@
 
 Namespace DRADEVIO.bt.psa.v3.DataObjectV32
     Public Class CDevice
+        Public Property FWVersion As String
+        Public Property HostAddress As String
+        Public Property MacAddress As String
+        Public Property ModelName As String
+        Public Property SysName As String
+        Public Property SysObjectId As String
     End Class
 End Namespace
 
 Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device
+    Public Class CAddress
+        Public Property AbbrCollection As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.Address.CAbbrCollection
+    End Class
+
+    Public Class CAuthentication
+        Public Property AuthSetting As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.CAuthSetting
+        Public Property UserCollection As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.CUserInfoCollection
+        Public Property TrackCollection As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.CTrackInfoCollection
+    End Class
+
     Public Class CDeviceData
+        Public Property Address As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.CAddress
+        Public Property Authentication As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.CAuthentication
+    End Class
+
+    Public Class CTrack
+    End Class
+
+    Public Class CUser
     End Class
 End Namespace
 
@@ -76,6 +100,7 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.Address
         Public Property GroupAbbrNo As String
         Public Property WebDavMode As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.Address.CWebDavMode
         Public Property SmimeSetting As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.Address.CSmimeSetting
+        Public Property SmimeData As String
     End Class
 
     Public Class CBoxMode
@@ -284,6 +309,13 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.Address
     End Class
 
     Public Class CWebDavMode
+        Public Property Address As String
+        Public Property Folder As String
+        Public Property IsProxy As String
+        Public Property IsSsl As String
+        Public Property Password As String
+        Public Property PortNo As String
+        Public Property User As String
     End Class
 End Namespace
 
@@ -437,63 +469,97 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.Common
         Public Enum EEditFlag
             DeleteNoEdit
             Add
-            CHANGE_NEED
-            CREATEALL_NEED
-            INVALID
-            USERAUTH_AUTHTYPE_ACTIVEDIRECTORY
-            MEMORY_RELEASE_NEED
-            FORMAT_NEED
-            UPDATE_NEED
-            All
             NoEdit
             Modify
             DeleteAdd
             Delete
             Conflict
+            Unknow
+            Original
+            Copy
+            External_copy
+            All
             None
             Update
             Report
             Restore
+            Hide
+            Addition
+            Move
             HIDDEN
             DEL
             REPLACE
             READ_ONLY
             INVISIBLE
-            DELETED
-            MODIFIED
-            REPLACED
-            NEW_
-            NoItem
+            INVALID
+            Change
+            Work
+            Edit
+            Read
+            Clear
+            ResetAdmin
+            ResetAll
+            CHANGE_NEED
+            CREATEALL_NEED
+            USERAUTH_AUTHTYPE_ACTIVEDIRECTORY
+            MEMORY_RELEASE_NEED
+            FORMAT_NEED
+            UPDATE_NEED
             eMove
             eNoChange
-            Change
+            NoItem
             NoChange
+            [Nothing]
+            Appended
+            Edited
+            INSERT
+            UnKnown
+            NEW_
             eEditAdd
             eEditChange
+            UPDATED
             AddNew
+            Modified
+            NULL
+            UPDATE_CONVERT
+            Canceled
+            Created
+            DELETED
+            REPLACED
             ExceptionDelete
-            Edit
         End Enum
         Public Enum SendModeType
+            GROUP
+            RELAYLOGIN
+            RELAYSEARCH
             SmtpForTwain
             SmtpForThirdParty
             SmtpForScanToMe
             CheckerWithSavedRules
+            App
+            NotUseable
+            LinkScan
+            Fax
+            SipFax
+            IPAddressFax
+            PCScanLanMode
+            AuthFTPTrn
+            SMBTrn
         End Enum
     End Class
 End Namespace
 
 Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth
-    Public Class CActiveDirectoryDomainInfo
-    End Class
-
     Public Class CAuthMode
         Public Property AuthType As String
-        Public Property IsListOn As Boolean
+        Public Property ListOn As String
         Public Property AssignedAuthUser As String
+        Public Property PublicUser As String
+        Public Property BoxAdmin As String
+        Public Property ServerSetting As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.Parameter.CServerSetting
+        Public Property IsListOn As Boolean
         Public Property IsPublicUser As Boolean
         Public Property IsBoxAdmin As Boolean
-        Public Property ServerSetting As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.CServerSetting
     End Class
 
     Public Class CAuthSetting
@@ -504,11 +570,10 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth
         Public Property PublicUserSetting As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.CPublicUserSetting
     End Class
 
-    Public Class CAuthenticationServerInfo
-    End Class
-
     Public Class CCommonMode
         Public Property LimitAction As String
+        Public Property NoAuthPrintOn As String
+        Public Property NoAuthPullScanOn As String
         Public Property IsNoAuthPrintOn As Boolean
         Public Property IsNoAuthPullScanOn As Boolean
     End Class
@@ -528,20 +593,6 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth
         Public Property BwPrint As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.Parameter.CBwPrint
         Public Property ColorPrint As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.Parameter.CColorPrint
         Public Property ColorSend As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.Parameter.CColorSend
-    End Class
-
-    Public Class CServerSetting
-        Public Property ServerType As String
-        Public Property ActiveDirectoryDomain As String
-        Public Property NtlmDomain As String
-        Public Property NdsTree As String
-        Public Property NdsContext As String
-        Public Property AuthenticationWithPassword As String
-        Public Property DefaultActiveDirectoryDomain As String
-        Public Property ActiveDirectoryDomainInfoList As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.Parameter.CActiveDirectoryDomainInfoList
-        Public Property FunctionLimit As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.Parameter.CFunctionLimit
-        Public Property AuthenticationServerInfoList As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.Parameter.CAuthenticationServerInfoList
-        Public Property DefaultServer As String
     End Class
 
     Public Class CTrackInfo
@@ -572,9 +623,18 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth
         Public Property TrackType As String
     End Class
 
+    Public Class CUserAuthData
+        Public Property DeviceAuthMethod As String
+        Public Property AuthNo As String
+        Public Property AuthDataSize As String
+        Public Property AuthData As String
+        Public Property CardType As String
+    End Class
+
     Public Class CUserInfo
         Public Property EditFlag As Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.Common.CEnumDefine.EEditFlag
         Public Property AuthUserSetting As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.Parameter.CAuthUserSetting
+        Public Property UserAuthData As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.CUserAuthData
         Public Property AuthCounter As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.Parameter.CAuthCounter
         Public Property IsExecuteCounterClear As String
     End Class
@@ -652,6 +712,7 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.Parameter
         Public Property ColorSend As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.Parameter.CColorSend
         Public Property BoxNumberLimit As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.Parameter.CBoxNumberLimit
         Public Property ReferLicence As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.Address.Parameter.CReferLicence
+        Public Property CardAuthData As String
     End Class
 
     Public Class CAuthenticationServerInfo
@@ -693,16 +754,21 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.Parameter
         Public Property IsLimitOn As Boolean
         Public Property IsPrint As Boolean
         Public Property Limit As String
+        Public Property LimitOn As String
+        Public Property Print As String
     End Class
 
     Public Class CColorPrint
         Public Property IsLimitOn As Boolean
         Public Property IsPrint As Boolean
         Public Property Limit As String
+        Public Property LimitOn As String
+        Public Property Print As String
     End Class
 
     Public Class CColorSend
         Public Property IsSend As Boolean
+        Public Property Send As String
     End Class
 
     Public Class CFunctionLimit
@@ -712,6 +778,13 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.Parameter
         Public Property IsEnableCopy As Boolean
         Public Property IsEnableFaxSend As Boolean
         Public Property IsEnableBox As Boolean
+        Public Property IsEnableScanToUsb As String
+        Public Property EnablePrint As String
+        Public Property EnableScan As String
+        Public Property EnablePrintSend As String
+        Public Property EnableCopy As String
+        Public Property EnableFaxSend As String
+        Public Property EnableBox As String
     End Class
 
     Public Class CNdsInfo
@@ -721,6 +794,20 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.Parameter
 
     Public Class CNtlmInfo
         Public Property NtlmDomain As String
+    End Class
+
+    Public Class CServerSetting
+        Public Property ServerType As String
+        Public Property ActiveDirectoryDomain As String
+        Public Property NdsTree As String
+        Public Property NdsContext As String
+        Public Property NtlmDomain As String
+        Public Property FunctionLimit As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.Parameter.CFunctionLimit
+        Public Property AuthenticationWithPassword As String
+        Public Property DefaultActiveDirectoryDomain As String
+        Public Property ActiveDirectoryDomainInfoList As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.Parameter.CActiveDirectoryDomainInfoList
+        Public Property AuthenticationServerInfoList As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.Parameter.CAuthenticationServerInfoList
+        Public Property DefaultServer As String
     End Class
 
     Public Class CSizeCounter
@@ -748,6 +835,7 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.Parameter
     Public Class CTotalPrint
         Public Property Limit As String
         Public Property IsLimitOn As Boolean
+        Public Property LimitOn As String
     End Class
 
     Public Class CTrackCounter

@@ -3,7 +3,7 @@ Imports DataConvV30 = DRADEVIO.bt.psa.v3.DataObjectV30.Device.Common
 Imports DataObjV322 = DRADEVIO.bt.psa.v4.DataObjectV322.Device.Address
 Imports DataConvV322 = DRADEVIO.bt.psa.v4.DataObjectV322.Device.Common
 
-Imports DRADEVIO.bt.psa.v4.DataConvertV322.UnityToUnity.V30toV322.Common.CCommon
+Imports DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V30toV322.Common.CCommon
 
 Namespace V30toV322.Address
 ''' <summary>

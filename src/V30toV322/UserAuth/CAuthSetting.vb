@@ -35,15 +35,15 @@ Public Class CAuthSetting
         With dest
 
             ' A flag value that GetEditFlag does not list comes back as the enum default.
-            .EditFlag = DataConvertV322.UnityToUnity.V30toV322.Common.CCommon.GetEditFlag(source.EditFlag)
+            .EditFlag = DataConvertV401.UnityToUnity.V30toV322.Common.CCommon.GetEditFlag(source.EditFlag)
 
             With .CommonMode
 
                 .LimitAction = source.CommonMode.LimitAction
                 ' Empty or missing flags in the old data become False. See ChengeBoolean for which
                 ' other strings convert.
-                .IsNoAuthPrintOn = DataConvertV322.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.CommonMode.NoAuthPrintOn)
-                .IsNoAuthPullScanOn = DataConvertV322.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.CommonMode.NoAuthPullScanOn)
+                .IsNoAuthPrintOn = DataConvertV401.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.CommonMode.NoAuthPrintOn)
+                .IsNoAuthPullScanOn = DataConvertV401.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.CommonMode.NoAuthPullScanOn)
 
             End With
 
@@ -53,21 +53,21 @@ Public Class CAuthSetting
                 strAuthType = source.AuthMode.AuthType
 
                 .AuthType = source.AuthMode.AuthType
-                .IsListOn = DataConvertV322.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.AuthMode.ListOn)
+                .IsListOn = DataConvertV401.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.AuthMode.ListOn)
                 .AssignedAuthUser = source.AuthMode.AssignedAuthUser
 
-                .IsPublicUser = DataConvertV322.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.AuthMode.PublicUser)
-                .IsBoxAdmin = DataConvertV322.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.AuthMode.BoxAdmin)
+                .IsPublicUser = DataConvertV401.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.AuthMode.PublicUser)
+                .IsBoxAdmin = DataConvertV401.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.AuthMode.BoxAdmin)
 
                 With .ServerSetting
 
                     With .FunctionLimit
-                        .IsEnablePrint = DataConvertV322.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnablePrint)
-                        .IsEnableScan = DataConvertV322.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnableScan)
-                        .IsEnableFaxSend = DataConvertV322.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnableFaxSend)
-                        .IsEnableCopy = DataConvertV322.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnableCopy)
-                        .IsEnablePrintSend = DataConvertV322.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnablePrintSend)
-                        .IsEnableBox = DataConvertV322.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnableBox)
+                        .IsEnablePrint = DataConvertV401.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnablePrint)
+                        .IsEnableScan = DataConvertV401.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnableScan)
+                        .IsEnableFaxSend = DataConvertV401.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnableFaxSend)
+                        .IsEnableCopy = DataConvertV401.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnableCopy)
+                        .IsEnablePrintSend = DataConvertV401.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnablePrintSend)
+                        .IsEnableBox = DataConvertV401.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnableBox)
                     End With
 
                     .ServerType = source.AuthMode.ServerSetting.ServerType
@@ -176,36 +176,36 @@ Public Class CAuthSetting
                 .TrackName = source.PublicUserSetting.TrackName
 
                 With .FunctionLimit
-                    .IsEnablePrint = DataConvertV322.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnablePrint)
-                    .IsEnableScan = DataConvertV322.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnableScan)
-                    .IsEnablePrintSend = DataConvertV322.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnablePrintSend)
-                    .IsEnableCopy = DataConvertV322.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnableCopy)
-                    .IsEnableFaxSend = DataConvertV322.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnableFaxSend)
+                    .IsEnablePrint = DataConvertV401.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnablePrint)
+                    .IsEnableScan = DataConvertV401.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnableScan)
+                    .IsEnablePrintSend = DataConvertV401.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnablePrintSend)
+                    .IsEnableCopy = DataConvertV401.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnableCopy)
+                    .IsEnableFaxSend = DataConvertV401.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnableFaxSend)
 
                     '### 20130610 ADD START ###
-                    .IsEnableBox = DataConvertV322.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnableBox)
+                    .IsEnableBox = DataConvertV401.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnableBox)
                     '### 20130610 ADD E N D ###
                 End With
 
                 With .TotalPrint
                     .Limit = source.PublicUserSetting.TotalPrint.Limit
-                    .IsLimitOn = DataConvertV322.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.TotalPrint.LimitOn)
+                    .IsLimitOn = DataConvertV401.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.TotalPrint.LimitOn)
                 End With
 
                 With .BwPrint
-                    .IsLimitOn = DataConvertV322.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.BwPrint.LimitOn)
-                    .IsPrint = DataConvertV322.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.BwPrint.Print)
+                    .IsLimitOn = DataConvertV401.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.BwPrint.LimitOn)
+                    .IsPrint = DataConvertV401.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.BwPrint.Print)
                     .Limit = source.PublicUserSetting.BwPrint.Limit
                 End With
 
                 With .ColorPrint
-                    .IsLimitOn = DataConvertV322.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.ColorPrint.LimitOn)
-                    .IsPrint = DataConvertV322.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.ColorPrint.Print)
+                    .IsLimitOn = DataConvertV401.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.ColorPrint.LimitOn)
+                    .IsPrint = DataConvertV401.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.ColorPrint.Print)
                     .Limit = source.PublicUserSetting.ColorPrint.Limit
                 End With
 
                 With .ColorSend
-                    .IsSend = DataConvertV322.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.ColorSend.Send)
+                    .IsSend = DataConvertV401.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.ColorSend.Send)
                 End With
 
             End With

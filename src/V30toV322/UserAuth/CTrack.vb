@@ -1,6 +1,6 @@
 Imports DRADEVIO.bt.psa.v3.DataObjectV30.Device.Common.CEnumDefine
 Imports DRADEVIO.bt.psa.v4.DataObjectV322.Device.Common.CEnumDefine
-Imports DRADEVIO.bt.psa.v4.DataConvertV322.UnityToUnity.V30toV322.Common
+Imports DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V30toV322.Common
 Namespace V30toV322.UserAuth
 ''' <summary>Convert data class Ver3.0 to Ver3.2.2</summary>
 Public Class CTrack

@@ -4,7 +4,7 @@ Option Infer Off
 Imports DRADEVIO.bt.psa.v4.DataObjectV322.Device.Common
 Imports DRADEVIO.bt.psa.v4.DataObjectV322.Device.UserAuth
 Imports DRADEVIO.bt.psa.v4.DataObjectV322.Device.UserAuth.Parameter
-Imports DRADEVIO.bt.psa.v4.DataConvertV322.UnityToUnity.V30toV322.Common
+Imports DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V30toV322.Common
 Imports System.Linq
 
 Namespace V30toV322.UserAuth

@@ -263,13 +263,13 @@ Namespace V31toV322.Address
                             ' The Ifax capability and resolution flags go through
                             ' CCommon.ChengeBoolean, while the paper and compression flags are
                             ' copied directly.
-                            .IsIfaxCapability = DataConvertV322.UnityToUnity.V31toV322.Common.CCommon.ChengeBoolean(source.FaxConfiguration.IfaxMode.Capability.IfaxCapability)
+                            .IsIfaxCapability = DataConvertV401.UnityToUnity.V31toV322.Common.CCommon.ChengeBoolean(source.FaxConfiguration.IfaxMode.Capability.IfaxCapability)
                             With .ResolutionCapability
-                                .IsResol200_100 = DataConvertV322.UnityToUnity.V31toV322.Common.CCommon.ChengeBoolean(source.FaxConfiguration.IfaxMode.Capability.ResolutionCapability.Resol200_100)
-                                .IsResol200_200 = DataConvertV322.UnityToUnity.V31toV322.Common.CCommon.ChengeBoolean(source.FaxConfiguration.IfaxMode.Capability.ResolutionCapability.Resol200_200)
-                                .IsResol300_300 = DataConvertV322.UnityToUnity.V31toV322.Common.CCommon.ChengeBoolean(source.FaxConfiguration.IfaxMode.Capability.ResolutionCapability.Resol300_300)
-                                .IsResol400_400 = DataConvertV322.UnityToUnity.V31toV322.Common.CCommon.ChengeBoolean(source.FaxConfiguration.IfaxMode.Capability.ResolutionCapability.Resol400_400)
-                                .IsResol600_600 = DataConvertV322.UnityToUnity.V31toV322.Common.CCommon.ChengeBoolean(source.FaxConfiguration.IfaxMode.Capability.ResolutionCapability.Resol600_600)
+                                .IsResol200_100 = DataConvertV401.UnityToUnity.V31toV322.Common.CCommon.ChengeBoolean(source.FaxConfiguration.IfaxMode.Capability.ResolutionCapability.Resol200_100)
+                                .IsResol200_200 = DataConvertV401.UnityToUnity.V31toV322.Common.CCommon.ChengeBoolean(source.FaxConfiguration.IfaxMode.Capability.ResolutionCapability.Resol200_200)
+                                .IsResol300_300 = DataConvertV401.UnityToUnity.V31toV322.Common.CCommon.ChengeBoolean(source.FaxConfiguration.IfaxMode.Capability.ResolutionCapability.Resol300_300)
+                                .IsResol400_400 = DataConvertV401.UnityToUnity.V31toV322.Common.CCommon.ChengeBoolean(source.FaxConfiguration.IfaxMode.Capability.ResolutionCapability.Resol400_400)
+                                .IsResol600_600 = DataConvertV401.UnityToUnity.V31toV322.Common.CCommon.ChengeBoolean(source.FaxConfiguration.IfaxMode.Capability.ResolutionCapability.Resol600_600)
                             End With
                             With .PaperCapability
                                 .IsFaxOriginalWidth1 = source.FaxConfiguration.IfaxMode.Capability.PaperCapability.IsFaxOriginalWidth1
@@ -287,7 +287,7 @@ Namespace V31toV322.Address
                 End With
                 ' The source and destination EEditFlag enums are separate types, so the flag is
                 ' mapped through CCommon.GetEditFlag rather than assigned.
-                .EditFlag = DataConvertV322.UnityToUnity.V31toV322.Common.CCommon.GetEditFlag(source.EditFlag)
+                .EditFlag = DataConvertV401.UnityToUnity.V31toV322.Common.CCommon.GetEditFlag(source.EditFlag)
             End With
             Return dest
 

@@ -133,7 +133,7 @@ label_End:
                 End If
                 ' The two formats use separate EditFlag enums, so the value is mapped rather than
                 ' assigned.
-                .EditFlag = v4.DataConvertV322.UnityToUnity.V31toV322.Common.CCommon.GetEditFlag(source.EditFlag)
+                .EditFlag = v4.DataConvertV401.UnityToUnity.V31toV322.Common.CCommon.GetEditFlag(source.EditFlag)
                 .IsExecuteCounterClear = source.IsExecuteCounterClear
             End With
 

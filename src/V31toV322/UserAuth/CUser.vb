@@ -172,7 +172,7 @@ Namespace V31toV322.UserAuth
 
                 ' The edit flag is mapped after all content is copied, using the shared
                 ' V31-to-V322 mapping.
-                .EditFlag = DRADEVIO.bt.psa.v4.DataConvertV322.UnityToUnity.V31toV322.Common.CCommon.GetEditFlag(source.EditFlag)
+                .EditFlag = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V31toV322.Common.CCommon.GetEditFlag(source.EditFlag)
                 .IsExecuteCounterClear = source.IsExecuteCounterClear
 
 

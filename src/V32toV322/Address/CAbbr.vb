@@ -254,14 +254,14 @@ Namespace V32toV322.Address
                             ' These capability values go through ChengeBoolean rather than a
                             ' direct copy. The paper and compression flags below are copied
                             ' directly.
-                            .IsIfaxCapability = v4.DataConvertV322.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.FaxConfiguration.IfaxMode.Capability.IfaxCapability)
+                            .IsIfaxCapability = v4.DataConvertV401.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.FaxConfiguration.IfaxMode.Capability.IfaxCapability)
                             ' ----- ResolutionCapability Section ----- '
                             With .ResolutionCapability
-                                .IsResol200_100 = v4.DataConvertV322.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.FaxConfiguration.IfaxMode.Capability.ResolutionCapability.Resol200_100)
-                                .IsResol200_200 = v4.DataConvertV322.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.FaxConfiguration.IfaxMode.Capability.ResolutionCapability.Resol200_200)
-                                .IsResol300_300 = v4.DataConvertV322.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.FaxConfiguration.IfaxMode.Capability.ResolutionCapability.Resol300_300)
-                                .IsResol400_400 = v4.DataConvertV322.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.FaxConfiguration.IfaxMode.Capability.ResolutionCapability.Resol400_400)
-                                .IsResol600_600 = v4.DataConvertV322.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.FaxConfiguration.IfaxMode.Capability.ResolutionCapability.Resol600_600)
+                                .IsResol200_100 = v4.DataConvertV401.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.FaxConfiguration.IfaxMode.Capability.ResolutionCapability.Resol200_100)
+                                .IsResol200_200 = v4.DataConvertV401.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.FaxConfiguration.IfaxMode.Capability.ResolutionCapability.Resol200_200)
+                                .IsResol300_300 = v4.DataConvertV401.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.FaxConfiguration.IfaxMode.Capability.ResolutionCapability.Resol300_300)
+                                .IsResol400_400 = v4.DataConvertV401.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.FaxConfiguration.IfaxMode.Capability.ResolutionCapability.Resol400_400)
+                                .IsResol600_600 = v4.DataConvertV401.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.FaxConfiguration.IfaxMode.Capability.ResolutionCapability.Resol600_600)
                             End With
                             ' ----- PaperCapability Section ----- '
                             With .PaperCapability
@@ -283,7 +283,7 @@ Namespace V32toV322.Address
 
                 ' The two formats use separate EditFlag enums, so the flag is mapped through
                 ' GetEditFlag rather than assigned.
-                .EditFlag = v4.DataConvertV322.UnityToUnity.V32toV322.Common.CCommon.GetEditFlag(source.EditFlag)
+                .EditFlag = v4.DataConvertV401.UnityToUnity.V32toV322.Common.CCommon.GetEditFlag(source.EditFlag)
 
             End With
 

@@ -20,15 +20,15 @@ Namespace V32toV322.UserAuth
             End If
 
             With dest
-                .EditFlag = v4.DataConvertV322.UnityToUnity.V32toV322.Common.CCommon.GetEditFlag(source.EditFlag)
+                .EditFlag = v4.DataConvertV401.UnityToUnity.V32toV322.Common.CCommon.GetEditFlag(source.EditFlag)
 
                 'COMMON
                 Dim objCommonMode As DataObjectV322.Device.UserAuth.Parameter.CCommonMode = .CommonMode
                 With objCommonMode
 
                     .LimitAction = source.CommonMode.LimitAction
-                    .IsNoAuthPrintOn = v4.DataConvertV322.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.CommonMode.NoAuthPrintOn)
-                    .IsNoAuthPullScanOn = v4.DataConvertV322.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.CommonMode.NoAuthPullScanOn)
+                    .IsNoAuthPrintOn = v4.DataConvertV401.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.CommonMode.NoAuthPrintOn)
+                    .IsNoAuthPullScanOn = v4.DataConvertV401.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.CommonMode.NoAuthPullScanOn)
 
                 End With 'Common
                 'AUTH
@@ -39,10 +39,10 @@ Namespace V32toV322.UserAuth
                 With objAuthMode
                     'Auth設定
                     .AuthType = source.AuthMode.AuthType
-                    .IsListOn = v4.DataConvertV322.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.AuthMode.ListOn)
+                    .IsListOn = v4.DataConvertV401.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.AuthMode.ListOn)
                     .AssignedAuthUser = source.AuthMode.AssignedAuthUser
-                    .IsPublicUser = v4.DataConvertV322.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.AuthMode.PublicUser)
-                    .IsBoxAdmin = v4.DataConvertV322.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.AuthMode.BoxAdmin)
+                    .IsPublicUser = v4.DataConvertV401.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.AuthMode.PublicUser)
+                    .IsBoxAdmin = v4.DataConvertV401.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.AuthMode.BoxAdmin)
 
                     'サーバー設定
                     Dim objServerSetting As DataObjectV322.Device.UserAuth.Parameter.CServerSetting = .ServerSetting
@@ -50,12 +50,12 @@ Namespace V32toV322.UserAuth
                     With objServerSetting
                         objFunctionLimit = .FunctionLimit
                         With objFunctionLimit
-                            .IsEnablePrint = v4.DataConvertV322.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnablePrint)
-                            .IsEnableScan = v4.DataConvertV322.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnableScan)
-                            .IsEnableFaxSend = v4.DataConvertV322.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnableFaxSend)
-                            .IsEnableCopy = v4.DataConvertV322.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnableCopy)
-                            .IsEnablePrintSend = v4.DataConvertV322.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnablePrintSend)
-                            .IsEnableBox = v4.DataConvertV322.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnableBox)
+                            .IsEnablePrint = v4.DataConvertV401.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnablePrint)
+                            .IsEnableScan = v4.DataConvertV401.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnableScan)
+                            .IsEnableFaxSend = v4.DataConvertV401.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnableFaxSend)
+                            .IsEnableCopy = v4.DataConvertV401.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnableCopy)
+                            .IsEnablePrintSend = v4.DataConvertV401.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnablePrintSend)
+                            .IsEnableBox = v4.DataConvertV401.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnableBox)
                             .IsEnableScanToUsb = source.AuthMode.ServerSetting.FunctionLimit.IsEnableScanToUsb
                         End With
                         .ServerType = source.AuthMode.ServerSetting.ServerType
@@ -152,37 +152,37 @@ Namespace V32toV322.UserAuth
 
                     Dim objFunctionLimit2 As DataObjectV322.Device.UserAuth.Parameter.CFunctionLimit = .FunctionLimit
                     With objFunctionLimit2
-                        .IsEnablePrint = v4.DataConvertV322.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnablePrint)
-                        .IsEnableScan = v4.DataConvertV322.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnableScan)
-                        .IsEnablePrintSend = v4.DataConvertV322.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnablePrintSend)
-                        .IsEnableCopy = v4.DataConvertV322.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnableCopy)
-                        .IsEnableFaxSend = v4.DataConvertV322.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnableFaxSend)
-                        .IsEnableBox = v4.DataConvertV322.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnableBox)
+                        .IsEnablePrint = v4.DataConvertV401.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnablePrint)
+                        .IsEnableScan = v4.DataConvertV401.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnableScan)
+                        .IsEnablePrintSend = v4.DataConvertV401.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnablePrintSend)
+                        .IsEnableCopy = v4.DataConvertV401.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnableCopy)
+                        .IsEnableFaxSend = v4.DataConvertV401.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnableFaxSend)
+                        .IsEnableBox = v4.DataConvertV401.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnableBox)
                         .IsEnableScanToUsb = source.PublicUserSetting.FunctionLimit.IsEnableScanToUsb
                     End With 'PublicUserSetting.FunctionLimit
                     Dim objTotalPrint As DataObjectV322.Device.UserAuth.Parameter.CTotalPrint = .TotalPrint
                     With objTotalPrint
                         .Limit = source.PublicUserSetting.TotalPrint.Limit
-                        .IsLimitOn = v4.DataConvertV322.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.TotalPrint.LimitOn)
+                        .IsLimitOn = v4.DataConvertV401.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.TotalPrint.LimitOn)
                     End With 'TotalPrint
 
                     Dim objBwPrint As DataObjectV322.Device.UserAuth.Parameter.CBwPrint = .BwPrint
                     With objBwPrint
-                        .IsLimitOn = v4.DataConvertV322.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.BwPrint.LimitOn)
-                        .IsPrint = v4.DataConvertV322.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.BwPrint.Print)
+                        .IsLimitOn = v4.DataConvertV401.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.BwPrint.LimitOn)
+                        .IsPrint = v4.DataConvertV401.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.BwPrint.Print)
                         .Limit = source.PublicUserSetting.BwPrint.Limit
                     End With 'BwPrint
 
                     Dim objColorPrint As DataObjectV322.Device.UserAuth.Parameter.CColorPrint = .ColorPrint
                     With objColorPrint
-                        .IsLimitOn = v4.DataConvertV322.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.ColorPrint.LimitOn)
-                        .IsPrint = v4.DataConvertV322.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.ColorPrint.Print)
+                        .IsLimitOn = v4.DataConvertV401.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.ColorPrint.LimitOn)
+                        .IsPrint = v4.DataConvertV401.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.ColorPrint.Print)
                         .Limit = source.PublicUserSetting.ColorPrint.Limit
                     End With 'ColorPrint
 
                     Dim objColorSend As DataObjectV322.Device.UserAuth.Parameter.CUserColorSend = .ColorSend
                     With objColorSend
-                        .IsSend = v4.DataConvertV322.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.ColorSend.Send)
+                        .IsSend = v4.DataConvertV401.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.PublicUserSetting.ColorSend.Send)
                     End With 'ColorSend
                 End With 'PublicUserSetting
 

@@ -152,7 +152,7 @@ Namespace V32toV322.UserAuth
 
                 ' The flag goes through GetEditFlag rather than being assigned, because the V3.2
                 ' and V3.22 EEditFlag types are separate enums.
-                .EditFlag = v4.DataConvertV322.UnityToUnity.V32toV322.Common.CCommon.GetEditFlag(source.EditFlag)
+                .EditFlag = v4.DataConvertV401.UnityToUnity.V32toV322.Common.CCommon.GetEditFlag(source.EditFlag)
                 .IsExecuteCounterClear = source.IsExecuteCounterClear
             End With
 

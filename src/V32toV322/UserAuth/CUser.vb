@@ -179,7 +179,7 @@ Public Class CUser
 
             ' The v3 edit flag goes through GetEditFlag to get the v4 value, since the two enums
             ' are different types.
-            .EditFlag = DRADEVIO.bt.psa.v4.DataConvertV322.UnityToUnity.V32toV322.Common.CCommon.GetEditFlag(source.EditFlag)
+            .EditFlag = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V32toV322.Common.CCommon.GetEditFlag(source.EditFlag)
 
             .IsExecuteCounterClear = source.IsExecuteCounterClear
 

@@ -1,0 +1,700 @@
+' Stand-in for the outside assembly DRADEVIO.bt.psa.v4.DataObjectV40 (the data objects of that format version).
+' It holds only the members that this library calls.
+
+Namespace DRADEVIO.bt.psa.v4.DataObjectV40
+    Public Class CDevice
+    End Class
+End Namespace
+
+Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device
+    Public Class CDeviceData
+    End Class
+End Namespace
+
+Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address
+    Public Class CAbbr
+        Public Property EditFlag As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common.CEnumDefine.EEditFlag
+        Public Property AbbrNo As String
+        Public Property Name As String
+        Public Property SearchKey As String
+        Public Property IsWellUse As String
+        Public Property EnableCommunicationSetting As String
+        Public Property ReferLicence As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.Parameter.CReferLicence
+        Public Property SendConfiguration As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CSendConfiguration
+        Public Property FaxConfiguration As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CFaxConfiguration
+    End Class
+
+    Public Class CAbbrCollection
+        Inherits System.Collections.CollectionBase
+
+        Public Function Add(ByVal item As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CAbbr) As Integer
+            Return List.Add(item)
+        End Function
+
+        Default Public Property Item(ByVal index As Integer) As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CAbbr
+            Get
+                Return CType(List(index), Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CAbbr)
+            End Get
+            Set(ByVal value As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CAbbr)
+                List(index) = value
+            End Set
+        End Property
+    End Class
+
+    Public Class CAddressInfo
+        Public Property SendMode As String
+        Public Property EmailMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CEmailMode
+        Public Property FtpServerMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CFtpServerMode
+        Public Property SmbMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CSmbMode
+        Public Property BoxMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CBoxMode
+        Public Property FaxMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CFaxMode
+        Public Property IfaxMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CIfaxMode
+        Public Property SipFaxMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CSipFaxMode
+        Public Property IPAddressFaxMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CIPAddressFaxMode
+        Public Property AbbrNo As String
+        Public Property GroupAbbrNo As String
+        Public Property WebDavMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CWebDavMode
+    End Class
+
+    Public Class CBoxMode
+        Public Property Name As String
+        Public Property BoxID As String
+    End Class
+
+    Public Class CCapability
+        Public Property IsIfaxCapability As String
+        Public Property ResolutionCapability As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CResolutionCapability
+        Public Property PaperCapability As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CPaperCapability
+        Public Property Compression As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CCompression
+    End Class
+
+    Public Class CCommLine
+        Public Property IsAutoInfo As String
+        Public Property Line As String
+    End Class
+
+    Public Class CCompression
+        Public Property IsMh As String
+        Public Property IsMr As String
+        Public Property IsMmr As String
+        Public Property IsJbig As String
+    End Class
+
+    Public Class CEmailInfo
+        Public Property SubjectNo As String
+        Public Property ContentsNo As String
+    End Class
+
+    Public Class CEmailMode
+        Public Property ToInfo As String
+    End Class
+
+    Public Class CFaxCommonMode
+        Public Property FaxCapability As String
+        Public Property CommLine As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CCommLine
+        Public Property IsOverseas As String
+        Public Property IsEcmOFF As String
+        Public Property IsV34ModemOFF As String
+        Public Property InOutSide As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CInOutSide
+        Public Property NumberOfOriginal As String
+        Public Property IsCheck As String
+    End Class
+
+    Public Class CFaxConfiguration
+        Public Property NetworkFaxMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CNetworkFaxMode
+        Public Property FaxCommonMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CFaxCommonMode
+        Public Property FaxSendMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CFaxSendMode
+        Public Property IfaxMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CIfaxMode
+    End Class
+
+    Public Class CFaxMode
+        Public Property PhoneNumber As String
+    End Class
+
+    Public Class CFaxSendMode
+        Public Property IsQuickSend As String
+        Public Property IsPasswordSend As String
+        Public Property IsPollingSend As String
+        Public Property IsFCode As String
+        Public Property IdSend As String
+        Public Property Timer As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CTimer
+        Public Property TxSUB As String
+        Public Property TxPWD As String
+    End Class
+
+    Public Class CFtpServerMode
+        Public Property User As String
+        Public Property Password As String
+        Public Property Folder As String
+        Public Property Address As String
+        Public Property PortNo As String
+        Public Property IsProxy As String
+        Public Property IsAnonymous As String
+        Public Property IsPassive As String
+    End Class
+
+    Public Class CIPAddressFaxMode
+        Public Property Host As String
+        Public Property PortNo As String
+    End Class
+
+    Public Class CIfaxMode
+        Public Property Capability As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CCapability
+        Public Property ToInfo As String
+    End Class
+
+    Public Class CInOutSide
+        Public Property Enable As String
+        Public Property Side As String
+    End Class
+
+    Public Class CNetworkFaxMode
+        Public Property Model As String
+    End Class
+
+    Public Class CNotificationMode
+        Public Property IsNotification As String
+        Public Property EmailMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CEmailMode
+    End Class
+
+    Public Class CPaperCapability
+        Public Property IsFaxOriginalWidth1 As String
+        Public Property IsFaxOriginalWidth2 As String
+        Public Property IsFaxOriginalWidth3 As String
+    End Class
+
+    Public Class CResolutionCapability
+        Public Property IsResol200_100 As String
+        Public Property IsResol200_200 As String
+        Public Property IsResol300_300 As String
+        Public Property IsResol400_400 As String
+        Public Property IsResol600_600 As String
+    End Class
+
+    Public Class CSendConfiguration
+        Public Property SendGroup As String
+        Public Property NotificationMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CNotificationMode
+        Public Property EmailInfo As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CEmailInfo
+        Public Property TargetAddressType As String
+        Public Property AddressInfo As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CAddressInfo
+    End Class
+
+    Public Class CSipFaxMode
+        Public Property PhoneNumber As String
+    End Class
+
+    Public Class CSmbMode
+        Public Property Host As String
+        Public Property User As String
+        Public Property Password As String
+        Public Property Folder As String
+    End Class
+
+    Public Class CTimeAccessValue
+        Public Property Hour As String
+        Public Property Minute As String
+    End Class
+
+    Public Class CTimer
+        Public Property IsEnable As String
+        Public Property TimeAccessValue As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CTimeAccessValue
+    End Class
+
+    Public Class CWebDavMode
+    End Class
+End Namespace
+
+Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.Parameter
+    Public Class CReferGroupCollection
+        Inherits System.Collections.CollectionBase
+
+        Public Function Add(ByVal item As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CUserReferLicenceGroup) As Integer
+            Return List.Add(item)
+        End Function
+
+        Default Public Property Item(ByVal index As Integer) As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CUserReferLicenceGroup
+            Get
+                Return CType(List(index), Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CUserReferLicenceGroup)
+            End Get
+            Set(ByVal value As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CUserReferLicenceGroup)
+                List(index) = value
+            End Set
+        End Property
+    End Class
+
+    Public Class CReferGroupSetting
+        Public Property ReferGroupList As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.Parameter.CReferGroupCollection
+    End Class
+
+    Public Class CReferLevelSetting
+        Public Property IsEnableReferLevel As String
+        Public Property ReferLevel As String
+    End Class
+
+    Public Class CReferLicence
+        Public Property UseReferLicence As String
+        Public Property ReferPossibleLevel As String
+        Public Property ReferGroupNo As String
+        Public Property ReferLevelSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.Parameter.CReferLevelSetting
+        Public Property ReferGroupSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.Parameter.CReferGroupSetting
+    End Class
+End Namespace
+
+Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.AdminSetting.Network
+    Public Class CAddressRangeCollection
+        Inherits System.Collections.CollectionBase
+
+        Public Function Add(ByVal item As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.AdminSetting.Network.Parameter.CFilteringAddressRange) As Integer
+            Return List.Add(item)
+        End Function
+
+        Default Public Property Item(ByVal index As Integer) As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.AdminSetting.Network.Parameter.CFilteringAddressRange
+            Get
+                Return CType(List(index), Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.AdminSetting.Network.Parameter.CFilteringAddressRange)
+            End Get
+            Set(ByVal value As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.AdminSetting.Network.Parameter.CFilteringAddressRange)
+                List(index) = value
+            End Set
+        End Property
+    End Class
+
+    Public Class CAdmission
+        Public Property IsEnable As String
+        Public Property AddressRangeList As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.AdminSetting.Network.CAddressRangeCollection
+    End Class
+
+    Public Class CIPFiltering
+        Public Property Admission As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.AdminSetting.Network.CAdmission
+        Public Property Rejection As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.AdminSetting.Network.CRejection
+    End Class
+
+    Public Class CRejection
+        Public Property IsEnable As String
+        Public Property AddressRangeList As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.AdminSetting.Network.CAddressRangeCollection
+    End Class
+End Namespace
+
+Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.AdminSetting.Network.Parameter
+    Public Class CFilteringAddressRange
+        Public Property Index As String
+        Public Property StartAddress As String
+        Public Property EndAddress As String
+    End Class
+End Namespace
+
+Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.AdminSetting.Permanent
+    Public Class CPermission
+        Public Property FaxPrint As String
+        Public Property PcPrint As String
+    End Class
+
+    Public Class CWeeklyTimer
+        Public Property IsEnable As String
+        Public Property WeeklyTimerSettingList As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.AdminSetting.Permanent.Parameter.CWeeklyTimerSettingCollection
+        Public Property LunchTime As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.AdminSetting.Permanent.Parameter.CLunchTime
+        Public Property OverTime As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.AdminSetting.Permanent.Parameter.COverTime
+        Public Property Permission As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.AdminSetting.Permanent.CPermission
+    End Class
+End Namespace
+
+Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.AdminSetting.Permanent.Parameter
+    Public Class CLunchTime
+        Public Property IsEnable As String
+        Public Property OnTime As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.AdminSetting.Permanent.Parameter.COnTime
+        Public Property OffTime As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.AdminSetting.Permanent.Parameter.COffTime
+    End Class
+
+    Public Class COffTime
+        Public Property Enable As String
+        Public Property GmtDirection As String
+        Public Property Hour As String
+        Public Property Minute As String
+    End Class
+
+    Public Class COnTime
+        Public Property Enable As String
+        Public Property GmtDirection As String
+        Public Property Hour As String
+        Public Property Minute As String
+    End Class
+
+    Public Class COverTime
+        Public Property IsEnable As String
+        Public Property Password As String
+        Public Property IsPasswordEnable As String
+    End Class
+
+    Public Class CWeeklyTimerSetting
+        Public Property IsEnable As String
+        Public Property Week As String
+        Public Property OnTime As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.AdminSetting.Permanent.Parameter.COnTime
+        Public Property OffTime As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.AdminSetting.Permanent.Parameter.COffTime
+    End Class
+
+    Public Class CWeeklyTimerSettingCollection
+        Inherits System.Collections.CollectionBase
+
+        Public Function Add(ByVal item As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.AdminSetting.Permanent.Parameter.CWeeklyTimerSetting) As Integer
+            Return List.Add(item)
+        End Function
+
+        Default Public Property Item(ByVal index As Integer) As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.AdminSetting.Permanent.Parameter.CWeeklyTimerSetting
+            Get
+                Return CType(List(index), Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.AdminSetting.Permanent.Parameter.CWeeklyTimerSetting)
+            End Get
+            Set(ByVal value As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.AdminSetting.Permanent.Parameter.CWeeklyTimerSetting)
+                List(index) = value
+            End Set
+        End Property
+    End Class
+End Namespace
+
+Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common
+    Public Class CEnumDefine
+        Public Enum EEditFlag
+            Add
+            Update
+            Delete
+            Show
+            Cancel
+            Disable
+            STRIDSET
+            Modify
+            AddDeleteSkip
+            Edit
+            Addition
+            None
+            Hide
+            Copy
+            Move
+            Del
+            AddEditSkip
+            EditDeleteSkip
+            AddEditDeleteSkip
+            Updated
+            Deleted
+            Change
+            ChangeSecret
+            Refer
+        End Enum
+    End Class
+End Namespace
+
+Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth
+    Public Class CActiveDirectoryDomainInfo
+    End Class
+
+    Public Class CAuthMode
+        Public Property AuthType As String
+        Public Property IsListOn As String
+        Public Property AssignedAuthUser As String
+        Public Property IsPublicUser As String
+        Public Property IsBoxAdmin As String
+        Public Property ServerSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.CServerSetting
+    End Class
+
+    Public Class CAuthSetting
+        Public Property EditFlag As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common.CEnumDefine.EEditFlag
+        Public Property CommonMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.CCommonMode
+        Public Property AuthMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.CAuthMode
+        Public Property TrackMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.CTrackMode
+        Public Property PublicUserSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.CPublicUserSetting
+    End Class
+
+    Public Class CAuthenticationServerInfo
+    End Class
+
+    Public Class CCommonMode
+        Public Property LimitAction As String
+        Public Property IsNoAuthPrintOn As String
+        Public Property IsNoAuthPullScanOn As String
+    End Class
+
+    Public Class CPublicUserSetting
+        Public Property AuthNo As String
+        Public Property UserType As String
+        Public Property Address As String
+        Public Property UserName As String
+        Public Property OverWritePassword As String
+        Public Property Password As String
+        Public Property TargetTrackType As String
+        Public Property TrackID As String
+        Public Property TrackName As String
+        Public Property FunctionLimit As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CFunctionLimit
+        Public Property TotalPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CTotalPrint
+        Public Property BwPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CBwPrint
+        Public Property ColorPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CColorPrint
+        Public Property ColorSend As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CColorSend
+    End Class
+
+    Public Class CServerSetting
+        Public Property FunctionLimit As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CFunctionLimit
+        Public Property ServerType As String
+        Public Property ActiveDirectoryDomain As String
+        Public Property NtlmDomain As String
+        Public Property NdsTree As String
+        Public Property NdsContext As String
+        Public Property AuthenticationWithPassword As String
+        Public Property DefaultActiveDirectoryDomain As String
+        Public Property ActiveDirectoryDomainInfoList As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CActiveDirectoryDomainInfoList
+        Public Property AuthenticationServerInfoList As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CAuthenticationServerInfoList
+        Public Property DefaultServer As String
+    End Class
+
+    Public Class CTrackInfo
+        Public Property EditFlag As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common.CEnumDefine.EEditFlag
+        Public Property TrackSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CTrackSetting
+        Public Property TrackCounter As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CTrackCounter
+        Public Property IsExecuteCounterClear As String
+    End Class
+
+    Public Class CTrackInfoCollection
+        Inherits System.Collections.CollectionBase
+
+        Public Function Add(ByVal item As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.CTrackInfo) As Integer
+            Return List.Add(item)
+        End Function
+
+        Default Public Property Item(ByVal index As Integer) As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.CTrackInfo
+            Get
+                Return CType(List(index), Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.CTrackInfo)
+            End Get
+            Set(ByVal value As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.CTrackInfo)
+                List(index) = value
+            End Set
+        End Property
+    End Class
+
+    Public Class CTrackMode
+        Public Property TrackType As String
+    End Class
+
+    Public Class CUserInfo
+        Public Property EditFlag As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common.CEnumDefine.EEditFlag
+        Public Property AuthUserSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CAuthUserSetting
+        Public Property AuthCounter As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CAuthCounter
+        Public Property IsExecuteCounterClear As String
+    End Class
+
+    Public Class CUserInfoCollection
+        Inherits System.Collections.CollectionBase
+
+        Public Function Add(ByVal item As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.CUserInfo) As Integer
+            Return List.Add(item)
+        End Function
+
+        Default Public Property Item(ByVal index As Integer) As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.CUserInfo
+            Get
+                Return CType(List(index), Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.CUserInfo)
+            End Get
+            Set(ByVal value As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.CUserInfo)
+                List(index) = value
+            End Set
+        End Property
+    End Class
+End Namespace
+
+Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter
+    Public Class CActiveDirectoryDomainInfo
+        Public Property Index As String
+        Public Property Entry As String
+        Public Property ActiveDirectoryDomain As String
+    End Class
+
+    Public Class CActiveDirectoryDomainInfoList
+        Inherits System.Collections.CollectionBase
+
+        Public Function Add(ByVal item As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CActiveDirectoryDomainInfo) As Integer
+            Return List.Add(item)
+        End Function
+
+        Default Public Property Item(ByVal index As Integer) As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CActiveDirectoryDomainInfo
+            Get
+                Return CType(List(index), Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CActiveDirectoryDomainInfo)
+            End Get
+            Set(ByVal value As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CActiveDirectoryDomainInfo)
+                List(index) = value
+            End Set
+        End Property
+    End Class
+
+    Public Class CActiveDirectoryInfo
+        Public Property ActiveDirectoryDomain As String
+    End Class
+
+    Public Class CAuthCounter
+        Public Property AuthNo As String
+        Public Property UserType As String
+        Public Property TotalCounterList As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CTypeCounterCollection
+        Public Property CopyCounterList As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CTypeCounterCollection
+        Public Property PrintCounterList As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CTypeCounterCollection
+        Public Property ScanFaxCounterList As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CTypeCounterCollection
+        Public Property TotalSizeCounterList As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CSizeCounterCollection
+    End Class
+
+    Public Class CAuthUserSetting
+        Public Property AuthNo As String
+        Public Property UserType As String
+        Public Property Address As String
+        Public Property UserName As String
+        Public Property OverWritePassword As String
+        Public Property Password As String
+        Public Property TargetTrackType As String
+        Public Property TrackID As String
+        Public Property TrackName As String
+        Public Property FunctionLimit As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CFunctionLimit
+        Public Property TotalPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CTotalPrint
+        Public Property BwPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CBwPrint
+        Public Property ColorPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CColorPrint
+        Public Property ColorSend As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CColorSend
+        Public Property BoxNumberLimit As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CBoxNumberLimit
+        Public Property ReferLicence As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.Parameter.CReferLicence
+    End Class
+
+    Public Class CAuthenticationServerInfo
+        Public Property Index As String
+        Public Property IsEntryInfo As String
+        Public Property ServerType As String
+        Public Property ServerName As String
+        Public Property ActiveDirectoryInfo As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CActiveDirectoryInfo
+        Public Property EditFlag As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common.CEnumDefine.EEditFlag
+        Public Property NdsInfo As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CNdsInfo
+        Public Property NtlmInfo As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CNtlmInfo
+    End Class
+
+    Public Class CAuthenticationServerInfoList
+        Inherits System.Collections.CollectionBase
+
+        Public Function Add(ByVal item As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CAuthenticationServerInfo) As Integer
+            Return List.Add(item)
+        End Function
+
+        Default Public Property Item(ByVal index As Integer) As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CAuthenticationServerInfo
+            Get
+                Return CType(List(index), Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CAuthenticationServerInfo)
+            End Get
+            Set(ByVal value As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CAuthenticationServerInfo)
+                List(index) = value
+            End Set
+        End Property
+    End Class
+
+    Public Class CBoxNumberLimit
+        Public Property IsLimitOn As String
+        Public Property Limit As String
+        Public Property LimitOn As String
+        Public Property LimitValue As String
+    End Class
+
+    Public Class CBwPrint
+        Public Property IsLimitOn As String
+        Public Property IsPrint As String
+        Public Property Limit As String
+    End Class
+
+    Public Class CColorPrint
+        Public Property IsLimitOn As String
+        Public Property IsPrint As String
+        Public Property Limit As String
+    End Class
+
+    Public Class CColorSend
+        Public Property IsSend As String
+    End Class
+
+    Public Class CFunctionLimit
+        Public Property IsEnablePrint As String
+        Public Property IsEnableScan As String
+        Public Property IsEnablePrintSend As String
+        Public Property IsEnableCopy As String
+        Public Property IsEnableFaxSend As String
+        Public Property IsEnableBox As String
+        Public Property IsEnableScanToUsb As String
+    End Class
+
+    Public Class CNdsInfo
+        Public Property NdsTree As String
+        Public Property NdsContext As String
+    End Class
+
+    Public Class CNtlmInfo
+        Public Property NtlmDomain As String
+    End Class
+
+    Public Class CSizeCounter
+        Public Property SizeCode As String
+        Public Property Count As String
+    End Class
+
+    Public Class CSizeCounterCollection
+        Inherits System.Collections.CollectionBase
+
+        Public Function Add(ByVal item As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CSizeCounter) As Integer
+            Return List.Add(item)
+        End Function
+
+        Default Public Property Item(ByVal index As Integer) As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CSizeCounter
+            Get
+                Return CType(List(index), Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CSizeCounter)
+            End Get
+            Set(ByVal value As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CSizeCounter)
+                List(index) = value
+            End Set
+        End Property
+    End Class
+
+    Public Class CTotalPrint
+        Public Property Limit As String
+        Public Property IsLimitOn As String
+    End Class
+
+    Public Class CTrackCounter
+        Public Property TrackID As String
+        Public Property TrackType As String
+        Public Property TotalCounterList As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CTypeCounterCollection
+        Public Property CopyCounterList As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CTypeCounterCollection
+        Public Property PrintCounterList As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CTypeCounterCollection
+        Public Property ScanFaxCounterList As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CTypeCounterCollection
+        Public Property TotalSizeCounterList As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CSizeCounterCollection
+    End Class
+
+    Public Class CTrackSetting
+        Public Property TrackID As String
+        Public Property TrackType As String
+        Public Property TrackName As String
+        Public Property TrackInfo As String
+        Public Property EnableTrackPassword As String
+        Public Property TrackPassword As String
+        Public Property TotalPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CTotalPrint
+        Public Property BwPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CBwPrint
+        Public Property ColorPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CColorPrint
+        Public Property ColorSend As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CColorSend
+        Public Property BoxNumberLimit As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CBoxNumberLimit
+    End Class
+
+    Public Class CTypeCounter
+        Public Property CounterType As String
+        Public Property Count As String
+    End Class
+
+    Public Class CTypeCounterCollection
+        Inherits System.Collections.CollectionBase
+
+        Public Function Add(ByVal item As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CTypeCounter) As Integer
+            Return List.Add(item)
+        End Function
+
+        Default Public Property Item(ByVal index As Integer) As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CTypeCounter
+            Get
+                Return CType(List(index), Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CTypeCounter)
+            End Get
+            Set(ByVal value As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CTypeCounter)
+                List(index) = value
+            End Set
+        End Property
+    End Class
+
+    Public Class CUserReferLicenceGroup
+        Public Property ReferGroupNo As String
+    End Class
+End Namespace
