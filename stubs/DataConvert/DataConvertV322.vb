@@ -25,6 +25,18 @@ Namespace DRADEVIO.bt.psa.v4.DataConvertV322.UnityToUnity.V31toV322
     End Class
 End Namespace
 
+Namespace DRADEVIO.bt.psa.v4.DataConvertV322.UnityToUnity.V322toV40
+    Public Class CConvertDevice
+        Public Shared Function DeviceToV40(ByVal _Device As Global.DRADEVIO.bt.psa.v4.DataObjectV322.CDevice) As Global.DRADEVIO.bt.psa.v4.DataObjectV40.CDevice
+            Return CType(Global.Stubs.CMapByName.Fill(_Device, Nothing, GetType(Global.DRADEVIO.bt.psa.v4.DataObjectV40.CDevice)), Global.DRADEVIO.bt.psa.v4.DataObjectV40.CDevice)
+        End Function
+
+        Public Shared Function DataDataToV40(ByVal _DeviceData As Global.DRADEVIO.bt.psa.v4.DataObjectV322.Device.CDeviceData) As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.CDeviceData
+            Return CType(Global.Stubs.CMapByName.Fill(_DeviceData, Nothing, GetType(Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.CDeviceData)), Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.CDeviceData)
+        End Function
+    End Class
+End Namespace
+
 Namespace DRADEVIO.bt.psa.v4.DataConvertV322.UnityToUnity.V32toV322
     Public Class CConvertDevice
         Public Shared Function DeviceToV322(ByVal _Device As Global.DRADEVIO.bt.psa.v3.DataObjectV32.CDevice) As Global.DRADEVIO.bt.psa.v4.DataObjectV322.CDevice
@@ -32,6 +44,18 @@ Namespace DRADEVIO.bt.psa.v4.DataConvertV322.UnityToUnity.V32toV322
         End Function
 
         Public Shared Function DataDataToV322(ByVal source As Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.CDeviceData) As Global.DRADEVIO.bt.psa.v4.DataObjectV322.Device.CDeviceData
+            Return CType(Global.Stubs.CMapByName.Fill(source, Nothing, GetType(Global.DRADEVIO.bt.psa.v4.DataObjectV322.Device.CDeviceData)), Global.DRADEVIO.bt.psa.v4.DataObjectV322.Device.CDeviceData)
+        End Function
+    End Class
+End Namespace
+
+Namespace DRADEVIO.bt.psa.v4.DataConvertV322.UnityToUnity.V40toV322
+    Public Class CConvertDevice
+        Public Shared Function DeviceToV322(ByVal _Device As Global.DRADEVIO.bt.psa.v4.DataObjectV40.CDevice) As Global.DRADEVIO.bt.psa.v4.DataObjectV322.CDevice
+            Return CType(Global.Stubs.CMapByName.Fill(_Device, Nothing, GetType(Global.DRADEVIO.bt.psa.v4.DataObjectV322.CDevice)), Global.DRADEVIO.bt.psa.v4.DataObjectV322.CDevice)
+        End Function
+
+        Public Shared Function DataDataToV322(ByVal source As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.CDeviceData) As Global.DRADEVIO.bt.psa.v4.DataObjectV322.Device.CDeviceData
             Return CType(Global.Stubs.CMapByName.Fill(source, Nothing, GetType(Global.DRADEVIO.bt.psa.v4.DataObjectV322.Device.CDeviceData)), Global.DRADEVIO.bt.psa.v4.DataObjectV322.Device.CDeviceData)
         End Function
     End Class

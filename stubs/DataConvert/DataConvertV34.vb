@@ -25,6 +25,18 @@ Namespace DRADEVIO.bt.psa.v4.DataConvertV34.UnityToUnity.V31toV34
     End Class
 End Namespace
 
+Namespace DRADEVIO.bt.psa.v4.DataConvertV34.UnityToUnity.V322toV34
+    Public Class CConvertDevice
+        Public Shared Function DeviceToV34(ByVal _Device As Global.DRADEVIO.bt.psa.v4.DataObjectV322.CDevice) As Global.DRADEVIO.bt.psa.v4.DataObjectV34.CDevice
+            Return CType(Global.Stubs.CMapByName.Fill(_Device, Nothing, GetType(Global.DRADEVIO.bt.psa.v4.DataObjectV34.CDevice)), Global.DRADEVIO.bt.psa.v4.DataObjectV34.CDevice)
+        End Function
+
+        Public Shared Function DataDataToV34(ByVal source As Global.DRADEVIO.bt.psa.v4.DataObjectV322.Device.CDeviceData) As Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.CDeviceData
+            Return CType(Global.Stubs.CMapByName.Fill(source, Nothing, GetType(Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.CDeviceData)), Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.CDeviceData)
+        End Function
+    End Class
+End Namespace
+
 Namespace DRADEVIO.bt.psa.v4.DataConvertV34.UnityToUnity.V32toV34
     Public Class CConvertDevice
         Public Shared Function DeviceToV34(ByVal _Device As Global.DRADEVIO.bt.psa.v3.DataObjectV32.CDevice) As Global.DRADEVIO.bt.psa.v4.DataObjectV34.CDevice
@@ -32,6 +44,42 @@ Namespace DRADEVIO.bt.psa.v4.DataConvertV34.UnityToUnity.V32toV34
         End Function
 
         Public Shared Function DataDataToV34(ByVal source As Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.CDeviceData) As Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.CDeviceData
+            Return CType(Global.Stubs.CMapByName.Fill(source, Nothing, GetType(Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.CDeviceData)), Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.CDeviceData)
+        End Function
+    End Class
+End Namespace
+
+Namespace DRADEVIO.bt.psa.v4.DataConvertV34.UnityToUnity.V34toV322
+    Public Class CConvertDevice
+        Public Shared Function DeviceToV322(ByVal _Device As Global.DRADEVIO.bt.psa.v4.DataObjectV34.CDevice) As Global.DRADEVIO.bt.psa.v4.DataObjectV322.CDevice
+            Return CType(Global.Stubs.CMapByName.Fill(_Device, Nothing, GetType(Global.DRADEVIO.bt.psa.v4.DataObjectV322.CDevice)), Global.DRADEVIO.bt.psa.v4.DataObjectV322.CDevice)
+        End Function
+
+        Public Shared Function DataDataToV322(ByVal _DeviceData As Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.CDeviceData) As Global.DRADEVIO.bt.psa.v4.DataObjectV322.Device.CDeviceData
+            Return CType(Global.Stubs.CMapByName.Fill(_DeviceData, Nothing, GetType(Global.DRADEVIO.bt.psa.v4.DataObjectV322.Device.CDeviceData)), Global.DRADEVIO.bt.psa.v4.DataObjectV322.Device.CDeviceData)
+        End Function
+    End Class
+End Namespace
+
+Namespace DRADEVIO.bt.psa.v4.DataConvertV34.UnityToUnity.V34toV40
+    Public Class CConvertDevice
+        Public Shared Function DeviceToV40(ByVal _Device As Global.DRADEVIO.bt.psa.v4.DataObjectV34.CDevice) As Global.DRADEVIO.bt.psa.v4.DataObjectV40.CDevice
+            Return CType(Global.Stubs.CMapByName.Fill(_Device, Nothing, GetType(Global.DRADEVIO.bt.psa.v4.DataObjectV40.CDevice)), Global.DRADEVIO.bt.psa.v4.DataObjectV40.CDevice)
+        End Function
+
+        Public Shared Function DataDataToV40(ByVal _DeviceData As Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.CDeviceData) As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.CDeviceData
+            Return CType(Global.Stubs.CMapByName.Fill(_DeviceData, Nothing, GetType(Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.CDeviceData)), Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.CDeviceData)
+        End Function
+    End Class
+End Namespace
+
+Namespace DRADEVIO.bt.psa.v4.DataConvertV34.UnityToUnity.V40toV34
+    Public Class CConvertDevice
+        Public Shared Function DeviceToV34(ByVal _Device As Global.DRADEVIO.bt.psa.v4.DataObjectV40.CDevice) As Global.DRADEVIO.bt.psa.v4.DataObjectV34.CDevice
+            Return CType(Global.Stubs.CMapByName.Fill(_Device, Nothing, GetType(Global.DRADEVIO.bt.psa.v4.DataObjectV34.CDevice)), Global.DRADEVIO.bt.psa.v4.DataObjectV34.CDevice)
+        End Function
+
+        Public Shared Function DataDataToV34(ByVal source As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.CDeviceData) As Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.CDeviceData
             Return CType(Global.Stubs.CMapByName.Fill(source, Nothing, GetType(Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.CDeviceData)), Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.CDeviceData)
         End Function
     End Class

@@ -413,24 +413,24 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v3.DataObjectV30.Device.Common
     Public Class CEnumDefine
         Public Enum EEditFlag
-            [DEFAULT]
-            NONE
-            EDIT
-            ADD
-            INIT
-            DELETE
-            Authorality
             [Mod]
             DbClear
             Del
             FactoryDefault
             ModAddDel
             ModAdd
+            Add
             NoEdit
             Modify
             DeleteAdd
             DeleteNoEdit
+            Delete
             Conflict
+            [DEFAULT]
+            NONE
+            EDIT
+            INIT
+            Authorality
             Show
             Cancel
             Disable
@@ -443,34 +443,39 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV30.Device.Common
             READ_ONLY
             INVISIBLE
             INVALID
+            NoItem
+            Rewrite
+            DeletePermanent
+            Update
+            NoChange
             eAdd
             eChange
             eDelete
-            NoItem
-            Update
-            NoChange
             READY
-            Rewrite
-            DeletePermanent
-            [NEW]
-            Deleted
-            Updated
+            Duplication
             Create
             CreateSecret
             ChangeSecret
-            Duplication
+            [NEW]
             NotEdited
             Modified
             Added
+            Deleted
+            Updated
             AddNew
         End Enum
         Public Enum SendModeType
-            FAX
-            GROUP
-            UNKNOWN
             WsScan
             WpsPrint
             MsPrint
+            FAX
+            GROUP
+            UNKNOWN
+            ADDRESS_NONE
+            ADDRESS_GROUP
+            FORWARD_NONE
+            Invalid
+            NotUse
             BoxMode
             AbbrMode
             GroupMode
@@ -481,11 +486,6 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV30.Device.Common
             IfaxMode
             FaxMode
             EmailMode
-            Invalid
-            NotUse
-            ADDRESS_NONE
-            ADDRESS_GROUP
-            FORWARD_NONE
         End Enum
     End Class
 End Namespace
@@ -592,7 +592,7 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v3.DataObjectV30.Device.UserAuth.Parameter
     Public Class CActiveDirectoryDomainInfo
         Public Property Index As String
-        Public Property Entry As String
+        Public Property Entry As Boolean
         Public Property ActiveDirectoryDomain As String
     End Class
 

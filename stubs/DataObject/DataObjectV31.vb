@@ -471,12 +471,6 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.Common
             All
             Report
             Restore
-            UPDATE_FLAG
-            ENTRY_FLAG
-            EDIT_FLAG
-            EDIT_FLAG_ENTRY
-            DELETE_FLAG
-            NO_UPDATE_FLAG
             WRITE
             DONE
             EDITTING
@@ -484,6 +478,12 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.Common
             REGIST
             SET_TO_DEVICE
             UNDEFINED
+            UPDATE_FLAG
+            ENTRY_FLAG
+            EDIT_FLAG
+            EDIT_FLAG_ENTRY
+            DELETE_FLAG
+            NO_UPDATE_FLAG
             Edit
             Del
             AddEditSkip
@@ -504,24 +504,24 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.Common
             EDIT_UP
             EDIT_DOWN
             ORG_EDIT_UP
-            Modify
-            [DEFAULT]
             eEditAdd
             eEditChange
             eEditDelete
             eEditNon
             eEditReplace
-            NON
-            [MOD]
+            [DEFAULT]
+            Modify
             AddCause
             EditCause
             DeleteCauseMeNotice
+            Insert
+            NON
+            [MOD]
+            Reset
+            Force
             EDIT_EDIT
             EDIT_NEW
             EDIT_RESET
-            Insert
-            Reset
-            Force
             NODATA
             ADDDATA
             UPDDATA
@@ -544,11 +544,11 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.Common
             NONE
             FaxDriver
             BLANK
+            FCode
+            SipRegistration
             NONE_MODE
             FACSIMILE
             SERVER_FAX
-            FCode
-            SipRegistration
         End Enum
     End Class
 End Namespace
@@ -678,7 +678,7 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.Parameter
     Public Class CActiveDirectoryDomainInfo
         Public Property Index As String
-        Public Property Entry As String
+        Public Property Entry As Boolean
         Public Property ActiveDirectoryDomain As String
     End Class
 

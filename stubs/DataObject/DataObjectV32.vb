@@ -474,77 +474,77 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.Common
             DeleteAdd
             Delete
             Conflict
-            Unknow
-            Original
-            Copy
-            External_copy
             All
             None
             Update
             Report
             Restore
-            Hide
-            Addition
-            Move
             HIDDEN
             DEL
             REPLACE
             READ_ONLY
             INVISIBLE
             INVALID
-            Change
-            Work
-            Edit
-            Read
-            Clear
-            ResetAdmin
-            ResetAll
             CHANGE_NEED
             CREATEALL_NEED
             USERAUTH_AUTHTYPE_ACTIVEDIRECTORY
             MEMORY_RELEASE_NEED
             FORMAT_NEED
             UPDATE_NEED
-            eMove
-            eNoChange
+            Edit
+            Read
+            Clear
+            ResetAdmin
+            ResetAll
+            Copy
+            Change
+            Work
+            Hide
+            Addition
+            Move
+            Unknow
+            Original
+            External_copy
             NoItem
             NoChange
-            [Nothing]
-            Appended
-            Edited
-            INSERT
-            UnKnown
+            eMove
+            eNoChange
             NEW_
             eEditAdd
             eEditChange
-            UPDATED
             AddNew
             Modified
+            DELETED
+            REPLACED
+            ExceptionDelete
             NULL
             UPDATE_CONVERT
             Canceled
             Created
-            DELETED
-            REPLACED
-            ExceptionDelete
+            UPDATED
+            UnKnown
+            [Nothing]
+            Appended
+            Edited
+            INSERT
         End Enum
         Public Enum SendModeType
-            GROUP
-            RELAYLOGIN
-            RELAYSEARCH
+            PCScanLanMode
+            AuthFTPTrn
+            SMBTrn
+            App
+            NotUseable
+            LinkScan
             SmtpForTwain
             SmtpForThirdParty
             SmtpForScanToMe
             CheckerWithSavedRules
-            App
-            NotUseable
-            LinkScan
             Fax
             SipFax
             IPAddressFax
-            PCScanLanMode
-            AuthFTPTrn
-            SMBTrn
+            GROUP
+            RELAYLOGIN
+            RELAYSEARCH
         End Enum
     End Class
 End Namespace
@@ -552,14 +552,14 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth
     Public Class CAuthMode
         Public Property AuthType As String
-        Public Property ListOn As String
-        Public Property AssignedAuthUser As String
-        Public Property PublicUser As String
-        Public Property BoxAdmin As String
-        Public Property ServerSetting As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.Parameter.CServerSetting
         Public Property IsListOn As Boolean
+        Public Property AssignedAuthUser As String
         Public Property IsPublicUser As Boolean
         Public Property IsBoxAdmin As Boolean
+        Public Property ServerSetting As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.Parameter.CServerSetting
+        Public Property ListOn As String
+        Public Property PublicUser As String
+        Public Property BoxAdmin As String
     End Class
 
     Public Class CAuthSetting
@@ -572,10 +572,10 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth
 
     Public Class CCommonMode
         Public Property LimitAction As String
-        Public Property NoAuthPrintOn As String
-        Public Property NoAuthPullScanOn As String
         Public Property IsNoAuthPrintOn As Boolean
         Public Property IsNoAuthPullScanOn As Boolean
+        Public Property NoAuthPrintOn As String
+        Public Property NoAuthPullScanOn As String
     End Class
 
     Public Class CPublicUserSetting
@@ -634,9 +634,9 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth
     Public Class CUserInfo
         Public Property EditFlag As Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.Common.CEnumDefine.EEditFlag
         Public Property AuthUserSetting As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.Parameter.CAuthUserSetting
-        Public Property UserAuthData As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.CUserAuthData
         Public Property AuthCounter As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.Parameter.CAuthCounter
         Public Property IsExecuteCounterClear As String
+        Public Property UserAuthData As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.CUserAuthData
     End Class
 
     Public Class CUserInfoCollection
@@ -660,7 +660,7 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.Parameter
     Public Class CActiveDirectoryDomainInfo
         Public Property Index As String
-        Public Property Entry As String
+        Public Property Entry As Boolean
         Public Property ActiveDirectoryDomain As String
     End Class
 

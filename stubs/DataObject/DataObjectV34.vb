@@ -2,12 +2,38 @@
 ' It holds only the members that this library calls.
 
 Namespace DRADEVIO.bt.psa.v4.DataObjectV34
+    Public Class CAddress
+        Public Property AbbrCollection As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.Address.CAbbrCollection
+        Public Property GroupAbbrCollection As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.Address.CGroupAbbrCollection
+        Public Property ProgramKeyCollection As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.Address.CProgramKeyCollection
+    End Class
+
     Public Class CDevice
+        Public Property FWVersion As String
+        Public Property HostAddress As String
+        Public Property MacAddress As String
+        Public Property ModelName As String
+        Public Property SysName As String
+        Public Property SysObjectId As String
     End Class
 End Namespace
 
 Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device
+    Public Class CAuthentication
+        Public Property AuthSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.CAuthSetting
+        Public Property UserCollection As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.CUserInfoCollection
+        Public Property TrackCollection As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.CTrackInfoCollection
+    End Class
+
     Public Class CDeviceData
+        Public Property Address As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.CAddress
+        Public Property Authentication As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.CAuthentication
+    End Class
+
+    Public Class CTrack
+    End Class
+
+    Public Class CUser
     End Class
 End Namespace
 
@@ -22,6 +48,11 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.Address
         Public Property ReferLicence As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.Address.Parameter.CReferLicence
         Public Property SendConfiguration As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.Address.CSendConfiguration
         Public Property FaxConfiguration As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.Address.CFaxConfiguration
+        Public Property WhatIsMySendMode As Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.Common.CEnumDefine.SendModeType
+
+        Public Sub SetDefault(ByVal blnWithChildren As Boolean)
+            Global.Stubs.CMapByName.SetDefault(Me, blnWithChildren)
+        End Sub
     End Class
 
     Public Class CAbbrCollection
@@ -54,6 +85,8 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.Address
         Public Property AbbrNo As String
         Public Property GroupAbbrNo As String
         Public Property WebDavMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.Address.CWebDavMode
+        Public Property SmimeSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.Address.CSmimeSetting
+        Public Property SmimeData As String
     End Class
 
     Public Class CBoxMode
@@ -66,6 +99,7 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.Address
         Public Property ResolutionCapability As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.Address.CResolutionCapability
         Public Property PaperCapability As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.Address.CPaperCapability
         Public Property Compression As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.Address.CCompression
+        Public Property IfaxCapability As String
     End Class
 
     Public Class CCommLine
@@ -133,6 +167,37 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.Address
         Public Property IsPassive As String
     End Class
 
+    Public Class CGroupAbbr
+        Public Property GroupAbbrNo As String
+        Public Property Name As String
+        Public Property SendGroup As String
+        Public Property AbbrNoList As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.Address.Parameter.CAbbrNoList
+        Public Property Model As String
+        Public Property ReferLicence As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.Address.Parameter.CReferLicence
+        Public Property EditFlag As Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.Common.CEnumDefine.EEditFlag
+
+        Public Sub SetDefault(ByVal blnWithChildren As Boolean)
+            Global.Stubs.CMapByName.SetDefault(Me, blnWithChildren)
+        End Sub
+    End Class
+
+    Public Class CGroupAbbrCollection
+        Inherits System.Collections.CollectionBase
+
+        Public Function Add(ByVal item As Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.Address.CGroupAbbr) As Integer
+            Return List.Add(item)
+        End Function
+
+        Default Public Property Item(ByVal index As Integer) As Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.Address.CGroupAbbr
+            Get
+                Return CType(List(index), Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.Address.CGroupAbbr)
+            End Get
+            Set(ByVal value As Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.Address.CGroupAbbr)
+                List(index) = value
+            End Set
+        End Property
+    End Class
+
     Public Class CIPAddressFaxMode
         Public Property Host As String
         Public Property PortNo As String
@@ -163,12 +228,42 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.Address
         Public Property IsFaxOriginalWidth3 As String
     End Class
 
+    Public Class CProgramKey
+        Public Property EditFlag As Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.Common.CEnumDefine.EEditFlag
+
+        Public Sub SetDefault(ByVal blnWithChildren As Boolean)
+            Global.Stubs.CMapByName.SetDefault(Me, blnWithChildren)
+        End Sub
+    End Class
+
+    Public Class CProgramKeyCollection
+        Inherits System.Collections.CollectionBase
+
+        Public Function Add(ByVal item As Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.Address.CProgramKey) As Integer
+            Return List.Add(item)
+        End Function
+
+        Default Public Property Item(ByVal index As Integer) As Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.Address.CProgramKey
+            Get
+                Return CType(List(index), Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.Address.CProgramKey)
+            End Get
+            Set(ByVal value As Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.Address.CProgramKey)
+                List(index) = value
+            End Set
+        End Property
+    End Class
+
     Public Class CResolutionCapability
         Public Property IsResol200_100 As Boolean
         Public Property IsResol200_200 As Boolean
         Public Property IsResol300_300 As Boolean
         Public Property IsResol400_400 As Boolean
         Public Property IsResol600_600 As Boolean
+        Public Property Resol200_100 As String
+        Public Property Resol200_200 As String
+        Public Property Resol300_300 As String
+        Public Property Resol400_400 As String
+        Public Property Resol600_600 As String
     End Class
 
     Public Class CSendConfiguration
@@ -190,6 +285,13 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.Address
         Public Property Folder As String
     End Class
 
+    Public Class CSmimeSetting
+        Public Property AddressNo As String
+        Public Property AddressType As String
+        Public Property CertSize As String
+        Public Property CertData As String
+    End Class
+
     Public Class CTimeAccessValue
         Public Property Hour As String
         Public Property Minute As String
@@ -201,10 +303,34 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.Address
     End Class
 
     Public Class CWebDavMode
+        Public Property Address As String
+        Public Property Folder As String
+        Public Property IsProxy As String
+        Public Property IsSsl As String
+        Public Property Password As String
+        Public Property PortNo As String
+        Public Property User As String
     End Class
 End Namespace
 
 Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.Address.Parameter
+    Public Class CAbbrNoList
+        Inherits System.Collections.CollectionBase
+
+        Public Function Add(ByVal item As String) As Integer
+            Return List.Add(item)
+        End Function
+
+        Default Public Property Item(ByVal index As Integer) As String
+            Get
+                Return CType(List(index), String)
+            End Get
+            Set(ByVal value As String)
+                List(index) = value
+            End Set
+        End Property
+    End Class
+
     Public Class CReferGroupCollection
         Inherits System.Collections.CollectionBase
 
@@ -232,9 +358,9 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.Address.Parameter
     End Class
 
     Public Class CReferLicence
-        Public Property UseReferLicence As String
-        Public Property ReferPossibleLevel As String
         Public Property ReferGroupNo As String
+        Public Property ReferPossibleLevel As String
+        Public Property UseReferLicence As String
         Public Property ReferLevelSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.Address.Parameter.CReferLevelSetting
         Public Property ReferGroupSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.Address.Parameter.CReferGroupSetting
     End Class
@@ -365,39 +491,115 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.Common
             ADD
             DELETE
             Authorality
+            SUBSTITUTED
+            [NEW]
+            RESTORE_OVERWRITED
+            NOEDIT
+            DELETED
+            SWITCH
             UPDATE_FLAG
             ENTRY_FLAG
             EDIT_FLAG
             EDIT_FLAG_ENTRY
             DELETE_FLAG
             NO_UPDATE_FLAG
+            eCREATE
+            eDELETE
+            Unknown
+            Change
+            Del
+            Initialize
+            Multiple
+            DefaultValue
+            Modify
+            ModifyImportData
+            ModifyUserSpecified
+            ModifyFlagOnly
+            FactoryDefault
             Bypass
             Update
             Copy
-            Change
             Work
-            MODIFY
+            Insert
+            MoveInNewSetting
+            MoveInCurSetting
+            MoveAtNewSetting
+            MoveAtCurSetting
+            Edited
+            SendOnly
+            Added
+            Updated
+            Cleared
+            [Nothing]
+            Modified
+            Password
+            Deleting
+            Loading
+            DELETE_RECORD
+            UPDATE_RECORD
             AddCause
             EditCause
+            eAdd
+            eEdit
+            ReUseAdd
             EDIT_EDIT
             EDIT_NEW
-            ReUseAdd
+            CHANGED
+            All
+            Valid
             ADD_REQUEST
+            Empty
+            SystemEmpty
+            Invalid
+            Normal
+            INS
+            UPD
+            NoSet
+            EDIT_NONE
+            EDIT_INSERT
+            EDIT_UPDATE
+            InsertInfo
+            notEdit
+            UpdateInfo
+            eEdited
+            eOld
+            eNew
+        End Enum
+        Public Enum SendModeType
+            Box
+            Print
+            Program
+            Fax
+            Ifax
+            SipFax
+            IPAddressFax
+            WebDav
+            FaxMode
+            IPAddressFaxMode
+            SipFaxMode
+            EmailWCS
+            FtpWCS
+            SmbWCS
+            EmailMetro
+            IFaxMetro
+            FtpMetro
+            SmbMetro
+            FaxUNKNOWN
         End Enum
     End Class
 End Namespace
 
 Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth
-    Public Class CActiveDirectoryDomainInfo
-    End Class
-
     Public Class CAuthMode
         Public Property AuthType As String
-        Public Property IsListOn As String
+        Public Property IsListOn As Boolean
         Public Property AssignedAuthUser As String
-        Public Property IsPublicUser As String
-        Public Property IsBoxAdmin As String
-        Public Property ServerSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.CServerSetting
+        Public Property IsPublicUser As Boolean
+        Public Property IsBoxAdmin As Boolean
+        Public Property ServerSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CServerSetting
+        Public Property ListOn As String
+        Public Property PublicUser As String
+        Public Property BoxAdmin As String
     End Class
 
     Public Class CAuthSetting
@@ -408,13 +610,12 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth
         Public Property PublicUserSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.CPublicUserSetting
     End Class
 
-    Public Class CAuthenticationServerInfo
-    End Class
-
     Public Class CCommonMode
         Public Property LimitAction As String
-        Public Property IsNoAuthPrintOn As String
-        Public Property IsNoAuthPullScanOn As String
+        Public Property IsNoAuthPrintOn As Boolean
+        Public Property IsNoAuthPullScanOn As Boolean
+        Public Property NoAuthPrintOn As String
+        Public Property NoAuthPullScanOn As String
     End Class
 
     Public Class CPublicUserSetting
@@ -432,20 +633,7 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth
         Public Property BwPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CBwPrint
         Public Property ColorPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CColorPrint
         Public Property ColorSend As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CColorSend
-    End Class
-
-    Public Class CServerSetting
-        Public Property FunctionLimit As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CFunctionLimit
-        Public Property ServerType As String
-        Public Property ActiveDirectoryDomain As String
-        Public Property NtlmDomain As String
-        Public Property NdsTree As String
-        Public Property NdsContext As String
-        Public Property AuthenticationWithPassword As String
-        Public Property DefaultActiveDirectoryDomain As String
-        Public Property ActiveDirectoryDomainInfoList As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CActiveDirectoryDomainInfoList
-        Public Property AuthenticationServerInfoList As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CAuthenticationServerInfoList
-        Public Property DefaultServer As String
+        Public Property IconID As String
     End Class
 
     Public Class CTrackInfo
@@ -476,11 +664,20 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth
         Public Property TrackType As String
     End Class
 
+    Public Class CUserAuthData
+        Public Property DeviceAuthMethod As String
+        Public Property AuthNo As String
+        Public Property AuthDataSize As String
+        Public Property AuthData As String
+        Public Property CardType As String
+    End Class
+
     Public Class CUserInfo
         Public Property EditFlag As Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.Common.CEnumDefine.EEditFlag
         Public Property AuthUserSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CAuthUserSetting
         Public Property AuthCounter As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CAuthCounter
         Public Property IsExecuteCounterClear As String
+        Public Property UserAuthData As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.CUserAuthData
     End Class
 
     Public Class CUserInfoCollection
@@ -504,7 +701,7 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter
     Public Class CActiveDirectoryDomainInfo
         Public Property Index As String
-        Public Property Entry As String
+        Public Property Entry As Boolean
         Public Property ActiveDirectoryDomain As String
     End Class
 
@@ -555,12 +752,14 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter
         Public Property ColorPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CColorPrint
         Public Property ColorSend As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CColorSend
         Public Property BoxNumberLimit As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CBoxNumberLimit
+        Public Property IconID As String
         Public Property ReferLicence As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.Address.Parameter.CReferLicence
+        Public Property CardAuthData As String
     End Class
 
     Public Class CAuthenticationServerInfo
         Public Property Index As String
-        Public Property IsEntryInfo As String
+        Public Property IsEntryInfo As Boolean
         Public Property ServerType As String
         Public Property ServerName As String
         Public Property ActiveDirectoryInfo As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CActiveDirectoryInfo
@@ -594,29 +793,41 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter
     End Class
 
     Public Class CBwPrint
-        Public Property IsLimitOn As String
-        Public Property IsPrint As String
+        Public Property IsLimitOn As Boolean
+        Public Property IsPrint As Boolean
         Public Property Limit As String
+        Public Property LimitOn As String
+        Public Property Print As String
     End Class
 
     Public Class CColorPrint
-        Public Property IsLimitOn As String
-        Public Property IsPrint As String
+        Public Property IsLimitOn As Boolean
+        Public Property IsPrint As Boolean
         Public Property Limit As String
+        Public Property LimitOn As String
+        Public Property Print As String
     End Class
 
     Public Class CColorSend
-        Public Property IsSend As String
+        Public Property IsSend As Boolean
+        Public Property Send As String
     End Class
 
     Public Class CFunctionLimit
-        Public Property IsEnablePrint As String
-        Public Property IsEnableScan As String
-        Public Property IsEnablePrintSend As String
-        Public Property IsEnableCopy As String
-        Public Property IsEnableFaxSend As String
-        Public Property IsEnableBox As String
+        Public Property IsEnablePrint As Boolean
+        Public Property IsEnableScan As Boolean
+        Public Property IsEnablePrintSend As Boolean
+        Public Property IsEnableCopy As Boolean
+        Public Property IsEnableFaxSend As Boolean
+        Public Property IsEnableBox As Boolean
+        Public Property IsEnableAddressManualInput As String
         Public Property IsEnableScanToUsb As String
+        Public Property EnablePrint As String
+        Public Property EnableScan As String
+        Public Property EnablePrintSend As String
+        Public Property EnableCopy As String
+        Public Property EnableFaxSend As String
+        Public Property EnableBox As String
     End Class
 
     Public Class CNdsInfo
@@ -626,6 +837,20 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter
 
     Public Class CNtlmInfo
         Public Property NtlmDomain As String
+    End Class
+
+    Public Class CServerSetting
+        Public Property ServerType As String
+        Public Property ActiveDirectoryDomain As String
+        Public Property NdsTree As String
+        Public Property NdsContext As String
+        Public Property NtlmDomain As String
+        Public Property FunctionLimit As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CFunctionLimit
+        Public Property AuthenticationWithPassword As String
+        Public Property DefaultActiveDirectoryDomain As String
+        Public Property ActiveDirectoryDomainInfoList As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CActiveDirectoryDomainInfoList
+        Public Property AuthenticationServerInfoList As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CAuthenticationServerInfoList
+        Public Property DefaultServer As String
     End Class
 
     Public Class CSizeCounter
@@ -652,7 +877,8 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter
 
     Public Class CTotalPrint
         Public Property Limit As String
-        Public Property IsLimitOn As String
+        Public Property IsLimitOn As Boolean
+        Public Property LimitOn As String
     End Class
 
     Public Class CTrackCounter

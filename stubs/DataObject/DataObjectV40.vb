@@ -3,17 +3,42 @@
 
 Namespace DRADEVIO.bt.psa.v4.DataObjectV40
     Public Class CDevice
+        Public Property FWVersion As String
+        Public Property HostAddress As String
+        Public Property MacAddress As String
+        Public Property ModelName As String
+        Public Property SysName As String
+        Public Property SysObjectId As String
     End Class
 End Namespace
 
 Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device
+    Public Class CAddress
+        Public Property AbbrCollection As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CAbbrCollection
+    End Class
+
+    Public Class CAuthentication
+        Public Property AuthSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.CAuthSetting
+        Public Property UserCollection As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.CUserInfoCollection
+        Public Property TrackCollection As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.CTrackInfoCollection
+    End Class
+
     Public Class CDeviceData
+        Public Property Address As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.CAddress
+        Public Property Authentication As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.CAuthentication
+    End Class
+
+    Public Class CTrack
+    End Class
+
+    Public Class CUser
     End Class
 End Namespace
 
 Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address
     Public Class CAbbr
         Public Property EditFlag As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common.CEnumDefine.EEditFlag
+        Public Property WhatIsMySendMode As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common.CEnumDefine.SendModeType
         Public Property AbbrNo As String
         Public Property Name As String
         Public Property SearchKey As String
@@ -22,6 +47,10 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address
         Public Property ReferLicence As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.Parameter.CReferLicence
         Public Property SendConfiguration As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CSendConfiguration
         Public Property FaxConfiguration As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CFaxConfiguration
+
+        Public Sub SetDefault(ByVal blnWithChildren As Boolean)
+            Global.Stubs.CMapByName.SetDefault(Me, blnWithChildren)
+        End Sub
     End Class
 
     Public Class CAbbrCollection
@@ -51,9 +80,11 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address
         Public Property IfaxMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CIfaxMode
         Public Property SipFaxMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CSipFaxMode
         Public Property IPAddressFaxMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CIPAddressFaxMode
+        Public Property WebDavMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CWebDavMode
         Public Property AbbrNo As String
         Public Property GroupAbbrNo As String
-        Public Property WebDavMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CWebDavMode
+        Public Property SmimeSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CSmimeSetting
+        Public Property SmimeData As String
     End Class
 
     Public Class CBoxMode
@@ -66,6 +97,7 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address
         Public Property ResolutionCapability As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CResolutionCapability
         Public Property PaperCapability As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CPaperCapability
         Public Property Compression As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CCompression
+        Public Property IfaxCapability As String
     End Class
 
     Public Class CCommLine
@@ -133,6 +165,37 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address
         Public Property IsPassive As String
     End Class
 
+    Public Class CGroupAbbr
+        Public Property GroupAbbrNo As String
+        Public Property Name As String
+        Public Property SendGroup As String
+        Public Property AbbrNoList As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.Parameter.CAbbrNoList
+        Public Property Model As String
+        Public Property ReferLicence As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.Parameter.CReferLicence
+        Public Property EditFlag As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common.CEnumDefine.EEditFlag
+
+        Public Sub SetDefault(ByVal blnWithChildren As Boolean)
+            Global.Stubs.CMapByName.SetDefault(Me, blnWithChildren)
+        End Sub
+    End Class
+
+    Public Class CGroupAbbrCollection
+        Inherits System.Collections.CollectionBase
+
+        Public Function Add(ByVal item As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CGroupAbbr) As Integer
+            Return List.Add(item)
+        End Function
+
+        Default Public Property Item(ByVal index As Integer) As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CGroupAbbr
+            Get
+                Return CType(List(index), Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CGroupAbbr)
+            End Get
+            Set(ByVal value As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CGroupAbbr)
+                List(index) = value
+            End Set
+        End Property
+    End Class
+
     Public Class CIPAddressFaxMode
         Public Property Host As String
         Public Property PortNo As String
@@ -163,12 +226,42 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address
         Public Property IsFaxOriginalWidth3 As String
     End Class
 
+    Public Class CProgramKey
+        Public Property EditFlag As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common.CEnumDefine.EEditFlag
+
+        Public Sub SetDefault(ByVal blnWithChildren As Boolean)
+            Global.Stubs.CMapByName.SetDefault(Me, blnWithChildren)
+        End Sub
+    End Class
+
+    Public Class CProgramKeyCollection
+        Inherits System.Collections.CollectionBase
+
+        Public Function Add(ByVal item As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CProgramKey) As Integer
+            Return List.Add(item)
+        End Function
+
+        Default Public Property Item(ByVal index As Integer) As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CProgramKey
+            Get
+                Return CType(List(index), Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CProgramKey)
+            End Get
+            Set(ByVal value As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CProgramKey)
+                List(index) = value
+            End Set
+        End Property
+    End Class
+
     Public Class CResolutionCapability
-        Public Property IsResol200_100 As String
-        Public Property IsResol200_200 As String
-        Public Property IsResol300_300 As String
-        Public Property IsResol400_400 As String
-        Public Property IsResol600_600 As String
+        Public Property Resol200_100 As String
+        Public Property Resol200_200 As String
+        Public Property Resol300_300 As String
+        Public Property Resol400_400 As String
+        Public Property Resol600_600 As String
+        Public Property IsResol200_100 As Boolean
+        Public Property IsResol200_200 As Boolean
+        Public Property IsResol300_300 As Boolean
+        Public Property IsResol400_400 As Boolean
+        Public Property IsResol600_600 As Boolean
     End Class
 
     Public Class CSendConfiguration
@@ -190,6 +283,13 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address
         Public Property Folder As String
     End Class
 
+    Public Class CSmimeSetting
+        Public Property AddressNo As String
+        Public Property AddressType As String
+        Public Property CertSize As String
+        Public Property CertData As String
+    End Class
+
     Public Class CTimeAccessValue
         Public Property Hour As String
         Public Property Minute As String
@@ -201,10 +301,34 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address
     End Class
 
     Public Class CWebDavMode
+        Public Property Address As String
+        Public Property Folder As String
+        Public Property IsProxy As String
+        Public Property IsSsl As String
+        Public Property Password As String
+        Public Property PortNo As String
+        Public Property User As String
     End Class
 End Namespace
 
 Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.Parameter
+    Public Class CAbbrNoList
+        Inherits System.Collections.CollectionBase
+
+        Public Function Add(ByVal item As String) As Integer
+            Return List.Add(item)
+        End Function
+
+        Default Public Property Item(ByVal index As Integer) As String
+            Get
+                Return CType(List(index), String)
+            End Get
+            Set(ByVal value As String)
+                List(index) = value
+            End Set
+        End Property
+    End Class
+
     Public Class CReferGroupCollection
         Inherits System.Collections.CollectionBase
 
@@ -352,45 +476,97 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common
     Public Class CEnumDefine
         Public Enum EEditFlag
+            None
+            Unkown
             Add
             Update
+            DeviceOnly
+            DbOnly
+            UpdateFailed
+            Disable
             Delete
             Show
             Cancel
-            Disable
             STRIDSET
             Modify
-            AddDeleteSkip
+            [NEW]
+            RESTORE_OVERWRITED
+            NOEDIT
+            SUBSTITUTED
+            DELETED
+            SWITCH
             Edit
+            Del
+            AddEditSkip
+            AddDeleteSkip
+            EditDeleteSkip
+            AddEditDeleteSkip
+            All
+            Terminal
+            Resource
+            Security
+            Connection
+            Freetext
+            Operation
+            No
+            Remove
+            Replace
+            [Select]
             Addition
-            None
             Hide
             Copy
             Move
-            Del
-            AddEditSkip
-            EditDeleteSkip
-            AddEditDeleteSkip
-            Updated
-            Deleted
+            [Nothing]
+            Modified
+            Password
+            Deleting
+            Loading
+            Original
+            Origin
+            Append
             Change
             ChangeSecret
+            Updated
+            NEW_RECORD
+            UPDATE_RECORD
+            eAdd
+            eDelete
+            eEdit
+            CHANGED
+            FORCE_CHANGED
+            Undefined
+            Sent
+            Execute
             Refer
+            Invalid
+            Reference
+            ADDED
+        End Enum
+        Public Enum SendModeType
+            Unknown
+            PCIFax
+            PCWebDav
+            eNONE
+            eServiceFax
+            eNetworkFax
+            SendMode_SEP
+            SendMode_DSMP
+            SendMode_SIPFax
         End Enum
     End Class
 End Namespace
 
 Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth
-    Public Class CActiveDirectoryDomainInfo
-    End Class
-
     Public Class CAuthMode
         Public Property AuthType As String
-        Public Property IsListOn As String
+        Public Property ListOn As String
         Public Property AssignedAuthUser As String
+        Public Property PublicUser As String
+        Public Property BoxAdmin As String
+        Public Property ServerSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CServerSetting
+        Public Property IsListOn As String
         Public Property IsPublicUser As String
         Public Property IsBoxAdmin As String
-        Public Property ServerSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.CServerSetting
     End Class
 
     Public Class CAuthSetting
@@ -401,11 +577,10 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth
         Public Property PublicUserSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.CPublicUserSetting
     End Class
 
-    Public Class CAuthenticationServerInfo
-    End Class
-
     Public Class CCommonMode
         Public Property LimitAction As String
+        Public Property NoAuthPrintOn As String
+        Public Property NoAuthPullScanOn As String
         Public Property IsNoAuthPrintOn As String
         Public Property IsNoAuthPullScanOn As String
     End Class
@@ -420,25 +595,12 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth
         Public Property TargetTrackType As String
         Public Property TrackID As String
         Public Property TrackName As String
+        Public Property IconID As String
         Public Property FunctionLimit As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CFunctionLimit
         Public Property TotalPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CTotalPrint
         Public Property BwPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CBwPrint
         Public Property ColorPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CColorPrint
         Public Property ColorSend As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CColorSend
-    End Class
-
-    Public Class CServerSetting
-        Public Property FunctionLimit As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CFunctionLimit
-        Public Property ServerType As String
-        Public Property ActiveDirectoryDomain As String
-        Public Property NtlmDomain As String
-        Public Property NdsTree As String
-        Public Property NdsContext As String
-        Public Property AuthenticationWithPassword As String
-        Public Property DefaultActiveDirectoryDomain As String
-        Public Property ActiveDirectoryDomainInfoList As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CActiveDirectoryDomainInfoList
-        Public Property AuthenticationServerInfoList As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CAuthenticationServerInfoList
-        Public Property DefaultServer As String
     End Class
 
     Public Class CTrackInfo
@@ -469,9 +631,18 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth
         Public Property TrackType As String
     End Class
 
+    Public Class CUserAuthData
+        Public Property DeviceAuthMethod As String
+        Public Property AuthNo As String
+        Public Property AuthDataSize As String
+        Public Property AuthData As String
+        Public Property CardType As String
+    End Class
+
     Public Class CUserInfo
         Public Property EditFlag As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common.CEnumDefine.EEditFlag
         Public Property AuthUserSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CAuthUserSetting
+        Public Property UserAuthData As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.CUserAuthData
         Public Property AuthCounter As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CAuthCounter
         Public Property IsExecuteCounterClear As String
     End Class
@@ -497,7 +668,7 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter
     Public Class CActiveDirectoryDomainInfo
         Public Property Index As String
-        Public Property Entry As String
+        Public Property Entry As Boolean
         Public Property ActiveDirectoryDomain As String
     End Class
 
@@ -542,12 +713,14 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter
         Public Property TargetTrackType As String
         Public Property TrackID As String
         Public Property TrackName As String
+        Public Property IconID As String
         Public Property FunctionLimit As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CFunctionLimit
         Public Property TotalPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CTotalPrint
         Public Property BwPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CBwPrint
         Public Property ColorPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CColorPrint
         Public Property ColorSend As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CColorSend
         Public Property BoxNumberLimit As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CBoxNumberLimit
+        Public Property CardAuthData As String
         Public Property ReferLicence As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.Parameter.CReferLicence
     End Class
 
@@ -587,29 +760,41 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter
     End Class
 
     Public Class CBwPrint
-        Public Property IsLimitOn As String
-        Public Property IsPrint As String
+        Public Property IsLimitOn As Boolean
+        Public Property IsPrint As Boolean
         Public Property Limit As String
+        Public Property LimitOn As String
+        Public Property Print As String
     End Class
 
     Public Class CColorPrint
-        Public Property IsLimitOn As String
-        Public Property IsPrint As String
+        Public Property IsLimitOn As Boolean
+        Public Property IsPrint As Boolean
         Public Property Limit As String
+        Public Property LimitOn As String
+        Public Property Print As String
     End Class
 
     Public Class CColorSend
-        Public Property IsSend As String
+        Public Property IsSend As Boolean
+        Public Property Send As String
     End Class
 
     Public Class CFunctionLimit
-        Public Property IsEnablePrint As String
-        Public Property IsEnableScan As String
-        Public Property IsEnablePrintSend As String
-        Public Property IsEnableCopy As String
-        Public Property IsEnableFaxSend As String
-        Public Property IsEnableBox As String
+        Public Property IsEnablePrint As Boolean
+        Public Property IsEnableScan As Boolean
+        Public Property IsEnablePrintSend As Boolean
+        Public Property IsEnableCopy As Boolean
+        Public Property IsEnableFaxSend As Boolean
+        Public Property IsEnableBox As Boolean
+        Public Property IsEnableAddressManualInput As String
         Public Property IsEnableScanToUsb As String
+        Public Property EnablePrint As String
+        Public Property EnableScan As String
+        Public Property EnablePrintSend As String
+        Public Property EnableCopy As String
+        Public Property EnableFaxSend As String
+        Public Property EnableBox As String
     End Class
 
     Public Class CNdsInfo
@@ -619,6 +804,20 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter
 
     Public Class CNtlmInfo
         Public Property NtlmDomain As String
+    End Class
+
+    Public Class CServerSetting
+        Public Property ServerType As String
+        Public Property ActiveDirectoryDomain As String
+        Public Property NdsTree As String
+        Public Property NdsContext As String
+        Public Property NtlmDomain As String
+        Public Property FunctionLimit As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CFunctionLimit
+        Public Property AuthenticationWithPassword As String
+        Public Property DefaultActiveDirectoryDomain As String
+        Public Property ActiveDirectoryDomainInfoList As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CActiveDirectoryDomainInfoList
+        Public Property AuthenticationServerInfoList As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CAuthenticationServerInfoList
+        Public Property DefaultServer As String
     End Class
 
     Public Class CSizeCounter
@@ -645,7 +844,8 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter
 
     Public Class CTotalPrint
         Public Property Limit As String
-        Public Property IsLimitOn As String
+        Public Property IsLimitOn As Boolean
+        Public Property LimitOn As String
     End Class
 
     Public Class CTrackCounter

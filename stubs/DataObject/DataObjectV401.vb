@@ -15,6 +15,8 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device
     Public Class CAddress
         Public Property AbbrCollection As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CAbbrCollection
+        Public Property GroupAbbrCollection As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CGroupAbbrCollection
+        Public Property ProgramKeyCollection As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CProgramKeyCollection
     End Class
 
     Public Class CAuthentication
@@ -46,6 +48,7 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address
         Public Property ReferLicence As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.Parameter.CReferLicence
         Public Property SendConfiguration As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CSendConfiguration
         Public Property FaxConfiguration As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CFaxConfiguration
+        Public Property WhatIsMySendMode As Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Common.CEnumDefine.SendModeType
     End Class
 
     Public Class CAbbrCollection
@@ -65,6 +68,26 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address
         End Property
     End Class
 
+    Public Class CAbbrNo
+    End Class
+
+    Public Class CAbbrNoCollection
+        Inherits System.Collections.CollectionBase
+
+        Public Function Add(ByVal item As Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CAbbrNo) As Integer
+            Return List.Add(item)
+        End Function
+
+        Default Public Property Item(ByVal index As Integer) As Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CAbbrNo
+            Get
+                Return CType(List(index), Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CAbbrNo)
+            End Get
+            Set(ByVal value As Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CAbbrNo)
+                List(index) = value
+            End Set
+        End Property
+    End Class
+
     Public Class CAddressInfo
         Public Property SendMode As String
         Public Property EmailMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CEmailMode
@@ -75,9 +98,9 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address
         Public Property IfaxMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CIfaxMode
         Public Property SipFaxMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CSipFaxMode
         Public Property IPAddressFaxMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CIPAddressFaxMode
+        Public Property WebDavMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CWebDavMode
         Public Property AbbrNo As String
         Public Property GroupAbbrNo As String
-        Public Property WebDavMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CWebDavMode
         Public Property SmimeSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CSmimeSetting
         Public Property SmimeData As String
     End Class
@@ -92,6 +115,7 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address
         Public Property ResolutionCapability As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CResolutionCapability
         Public Property PaperCapability As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CPaperCapability
         Public Property Compression As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CCompression
+        Public Property IfaxCapability As String
     End Class
 
     Public Class CCommLine
@@ -159,6 +183,33 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address
         Public Property IsPassive As String
     End Class
 
+    Public Class CGroupAbbr
+        Public Property GroupAbbrNo As String
+        Public Property Name As String
+        Public Property SendGroup As String
+        Public Property AbbrNoList As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CAbbrNoCollection
+        Public Property Model As String
+        Public Property ReferLicence As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.Parameter.CReferLicence
+        Public Property EditFlag As Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Common.CEnumDefine.EEditFlag
+    End Class
+
+    Public Class CGroupAbbrCollection
+        Inherits System.Collections.CollectionBase
+
+        Public Function Add(ByVal item As Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CGroupAbbr) As Integer
+            Return List.Add(item)
+        End Function
+
+        Default Public Property Item(ByVal index As Integer) As Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CGroupAbbr
+            Get
+                Return CType(List(index), Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CGroupAbbr)
+            End Get
+            Set(ByVal value As Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CGroupAbbr)
+                List(index) = value
+            End Set
+        End Property
+    End Class
+
     Public Class CIPAddressFaxMode
         Public Property Host As String
         Public Property PortNo As String
@@ -189,12 +240,38 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address
         Public Property IsFaxOriginalWidth3 As String
     End Class
 
+    Public Class CProgramKey
+        Public Property EditFlag As Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Common.CEnumDefine.EEditFlag
+    End Class
+
+    Public Class CProgramKeyCollection
+        Inherits System.Collections.CollectionBase
+
+        Public Function Add(ByVal item As Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CProgramKey) As Integer
+            Return List.Add(item)
+        End Function
+
+        Default Public Property Item(ByVal index As Integer) As Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CProgramKey
+            Get
+                Return CType(List(index), Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CProgramKey)
+            End Get
+            Set(ByVal value As Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CProgramKey)
+                List(index) = value
+            End Set
+        End Property
+    End Class
+
     Public Class CResolutionCapability
         Public Property IsResol200_100 As String
         Public Property IsResol200_200 As String
         Public Property IsResol300_300 As String
         Public Property IsResol400_400 As String
         Public Property IsResol600_600 As String
+        Public Property Resol200_100 As String
+        Public Property Resol200_200 As String
+        Public Property Resol300_300 As String
+        Public Property Resol400_400 As String
+        Public Property Resol600_600 As String
     End Class
 
     Public Class CSendConfiguration
@@ -272,9 +349,9 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.Parameter
     End Class
 
     Public Class CReferLicence
-        Public Property UseReferLicence As String
-        Public Property ReferPossibleLevel As String
         Public Property ReferGroupNo As String
+        Public Property ReferPossibleLevel As String
+        Public Property UseReferLicence As String
         Public Property ReferLevelSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.Parameter.CReferLevelSetting
         Public Property ReferGroupSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.Parameter.CReferGroupSetting
     End Class
@@ -392,31 +469,51 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.Common
     Public Class CEnumDefine
         Public Enum EEditFlag
-            eNoChange
-            eNew
+            DeviceOnly
+            None
+            Unkown
             Add
-            Unknow
-            Delete
-            Modify
-            Original
-            Copy
-            External_copy
-            Replace
+            Update
+            DbOnly
+            UpdateFailed
             Assign
+            Delete
             Edit
+            Replace
             ReEntry
             [Get]
-            UPDATE
             NEW_V2_0
             OLD_V1_0
             NORMAL
             REGIST
             NOT_EDIT
-            Change
-            Notice
-            Edited
-            Appended
-            INSERT
+            DefaultValue
+            Modify
+            ModifyImportData
+            ModifyUserSpecified
+            ModifyFlagOnly
+            FactoryDefault
+            Null
+            Insert
+            UpdateInsert
+            DeleteInsert
+            EDITFLAG_ADD
+            EDITFLAG_EDIT
+            EDITFLAG_DELETE
+            EDITFLAG_NONE
+            EDITFLAG_COPY
+            EDITFLAG_RESTORE
+            EDITFLAG_UNUSED
+            eNoChange
+            eNew
+            Unknow
+            Original
+            Copy
+            External_copy
+            MoveInCurSetting
+            MoveInNewSetting
+            MoveAtNewSetting
+            MoveAtCurSetting
             ReplaceFirst
             DeleteFirst
             Modified
@@ -425,6 +522,33 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.Common
             UPDDATA
             Overwrite
             [NEW]
+            Change
+            Valid
+            NoModified
+            Notice
+            Edited
+            Appended
+            MOV_INS
+            MOV_UPD
+            MOV
+            Move
+            EDIT_UPDATE
+            EDIT_OVERWRITE
+            notEdit
+            UpdateInfo
+            eEdited
+            NoTouch
+            EditOnly
+            EditAdd
+            EditDelete
+        End Enum
+        Public Enum SendModeType
+            SmbFtpSeparate
+            SmbMode
+            FtpMode
+            Smb
+            Fax
+            DirectIP_FAX
         End Enum
     End Class
 End Namespace
@@ -469,6 +593,7 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.UserAuth
         Public Property TargetTrackType As String
         Public Property TrackID As String
         Public Property TrackName As String
+        Public Property IconID As String
         Public Property FunctionLimit As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.UserAuth.Parameter.CFunctionLimit
         Public Property TotalPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.UserAuth.Parameter.CTotalPrint
         Public Property BwPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.UserAuth.Parameter.CBwPrint
@@ -555,7 +680,7 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.UserAuth.Parameter
     Public Class CActiveDirectoryDomainInfo
         Public Property Index As String
-        Public Property Entry As String
+        Public Property Entry As Boolean
         Public Property ActiveDirectoryDomain As String
     End Class
 
@@ -600,6 +725,7 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.UserAuth.Parameter
         Public Property TargetTrackType As String
         Public Property TrackID As String
         Public Property TrackName As String
+        Public Property IconID As String
         Public Property FunctionLimit As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.UserAuth.Parameter.CFunctionLimit
         Public Property TotalPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.UserAuth.Parameter.CTotalPrint
         Public Property BwPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.UserAuth.Parameter.CBwPrint
@@ -613,8 +739,8 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.UserAuth.Parameter
     Public Class CAuthenticationServerInfo
         Public Property Index As String
         Public Property IsEntryInfo As Boolean
-        Public Property ServerName As String
         Public Property ServerType As String
+        Public Property ServerName As String
         Public Property ActiveDirectoryInfo As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.UserAuth.Parameter.CActiveDirectoryInfo
         Public Property EditFlag As Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Common.CEnumDefine.EEditFlag
         Public Property NdsInfo As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.UserAuth.Parameter.CNdsInfo
@@ -668,6 +794,7 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.UserAuth.Parameter
         Public Property IsEnableCopy As Boolean
         Public Property IsEnableFaxSend As Boolean
         Public Property IsEnableBox As Boolean
+        Public Property IsEnableAddressManualInput As String
         Public Property IsEnableScanToUsb As String
     End Class
 

@@ -392,7 +392,7 @@ Namespace V322toV40.Address
                 ''######################################################################
                 ''#################### Change edit flag to V40  ########################
                 ''######################################################################
-                .EditFlag = DataConvertV322.UnityToUnity.V322toV40.Common.CCommon.GetEditFlag(source.EditFlag)
+                .EditFlag = DataConvertV401.UnityToUnity.V322toV40.Common.CCommon.GetEditFlag(source.EditFlag)
             End With
 
             ' When the caller passed a dest, this is the same object, now updated.

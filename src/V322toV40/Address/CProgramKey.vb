@@ -20,7 +20,7 @@ Namespace V322toV40.Address
         Public Shared Function Convert(sourceList As DataObjectV322.Device.Address.CProgramKeyCollection) As DataObjectV40.Device.Address.CProgramKeyCollection
             Dim destList = New DataObjectV40.Device.Address.CProgramKeyCollection()
             For Each prOjb As DataObjectV322.Device.Address.CProgramKey In sourceList
-                destList.Add(DataConvertV322.UnityToUnity.V322toV40.Address.CProgramKey.Convert(prOjb))
+                destList.Add(Convert(prOjb))
             Next
             Return destList
         End Function

@@ -155,7 +155,7 @@ Namespace V322toV40.UserAuth
                     End With
                 End If
                 ' EditFlag is mapped through CCommon.GetEditFlag rather than copied directly.
-                .EditFlag = DRADEVIO.bt.psa.v4.DataConvertV322.UnityToUnity.V322toV40.Common.CCommon.GetEditFlag(source.EditFlag)
+                .EditFlag = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V322toV40.Common.CCommon.GetEditFlag(source.EditFlag)
                 .IsExecuteCounterClear = source.IsExecuteCounterClear
             End With
             Return dest

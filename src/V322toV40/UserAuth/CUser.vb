@@ -1,4 +1,4 @@
-Imports DRADEVIO.bt.psa.v4.DataConvertV322.UnityToUnity.V322toV40.Common
+Imports DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V322toV40.Common
 Imports V322 = DRADEVIO.bt.psa.v4.DataObjectV322
 Imports Ver40 = DRADEVIO.bt.psa.v4.DataObjectV40
 

@@ -1,6 +1,6 @@
 Imports V40Address = DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address
 Imports V322Address = DRADEVIO.bt.psa.v4.DataObjectV322.Device.Address
-Imports DRADEVIO.bt.psa.v4.DataConvertV322.UnityToUnity.V40toV322.Common
+Imports DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V40toV322.Common
 
 Namespace V40toV322.Address
 ''' <summary>

@@ -1,6 +1,6 @@
 Imports V32 = DRADEVIO.bt.psa.v4.DataObjectV322.Device.UserAuth
 Imports V40 = DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth
-Imports Common32 = DRADEVIO.bt.psa.v4.DataConvertV322.UnityToUnity.V40toV322.Common
+Imports Common32 = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V40toV322.Common
 Imports V34 = DRADEVIO.bt.psa.v4.DataObjectV322.Device.Common
 Imports V401 = DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common.CEnumDefine
 Imports V40P = DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common

@@ -1,7 +1,7 @@
 Imports DRADEVIO.bt.psa.v4.DataObjectV322.Device.UserAuth
-Imports DRADEVIO.bt.psa.v4.DataConvertV322.UnityToUnity.V40toV322.Common
+Imports DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V40toV322.Common
 Imports DRADEVIO.bt.psa.v4.DataObjectV322.Device.Common.CEnumDefine
-Imports CCommon = DRADEVIO.bt.psa.v4.DataConvertV322.UnityToUnity.V40toV322.Common.CCommon
+Imports CCommon = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V40toV322.Common.CCommon
 
 Namespace V40toV322.UserAuth
  Public Class CTrack

@@ -1,6 +1,6 @@
 Imports DRADEVIO.bt.psa.v4.DataObjectV322.Device.UserAuth
 Imports DRADEVIO.bt.psa.v4.DataObjectV322.Device.UserAuth.Parameter
-Imports DRADEVIO.bt.psa.v4.DataConvertV322.UnityToUnity.V40toV322.Common.CCommon
+Imports DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V40toV322.Common.CCommon
 
 
 Namespace V40toV322.UserAuth
