@@ -413,12 +413,6 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v3.DataObjectV30.Device.Common
     Public Class CEnumDefine
         Public Enum EEditFlag
-            [Mod]
-            DbClear
-            Del
-            FactoryDefault
-            ModAddDel
-            ModAdd
             Add
             NoEdit
             Modify
@@ -426,56 +420,60 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV30.Device.Common
             DeleteNoEdit
             Delete
             Conflict
+            Show
+            Cancel
+            Disable
+            STRIDSET
             [DEFAULT]
             NONE
             EDIT
             INIT
             Authorality
-            Show
-            Cancel
-            Disable
-            STRIDSET
             Assign
             Replace
             ReEntry
             [Get]
+            [Mod]
+            DbClear
+            Del
+            FactoryDefault
+            ModAddDel
+            ModAdd
             HIDDEN
             READ_ONLY
             INVISIBLE
             INVALID
-            NoItem
             Rewrite
             DeletePermanent
+            NoItem
             Update
             NoChange
+            READY
+            [NEW]
             eAdd
             eChange
             eDelete
-            READY
             Duplication
             Create
             CreateSecret
             ChangeSecret
-            [NEW]
+            Deleted
+            Updated
             NotEdited
             Modified
             Added
-            Deleted
-            Updated
             AddNew
         End Enum
         Public Enum SendModeType
-            WsScan
-            WpsPrint
-            MsPrint
             FAX
             GROUP
             UNKNOWN
             ADDRESS_NONE
             ADDRESS_GROUP
             FORWARD_NONE
-            Invalid
-            NotUse
+            WsScan
+            WpsPrint
+            MsPrint
             BoxMode
             AbbrMode
             GroupMode
@@ -486,6 +484,8 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV30.Device.Common
             IfaxMode
             FaxMode
             EmailMode
+            Invalid
+            NotUse
         End Enum
     End Class
 End Namespace

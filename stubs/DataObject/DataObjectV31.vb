@@ -478,22 +478,12 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.Common
             REGIST
             SET_TO_DEVICE
             UNDEFINED
-            UPDATE_FLAG
-            ENTRY_FLAG
-            EDIT_FLAG
-            EDIT_FLAG_ENTRY
-            DELETE_FLAG
-            NO_UPDATE_FLAG
             Edit
             Del
             AddEditSkip
             AddDeleteSkip
             EditDeleteSkip
             AddEditDeleteSkip
-            NEW_V2_0
-            OLD_V1_0
-            NORMAL
-            NOT_EDIT
             CHANGE_NEED
             CREATEALL_NEED
             INVALID
@@ -501,35 +491,45 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.Common
             MEMORY_RELEASE_NEED
             FORMAT_NEED
             UPDATE_NEED
+            UPDATE_FLAG
+            ENTRY_FLAG
+            EDIT_FLAG
+            EDIT_FLAG_ENTRY
+            DELETE_FLAG
+            NO_UPDATE_FLAG
+            NEW_V2_0
+            OLD_V1_0
+            NORMAL
+            NOT_EDIT
             EDIT_UP
             EDIT_DOWN
             ORG_EDIT_UP
+            Modify
+            [DEFAULT]
+            NON
+            [MOD]
             eEditAdd
             eEditChange
             eEditDelete
             eEditNon
             eEditReplace
-            [DEFAULT]
-            Modify
             AddCause
             EditCause
             DeleteCauseMeNotice
-            Insert
-            NON
-            [MOD]
-            Reset
-            Force
             EDIT_EDIT
             EDIT_NEW
             EDIT_RESET
+            Insert
+            Reset
+            Force
             NODATA
             ADDDATA
             UPDDATA
+            DefValue
+            NoEdit
             Clean
             [Nothing]
             DeleteAll
-            DefValue
-            NoEdit
             DELETED
             MODIFIED
             Change

@@ -467,44 +467,44 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.Common
     Public Class CEnumDefine
         Public Enum EEditFlag
-            DeleteNoEdit
             Add
             NoEdit
             Modify
             DeleteAdd
+            DeleteNoEdit
             Delete
             Conflict
-            All
             None
             Update
+            All
             Report
             Restore
-            HIDDEN
-            DEL
-            REPLACE
-            READ_ONLY
-            INVISIBLE
-            INVALID
-            CHANGE_NEED
-            CREATEALL_NEED
-            USERAUTH_AUTHTYPE_ACTIVEDIRECTORY
-            MEMORY_RELEASE_NEED
-            FORMAT_NEED
-            UPDATE_NEED
             Edit
+            Del
             Read
             Clear
             ResetAdmin
             ResetAll
+            CHANGE_NEED
+            CREATEALL_NEED
+            INVALID
+            USERAUTH_AUTHTYPE_ACTIVEDIRECTORY
+            MEMORY_RELEASE_NEED
+            FORMAT_NEED
+            UPDATE_NEED
             Copy
             Change
             Work
-            Hide
-            Addition
-            Move
+            HIDDEN
+            REPLACE
+            READ_ONLY
+            INVISIBLE
             Unknow
             Original
             External_copy
+            Hide
+            Addition
+            Move
             NoItem
             NoChange
             eMove
@@ -516,29 +516,29 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.Common
             Modified
             DELETED
             REPLACED
-            ExceptionDelete
             NULL
             UPDATE_CONVERT
-            Canceled
-            Created
             UPDATED
             UnKnown
+            Canceled
+            Created
+            INSERT
             [Nothing]
             Appended
             Edited
-            INSERT
+            ExceptionDelete
         End Enum
         Public Enum SendModeType
+            SmtpForTwain
+            SmtpForThirdParty
+            SmtpForScanToMe
+            CheckerWithSavedRules
             PCScanLanMode
             AuthFTPTrn
             SMBTrn
             App
             NotUseable
             LinkScan
-            SmtpForTwain
-            SmtpForThirdParty
-            SmtpForScanToMe
-            CheckerWithSavedRules
             Fax
             SipFax
             IPAddressFax

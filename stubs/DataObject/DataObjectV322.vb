@@ -95,11 +95,11 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV322.Device.Address
     End Class
 
     Public Class CCapability
-        Public Property IsIfaxCapability As String
+        Public Property IfaxCapability As String
         Public Property ResolutionCapability As New Global.DRADEVIO.bt.psa.v4.DataObjectV322.Device.Address.CResolutionCapability
         Public Property PaperCapability As New Global.DRADEVIO.bt.psa.v4.DataObjectV322.Device.Address.CPaperCapability
         Public Property Compression As New Global.DRADEVIO.bt.psa.v4.DataObjectV322.Device.Address.CCompression
-        Public Property IfaxCapability As String
+        Public Property IsIfaxCapability As String
     End Class
 
     Public Class CCommLine
@@ -481,16 +481,14 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v4.DataObjectV322.Device.Common
     Public Class CEnumDefine
         Public Enum EEditFlag
-            ModAddDel
+            Add
+            None
             [Mod]
             DbClear
             Del
             FactoryDefault
+            ModAddDel
             ModAdd
-            Add
-            None
-            alreadyReSetAtDeviceCopy
-            changed
             WRITE
             DONE
             EDITTING
@@ -498,6 +496,8 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV322.Device.Common
             REGIST
             SET_TO_DEVICE
             UNDEFINED
+            alreadyReSetAtDeviceCopy
+            changed
             All
             Terminal
             Resource
@@ -505,25 +505,25 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV322.Device.Common
             Connection
             Freetext
             Operation
-            No
-            Remove
-            Replace
-            [Select]
+            Edit
+            Read
+            Clear
+            ResetAdmin
+            ResetAll
             Update
-            Change
-            Unknown
-            Initialize
-            Multiple
             Insert
             UpdateInsert
             Null
             Delete
             DeleteInsert
-            ResetAdmin
-            Edit
-            Read
-            Clear
-            ResetAll
+            Change
+            Unknown
+            Initialize
+            Multiple
+            No
+            Remove
+            Replace
+            [Select]
             EDITFLAG_ADD
             EDITFLAG_EDIT
             EDITFLAG_DELETE
@@ -540,14 +540,14 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV322.Device.Common
             Modify
             Rewrite
             UPDATEINCLUDE
+            NoChange
             eCREATE
             eMODIFY
             eDELETE
-            New_
-            NoChange
             Complete
-            Invalid
+            New_
             [Nothing]
+            Invalid
             Created
             Modified
             DeleteRecoverable

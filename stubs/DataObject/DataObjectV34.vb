@@ -491,22 +491,26 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.Common
             ADD
             DELETE
             Authorality
+            eCREATE
+            eDELETE
             SUBSTITUTED
             [NEW]
             RESTORE_OVERWRITED
             NOEDIT
             DELETED
             SWITCH
+            Bypass
+            Update
+            Copy
+            Change
+            Work
             UPDATE_FLAG
             ENTRY_FLAG
             EDIT_FLAG
             EDIT_FLAG_ENTRY
             DELETE_FLAG
             NO_UPDATE_FLAG
-            eCREATE
-            eDELETE
             Unknown
-            Change
             Del
             Initialize
             Multiple
@@ -516,10 +520,6 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.Common
             ModifyUserSpecified
             ModifyFlagOnly
             FactoryDefault
-            Bypass
-            Update
-            Copy
-            Work
             Insert
             MoveInNewSetting
             MoveInCurSetting
@@ -537,35 +537,43 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.Common
             Loading
             DELETE_RECORD
             UPDATE_RECORD
-            AddCause
-            EditCause
             eAdd
             eEdit
-            ReUseAdd
+            CHANGED
+            AddCause
+            EditCause
             EDIT_EDIT
             EDIT_NEW
-            CHANGED
+            ReUseAdd
             All
             Valid
-            ADD_REQUEST
             Empty
             SystemEmpty
+            ADD_REQUEST
             Invalid
-            Normal
-            INS
-            UPD
-            NoSet
             EDIT_NONE
             EDIT_INSERT
             EDIT_UPDATE
+            Normal
+            INS
+            UPD
             InsertInfo
             notEdit
             UpdateInfo
             eEdited
             eOld
             eNew
+            NoSet
         End Enum
         Public Enum SendModeType
+            EmailWCS
+            FtpWCS
+            SmbWCS
+            EmailMetro
+            IFaxMetro
+            FtpMetro
+            SmbMetro
+            FaxUNKNOWN
             Box
             Print
             Program
@@ -577,14 +585,6 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.Common
             FaxMode
             IPAddressFaxMode
             SipFaxMode
-            EmailWCS
-            FtpWCS
-            SmbWCS
-            EmailMetro
-            IFaxMetro
-            FtpMetro
-            SmbMetro
-            FaxUNKNOWN
         End Enum
     End Class
 End Namespace

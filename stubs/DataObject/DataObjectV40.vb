@@ -15,6 +15,8 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device
     Public Class CAddress
         Public Property AbbrCollection As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CAbbrCollection
+        Public Property GroupAbbrCollection As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CGroupAbbrCollection
+        Public Property ProgramKeyCollection As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CProgramKeyCollection
     End Class
 
     Public Class CAuthentication
@@ -38,7 +40,6 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address
     Public Class CAbbr
         Public Property EditFlag As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common.CEnumDefine.EEditFlag
-        Public Property WhatIsMySendMode As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common.CEnumDefine.SendModeType
         Public Property AbbrNo As String
         Public Property Name As String
         Public Property SearchKey As String
@@ -47,6 +48,7 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address
         Public Property ReferLicence As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.Parameter.CReferLicence
         Public Property SendConfiguration As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CSendConfiguration
         Public Property FaxConfiguration As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CFaxConfiguration
+        Public Property WhatIsMySendMode As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common.CEnumDefine.SendModeType
 
         Public Sub SetDefault(ByVal blnWithChildren As Boolean)
             Global.Stubs.CMapByName.SetDefault(Me, blnWithChildren)
@@ -80,9 +82,9 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address
         Public Property IfaxMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CIfaxMode
         Public Property SipFaxMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CSipFaxMode
         Public Property IPAddressFaxMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CIPAddressFaxMode
-        Public Property WebDavMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CWebDavMode
         Public Property AbbrNo As String
         Public Property GroupAbbrNo As String
+        Public Property WebDavMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CWebDavMode
         Public Property SmimeSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CSmimeSetting
         Public Property SmimeData As String
     End Class
@@ -93,11 +95,11 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address
     End Class
 
     Public Class CCapability
-        Public Property IsIfaxCapability As String
+        Public Property IfaxCapability As String
         Public Property ResolutionCapability As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CResolutionCapability
         Public Property PaperCapability As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CPaperCapability
         Public Property Compression As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CCompression
-        Public Property IfaxCapability As String
+        Public Property IsIfaxCapability As String
     End Class
 
     Public Class CCommLine
@@ -356,9 +358,9 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.Parameter
     End Class
 
     Public Class CReferLicence
-        Public Property UseReferLicence As String
-        Public Property ReferPossibleLevel As String
         Public Property ReferGroupNo As String
+        Public Property ReferPossibleLevel As String
+        Public Property UseReferLicence As String
         Public Property ReferLevelSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.Parameter.CReferLevelSetting
         Public Property ReferGroupSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.Parameter.CReferGroupSetting
     End Class
@@ -476,25 +478,19 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common
     Public Class CEnumDefine
         Public Enum EEditFlag
-            None
-            Unkown
             Add
             Update
-            DeviceOnly
-            DbOnly
-            UpdateFailed
             Disable
             Delete
             Show
             Cancel
             STRIDSET
             Modify
-            [NEW]
-            RESTORE_OVERWRITED
-            NOEDIT
-            SUBSTITUTED
-            DELETED
-            SWITCH
+            None
+            Unkown
+            DeviceOnly
+            DbOnly
+            UpdateFailed
             Edit
             Del
             AddEditSkip
@@ -508,27 +504,35 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common
             Connection
             Freetext
             Operation
+            [NEW]
+            RESTORE_OVERWRITED
+            NOEDIT
+            SUBSTITUTED
+            DELETED
+            SWITCH
             No
             Remove
             Replace
             [Select]
-            Addition
-            Hide
-            Copy
-            Move
+            Nochange
+            ClearPassword
             [Nothing]
             Modified
             Password
             Deleting
             Loading
+            Addition
+            Hide
+            Copy
+            Move
             Original
             Origin
             Append
             Change
             ChangeSecret
-            Updated
             NEW_RECORD
             UPDATE_RECORD
+            Updated
             eAdd
             eDelete
             eEdit
@@ -537,10 +541,10 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common
             Undefined
             Sent
             Execute
+            Added
             Refer
             Invalid
             Reference
-            ADDED
         End Enum
         Public Enum SendModeType
             Unknown
@@ -713,13 +717,13 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter
         Public Property TargetTrackType As String
         Public Property TrackID As String
         Public Property TrackName As String
-        Public Property IconID As String
         Public Property FunctionLimit As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CFunctionLimit
         Public Property TotalPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CTotalPrint
         Public Property BwPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CBwPrint
         Public Property ColorPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CColorPrint
         Public Property ColorSend As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CColorSend
         Public Property BoxNumberLimit As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CBoxNumberLimit
+        Public Property IconID As String
         Public Property CardAuthData As String
         Public Property ReferLicence As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.Parameter.CReferLicence
     End Class

@@ -68,21 +68,18 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address
         End Property
     End Class
 
-    Public Class CAbbrNo
-    End Class
-
     Public Class CAbbrNoCollection
         Inherits System.Collections.CollectionBase
 
-        Public Function Add(ByVal item As Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CAbbrNo) As Integer
+        Public Function Add(ByVal item As String) As Integer
             Return List.Add(item)
         End Function
 
-        Default Public Property Item(ByVal index As Integer) As Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CAbbrNo
+        Default Public Property Item(ByVal index As Integer) As String
             Get
-                Return CType(List(index), Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CAbbrNo)
+                Return CType(List(index), String)
             End Get
-            Set(ByVal value As Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CAbbrNo)
+            Set(ByVal value As String)
                 List(index) = value
             End Set
         End Property
@@ -469,20 +466,24 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.Common
     Public Class CEnumDefine
         Public Enum EEditFlag
-            DeviceOnly
-            None
-            Unkown
             Add
-            Update
-            DbOnly
-            UpdateFailed
             Assign
             Delete
             Edit
             Replace
             ReEntry
             [Get]
+            DeviceOnly
+            None
+            Unkown
+            Update
+            DbOnly
+            UpdateFailed
+            Null
             NEW_V2_0
+            Insert
+            UpdateInsert
+            DeleteInsert
             OLD_V1_0
             NORMAL
             REGIST
@@ -493,10 +494,9 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.Common
             ModifyUserSpecified
             ModifyFlagOnly
             FactoryDefault
-            Null
-            Insert
-            UpdateInsert
-            DeleteInsert
+            Nochange
+            ClearPassword
+            All
             EDITFLAG_ADD
             EDITFLAG_EDIT
             EDITFLAG_DELETE
@@ -504,43 +504,45 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.Common
             EDITFLAG_COPY
             EDITFLAG_RESTORE
             EDITFLAG_UNUSED
+            MoveInCurSetting
+            MoveInNewSetting
+            MoveAtNewSetting
+            MoveAtCurSetting
             eNoChange
             eNew
             Unknow
             Original
             Copy
             External_copy
-            MoveInCurSetting
-            MoveInNewSetting
-            MoveAtNewSetting
-            MoveAtCurSetting
             ReplaceFirst
             DeleteFirst
             Modified
             Added
             ADDDATA
             UPDDATA
-            Overwrite
             [NEW]
+            Overwrite
             Change
+            NON
+            Updated
             Valid
             NoModified
             Notice
+            EDIT_UPDATE
+            EDIT_OVERWRITE
+            Move
             Edited
             Appended
             MOV_INS
             MOV_UPD
             MOV
-            Move
-            EDIT_UPDATE
-            EDIT_OVERWRITE
             notEdit
             UpdateInfo
-            eEdited
             NoTouch
             EditOnly
             EditAdd
             EditDelete
+            eEdited
         End Enum
         Public Enum SendModeType
             SmbFtpSeparate

@@ -308,4 +308,43 @@ Public Class V4toV4Tests
         Assert.Equal("", tracks(1).TrackSetting.TrackName)
     End Sub
 
+
+    <Fact>
+    Public Sub V401toV40_ConvertsAddressBookGroupsProgramKeysUsersAndDeviceData()
+        Dim data As New DV401.Device.CDeviceData
+        data.Address.AbbrCollection = Abbrs401()
+        data.Address.AbbrCollection(1).EditFlag = D401.Common.CEnumDefine.EEditFlag.Delete
+        For Each name As String In {"team", ""}
+            Dim group As New D401.Address.CGroupAbbr With {.GroupAbbrNo = "g-" & name, .Name = name}
+            group.AbbrNoList.Add("no-alice")
+            data.Address.GroupAbbrCollection.Add(group)
+            data.Address.ProgramKeyCollection.Add(New D401.Address.CProgramKey With {.EditFlag = D401.Common.CEnumDefine.EEditFlag.Update})
+        Next
+        data.Authentication.UserCollection = Users401()
+        Dim data40 As DV40.Device.CDeviceData = L.V401toV40.CConvertDevice.DataDataToV40(data)
+        Assert.Equal("alice", data40.Address.AbbrCollection(0).Name)
+        Assert.Equal("", data40.Address.AbbrCollection(1).Name)
+        Assert.Equal(D40.Common.CEnumDefine.EEditFlag.Delete, data40.Address.AbbrCollection(1).EditFlag)
+        Assert.Equal("team", data40.Address.GroupAbbrCollection(0).Name)
+        Assert.Equal("g-", data40.Address.GroupAbbrCollection(1).GroupAbbrNo)
+        Assert.Equal("no-alice", data40.Address.GroupAbbrCollection(1).AbbrNoList(0))
+        Assert.Equal(D40.Common.CEnumDefine.EEditFlag.Update, data40.Address.ProgramKeyCollection(1).EditFlag)
+        Dim users = L.V401toV40.UserAuth.CUser.CreateCollection(Users401())
+        Assert.Equal("", users(1).AuthUserSetting.UserName)
+        Dim tracks = L.V401toV40.UserAuth.CTrack.CreateCollection(Tracks401())
+        Assert.Equal("sales", tracks(0).TrackSetting.TrackName)
+    End Sub
+
+    <Theory>
+    <InlineData(D401.Common.CEnumDefine.EEditFlag.Add, D40.Common.CEnumDefine.EEditFlag.Add)>
+    <InlineData(D401.Common.CEnumDefine.EEditFlag.Nochange, D40.Common.CEnumDefine.EEditFlag.Nochange)>
+    <InlineData(D401.Common.CEnumDefine.EEditFlag.Update, D40.Common.CEnumDefine.EEditFlag.Update)>
+    <InlineData(D401.Common.CEnumDefine.EEditFlag.Delete, D40.Common.CEnumDefine.EEditFlag.Delete)>
+    <InlineData(D401.Common.CEnumDefine.EEditFlag.ClearPassword, D40.Common.CEnumDefine.EEditFlag.ClearPassword)>
+    Public Sub V401toV40_AddressBookKeepsEachEditFlag(flag As D401.Common.CEnumDefine.EEditFlag, expected As D40.Common.CEnumDefine.EEditFlag)
+        Dim abbrs As D401.Address.CAbbrCollection = Abbrs401()
+        abbrs(0).EditFlag = flag
+        Assert.Equal(expected, L.V401toV40.Address.CAbbr.CreateCollection(abbrs)(0).EditFlag)
+    End Sub
+
 End Class
