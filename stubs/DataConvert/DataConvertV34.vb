@@ -49,6 +49,42 @@ Namespace DRADEVIO.bt.psa.v4.DataConvertV34.UnityToUnity.V32toV34
     End Class
 End Namespace
 
+Namespace DRADEVIO.bt.psa.v4.DataConvertV34.UnityToUnity.V34toV30
+    Public Class CConvertDevice
+        Public Shared Function DeviceToV30(ByVal _Device As Global.DRADEVIO.bt.psa.v4.DataObjectV34.CDevice) As Global.DRADEVIO.bt.psa.v3.DataObjectV30.CDevice
+            Return CType(Global.Stubs.CMapByName.Fill(_Device, Nothing, GetType(Global.DRADEVIO.bt.psa.v3.DataObjectV30.CDevice)), Global.DRADEVIO.bt.psa.v3.DataObjectV30.CDevice)
+        End Function
+
+        Public Shared Function DataDataToV30(ByVal _DeviceData As Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.CDeviceData) As Global.DRADEVIO.bt.psa.v3.DataObjectV30.Device.CDeviceData
+            Return CType(Global.Stubs.CMapByName.Fill(_DeviceData, Nothing, GetType(Global.DRADEVIO.bt.psa.v3.DataObjectV30.Device.CDeviceData)), Global.DRADEVIO.bt.psa.v3.DataObjectV30.Device.CDeviceData)
+        End Function
+    End Class
+End Namespace
+
+Namespace DRADEVIO.bt.psa.v4.DataConvertV34.UnityToUnity.V34toV31
+    Public Class CConvertDevice
+        Public Shared Function DeviceToV31(ByVal _Device As Global.DRADEVIO.bt.psa.v4.DataObjectV34.CDevice) As Global.DRADEVIO.bt.psa.v3.DataObjectV31.CDevice
+            Return CType(Global.Stubs.CMapByName.Fill(_Device, Nothing, GetType(Global.DRADEVIO.bt.psa.v3.DataObjectV31.CDevice)), Global.DRADEVIO.bt.psa.v3.DataObjectV31.CDevice)
+        End Function
+
+        Public Shared Function DataDataToV31(ByVal _DeviceData As Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.CDeviceData) As Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.CDeviceData
+            Return CType(Global.Stubs.CMapByName.Fill(_DeviceData, Nothing, GetType(Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.CDeviceData)), Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.CDeviceData)
+        End Function
+    End Class
+End Namespace
+
+Namespace DRADEVIO.bt.psa.v4.DataConvertV34.UnityToUnity.V34toV32
+    Public Class CConvertDevice
+        Public Shared Function DeviceToV32(ByVal _Device As Global.DRADEVIO.bt.psa.v4.DataObjectV34.CDevice) As Global.DRADEVIO.bt.psa.v3.DataObjectV32.CDevice
+            Return CType(Global.Stubs.CMapByName.Fill(_Device, Nothing, GetType(Global.DRADEVIO.bt.psa.v3.DataObjectV32.CDevice)), Global.DRADEVIO.bt.psa.v3.DataObjectV32.CDevice)
+        End Function
+
+        Public Shared Function DataDataToV32(ByVal _DeviceData As Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.CDeviceData) As Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.CDeviceData
+            Return CType(Global.Stubs.CMapByName.Fill(_DeviceData, Nothing, GetType(Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.CDeviceData)), Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.CDeviceData)
+        End Function
+    End Class
+End Namespace
+
 Namespace DRADEVIO.bt.psa.v4.DataConvertV34.UnityToUnity.V34toV322
     Public Class CConvertDevice
         Public Shared Function DeviceToV322(ByVal _Device As Global.DRADEVIO.bt.psa.v4.DataObjectV34.CDevice) As Global.DRADEVIO.bt.psa.v4.DataObjectV322.CDevice

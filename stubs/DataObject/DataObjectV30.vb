@@ -15,6 +15,8 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v3.DataObjectV30.Device
     Public Class CAddress
         Public Property AbbrCollection As New Global.DRADEVIO.bt.psa.v3.DataObjectV30.Device.Address.CAbbrCollection
+        Public Property GroupAbbrCollection As New Global.DRADEVIO.bt.psa.v3.DataObjectV30.Device.Address.CGroupAbbrCollection
+        Public Property ProgramKeyCollection As New Global.DRADEVIO.bt.psa.v3.DataObjectV30.Device.Address.CProgramKeyCollection
     End Class
 
     Public Class CAuthentication
@@ -413,6 +415,12 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v3.DataObjectV30.Device.Common
     Public Class CEnumDefine
         Public Enum EEditFlag
+            [Mod]
+            DbClear
+            Del
+            FactoryDefault
+            ModAddDel
+            ModAdd
             Add
             NoEdit
             Modify
@@ -420,60 +428,64 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV30.Device.Common
             DeleteNoEdit
             Delete
             Conflict
-            Show
-            Cancel
-            Disable
-            STRIDSET
             [DEFAULT]
             NONE
             EDIT
             INIT
             Authorality
+            Show
+            Cancel
+            Disable
+            STRIDSET
             Assign
             Replace
             ReEntry
             [Get]
-            [Mod]
-            DbClear
-            Del
-            FactoryDefault
-            ModAddDel
-            ModAdd
+            Default_
+            Registration
+            Remove
+            Renewal
+            Skip
             HIDDEN
             READ_ONLY
             INVISIBLE
             INVALID
-            Rewrite
-            DeletePermanent
-            NoItem
+            Edit_flag_blank_otherTab
+            Edit_flag_edit_noEmptyValue
+            Edit_flag_edit_noFullValue
+            Edit_flag_edit_secure
+            Edit_flag_init
+            Edit_flag_none
+            Edit_flag_add
+            [Nothing]
             Update
-            NoChange
-            READY
-            [NEW]
+            SyncAdd
+            SyncDelete
             eAdd
             eChange
             eDelete
-            Duplication
+            NoItem
+            NoChange
+            Rewrite
+            DeletePermanent
+            READY
+            [NEW]
             Create
             CreateSecret
             ChangeSecret
+            Duplication
             Deleted
             Updated
             NotEdited
             Modified
             Added
+            Change
+            SourceData
             AddNew
+            Edited
+            NA
         End Enum
         Public Enum SendModeType
-            FAX
-            GROUP
-            UNKNOWN
-            ADDRESS_NONE
-            ADDRESS_GROUP
-            FORWARD_NONE
-            WsScan
-            WpsPrint
-            MsPrint
             BoxMode
             AbbrMode
             GroupMode
@@ -484,6 +496,15 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV30.Device.Common
             IfaxMode
             FaxMode
             EmailMode
+            WsScan
+            WpsPrint
+            MsPrint
+            ADDRESS_NONE
+            ADDRESS_GROUP
+            FORWARD_NONE
+            FAX
+            GROUP
+            UNKNOWN
             Invalid
             NotUse
         End Enum
@@ -491,6 +512,9 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV30.Device.Common
 End Namespace
 
 Namespace DRADEVIO.bt.psa.v3.DataObjectV30.Device.UserAuth
+    Public Class CActiveDirectoryDomainInfo
+    End Class
+
     Public Class CAuthMode
         Public Property AuthType As String
         Public Property ListOn As String

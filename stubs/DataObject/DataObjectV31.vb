@@ -15,6 +15,8 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device
     Public Class CAddress
         Public Property AbbrCollection As New Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.Address.CAbbrCollection
+        Public Property GroupAbbrCollection As New Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.Address.CGroupAbbrCollection
+        Public Property ProgramKeyCollection As New Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.Address.CProgramKeyCollection
     End Class
 
     Public Class CAuthentication
@@ -320,15 +322,15 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.Address.Parameter
     Public Class CReferGroupCollection
         Inherits System.Collections.CollectionBase
 
-        Public Function Add(ByVal item As Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.CUserReferLicenceGroup) As Integer
+        Public Function Add(ByVal item As Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.Parameter.CUserReferLicenceGroup) As Integer
             Return List.Add(item)
         End Function
 
-        Default Public Property Item(ByVal index As Integer) As Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.CUserReferLicenceGroup
+        Default Public Property Item(ByVal index As Integer) As Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.Parameter.CUserReferLicenceGroup
             Get
-                Return CType(List(index), Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.CUserReferLicenceGroup)
+                Return CType(List(index), Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.Parameter.CUserReferLicenceGroup)
             End Get
-            Set(ByVal value As Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.CUserReferLicenceGroup)
+            Set(ByVal value As Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.Parameter.CUserReferLicenceGroup)
                 List(index) = value
             End Set
         End Property
@@ -464,26 +466,39 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.Common
     Public Class CEnumDefine
         Public Enum EEditFlag
-            Add
-            None
-            Update
-            Delete
-            All
-            Report
-            Restore
-            WRITE
-            DONE
-            EDITTING
-            GET_FROM_DEVICE
-            REGIST
-            SET_TO_DEVICE
-            UNDEFINED
             Edit
+            Add
             Del
             AddEditSkip
             AddDeleteSkip
             EditDeleteSkip
             AddEditDeleteSkip
+            NEW_V2_0
+            OLD_V1_0
+            NORMAL
+            REGIST
+            UPDATE
+            DELETE
+            NOT_EDIT
+            UPDATE_FLAG
+            NONE
+            ENTRY_FLAG
+            EDIT_FLAG
+            EDIT_FLAG_ENTRY
+            DELETE_FLAG
+            NO_UPDATE_FLAG
+            WRITE
+            DONE
+            EDITTING
+            GET_FROM_DEVICE
+            SET_TO_DEVICE
+            UNDEFINED
+            All
+            Report
+            Restore
+            NoUpdate
+            Copy
+            Move
             CHANGE_NEED
             CREATEALL_NEED
             INVALID
@@ -491,48 +506,62 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.Common
             MEMORY_RELEASE_NEED
             FORMAT_NEED
             UPDATE_NEED
-            UPDATE_FLAG
-            ENTRY_FLAG
-            EDIT_FLAG
-            EDIT_FLAG_ENTRY
-            DELETE_FLAG
-            NO_UPDATE_FLAG
-            NEW_V2_0
-            OLD_V1_0
-            NORMAL
-            NOT_EDIT
+            Enable
+            Disable
+            NotSelect
+            DisableLock
+            EnablePwdLock
+            EnableLock
+            DisablePwdLock
+            EDITADDDELETE
+            EDITADD
+            EDITDELETE
+            ADDDELETE
+            EDIT_ADD
+            EDIT_DELETE
+            EDIT_DISP
+            EDIT_EDIT
+            EDIT_NONE
+            EDIT_NONE_DISP
+            EDIT_PINOK_DISP
             EDIT_UP
             EDIT_DOWN
             ORG_EDIT_UP
-            Modify
-            [DEFAULT]
-            NON
-            [MOD]
             eEditAdd
             eEditChange
             eEditDelete
             eEditNon
             eEditReplace
+            [DEFAULT]
+            Modify
+            NON
+            [MOD]
             AddCause
             EditCause
             DeleteCauseMeNotice
-            EDIT_EDIT
-            EDIT_NEW
-            EDIT_RESET
             Insert
             Reset
+            EDIT_NEW
+            EDIT_RESET
             Force
             NODATA
             ADDDATA
             UPDDATA
             DefValue
             NoEdit
+            Alteration
+            Added
+            Deleted
+            Changed
             Clean
             [Nothing]
             DeleteAll
-            DELETED
+            INS_DATA
+            UPD_DATA
             MODIFIED
             Change
+            NoCheck
+            DLT
         End Enum
         Public Enum SendModeType
             SuFaxCompositeMode
@@ -554,16 +583,6 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.Common
 End Namespace
 
 Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth
-    Public Class CAuthCounter
-        Public Property AuthNo As String
-        Public Property UserType As String
-        Public Property TotalCounterList As New Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.Parameter.CTypeCounterCollection
-        Public Property CopyCounterList As New Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.Parameter.CTypeCounterCollection
-        Public Property PrintCounterList As New Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.Parameter.CTypeCounterCollection
-        Public Property ScanFaxCounterList As New Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.Parameter.CTypeCounterCollection
-        Public Property TotalSizeCounterList As New Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.Parameter.CSizeCounterCollection
-    End Class
-
     Public Class CAuthMode
         Public Property AuthType As String
         Public Property ListOn As String
@@ -648,7 +667,7 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth
     Public Class CUserInfo
         Public Property EditFlag As Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.Common.CEnumDefine.EEditFlag
         Public Property AuthUserSetting As New Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.Parameter.CAuthUserSetting
-        Public Property AuthCounter As New Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.CAuthCounter
+        Public Property AuthCounter As New Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.Parameter.CAuthCounter
         Public Property IsExecuteCounterClear As String
         Public Property UserAuthData As New Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.CUserAuthData
     End Class
@@ -668,10 +687,6 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth
                 List(index) = value
             End Set
         End Property
-    End Class
-
-    Public Class CUserReferLicenceGroup
-        Public Property ReferGroupNo As String
     End Class
 End Namespace
 
@@ -697,6 +712,16 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.Parameter
                 List(index) = value
             End Set
         End Property
+    End Class
+
+    Public Class CAuthCounter
+        Public Property AuthNo As String
+        Public Property UserType As String
+        Public Property TotalCounterList As New Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.Parameter.CTypeCounterCollection
+        Public Property CopyCounterList As New Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.Parameter.CTypeCounterCollection
+        Public Property PrintCounterList As New Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.Parameter.CTypeCounterCollection
+        Public Property ScanFaxCounterList As New Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.Parameter.CTypeCounterCollection
+        Public Property TotalSizeCounterList As New Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.Parameter.CSizeCounterCollection
     End Class
 
     Public Class CAuthUserSetting
@@ -846,5 +871,9 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.Parameter
                 List(index) = value
             End Set
         End Property
+    End Class
+
+    Public Class CUserReferLicenceGroup
+        Public Property ReferGroupNo As String
     End Class
 End Namespace

@@ -15,6 +15,8 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device
     Public Class CAddress
         Public Property AbbrCollection As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.Address.CAbbrCollection
+        Public Property GroupAbbrCollection As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.Address.CGroupAbbrCollection
+        Public Property ProgramKeyCollection As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.Address.CProgramKeyCollection
     End Class
 
     Public Class CAuthentication
@@ -47,6 +49,10 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.Address
         Public Property SendConfiguration As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.Address.CSendConfiguration
         Public Property FaxConfiguration As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.Address.CFaxConfiguration
         Public Property WhatIsMySendMode As Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.Common.CEnumDefine.SendModeType
+
+        Public Sub SetDefault(ByVal blnWithChildren As Boolean)
+            Global.Stubs.CMapByName.SetDefault(Me, blnWithChildren)
+        End Sub
     End Class
 
     Public Class CAbbrCollection
@@ -61,26 +67,6 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.Address
                 Return CType(List(index), Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.Address.CAbbr)
             End Get
             Set(ByVal value As Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.Address.CAbbr)
-                List(index) = value
-            End Set
-        End Property
-    End Class
-
-    Public Class CAbbrNo
-    End Class
-
-    Public Class CAbbrNoCollection
-        Inherits System.Collections.CollectionBase
-
-        Public Function Add(ByVal item As Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.Address.CAbbrNo) As Integer
-            Return List.Add(item)
-        End Function
-
-        Default Public Property Item(ByVal index As Integer) As Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.Address.CAbbrNo
-            Get
-                Return CType(List(index), Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.Address.CAbbrNo)
-            End Get
-            Set(ByVal value As Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.Address.CAbbrNo)
                 List(index) = value
             End Set
         End Property
@@ -185,10 +171,14 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.Address
         Public Property GroupAbbrNo As String
         Public Property Name As String
         Public Property SendGroup As String
-        Public Property AbbrNoList As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.Address.CAbbrNoCollection
+        Public Property AbbrNoList As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.Address.Parameter.CAbbrNoList
         Public Property Model As String
         Public Property ReferLicence As New Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.Address.Parameter.CReferLicence
         Public Property EditFlag As Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.Common.CEnumDefine.EEditFlag
+
+        Public Sub SetDefault(ByVal blnWithChildren As Boolean)
+            Global.Stubs.CMapByName.SetDefault(Me, blnWithChildren)
+        End Sub
     End Class
 
     Public Class CGroupAbbrCollection
@@ -240,6 +230,10 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.Address
 
     Public Class CProgramKey
         Public Property EditFlag As Global.DRADEVIO.bt.psa.v3.DataObjectV32.Device.Common.CEnumDefine.EEditFlag
+
+        Public Sub SetDefault(ByVal blnWithChildren As Boolean)
+            Global.Stubs.CMapByName.SetDefault(Me, blnWithChildren)
+        End Sub
     End Class
 
     Public Class CProgramKeyCollection
@@ -320,6 +314,23 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.Address
 End Namespace
 
 Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.Address.Parameter
+    Public Class CAbbrNoList
+        Inherits System.Collections.CollectionBase
+
+        Public Function Add(ByVal item As String) As Integer
+            Return List.Add(item)
+        End Function
+
+        Default Public Property Item(ByVal index As Integer) As String
+            Get
+                Return CType(List(index), String)
+            End Get
+            Set(ByVal value As String)
+                List(index) = value
+            End Set
+        End Property
+    End Class
+
     Public Class CReferGroupCollection
         Inherits System.Collections.CollectionBase
 
@@ -467,66 +478,93 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.Common
     Public Class CEnumDefine
         Public Enum EEditFlag
+            DeleteNoEdit
             Add
             NoEdit
             Modify
             DeleteAdd
-            DeleteNoEdit
             Delete
             Conflict
+            All
             None
             Update
-            All
             Report
             Restore
-            Edit
-            Del
-            Read
-            Clear
-            ResetAdmin
-            ResetAll
+            NonEdit
+            Reset
+            Change
+            Remove
+            RE_RW_P
+            RE_RW_A
+            HIDDEN
+            DEL
+            REPLACE
+            READ_ONLY
+            INVISIBLE
+            INVALID
             CHANGE_NEED
             CREATEALL_NEED
-            INVALID
             USERAUTH_AUTHTYPE_ACTIVEDIRECTORY
             MEMORY_RELEASE_NEED
             FORMAT_NEED
             UPDATE_NEED
+            [DEFAULT]
+            DISABLE
+            RESTRICTION
+            UNEDITABLE_BUT_MODIFYABLE
+            UNEDITABLE
             Copy
-            Change
             Work
-            HIDDEN
-            REPLACE
-            READ_ONLY
-            INVISIBLE
-            Unknow
-            Original
-            External_copy
+            Edit
+            Read
+            Clear
+            ResetAdmin
+            ResetAll
             Hide
             Addition
             Move
-            NoItem
-            NoChange
+            Unknow
+            Original
+            External_copy
+            NotEdited
+            NotSetValue
+            NotGetValue
+            Edited
+            Unknown
+            NotInstalledOption
+            eEdit
+            eNone
+            eNew
+            eDelete
+            eInherit
+            eCancel
+            eReplace
             eMove
             eNoChange
+            NoItem
+            NoChange
             NEW_
             eEditAdd
             eEditChange
+            post_insert
+            put_update
+            updated
+            deleted
             AddNew
             Modified
-            DELETED
             REPLACED
+            ExceptionDelete
             NULL
             UPDATE_CONVERT
-            UPDATED
-            UnKnown
             Canceled
             Created
             INSERT
             [Nothing]
             Appended
-            Edited
-            ExceptionDelete
+            CREATE
+            Add_
+            eAddition
+            eUpdate
         End Enum
         Public Enum SendModeType
             SmtpForTwain

@@ -95,11 +95,11 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV322.Device.Address
     End Class
 
     Public Class CCapability
-        Public Property IfaxCapability As String
+        Public Property IsIfaxCapability As String
         Public Property ResolutionCapability As New Global.DRADEVIO.bt.psa.v4.DataObjectV322.Device.Address.CResolutionCapability
         Public Property PaperCapability As New Global.DRADEVIO.bt.psa.v4.DataObjectV322.Device.Address.CPaperCapability
         Public Property Compression As New Global.DRADEVIO.bt.psa.v4.DataObjectV322.Device.Address.CCompression
-        Public Property IsIfaxCapability As String
+        Public Property IfaxCapability As String
     End Class
 
     Public Class CCommLine
@@ -481,14 +481,14 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v4.DataObjectV322.Device.Common
     Public Class CEnumDefine
         Public Enum EEditFlag
-            Add
-            None
+            ModAddDel
             [Mod]
             DbClear
             Del
             FactoryDefault
-            ModAddDel
             ModAdd
+            Add
+            None
             WRITE
             DONE
             EDITTING
@@ -498,6 +498,21 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV322.Device.Common
             UNDEFINED
             alreadyReSetAtDeviceCopy
             changed
+            Update
+            Delete
+            NoUpdate
+            Copy
+            Move
+            NonEdit
+            Reset
+            Change
+            Remove
+            RE_RW_P
+            RE_RW_A
+            Default_
+            Registration
+            Renewal
+            Skip
             All
             Terminal
             Resource
@@ -505,25 +520,27 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV322.Device.Common
             Connection
             Freetext
             Operation
+            Unknown
+            Initialize
+            Multiple
+            No
+            Replace
+            [Select]
+            Insert
+            UpdateInsert
+            Null
+            DeleteInsert
             Edit
             Read
             Clear
             ResetAdmin
             ResetAll
-            Update
-            Insert
-            UpdateInsert
-            Null
-            Delete
-            DeleteInsert
-            Change
-            Unknown
-            Initialize
-            Multiple
-            No
-            Remove
-            Replace
-            [Select]
+            Edited
+            SendOnly
+            Added
+            Deleted
+            Updated
+            Cleared
             EDITFLAG_ADD
             EDITFLAG_EDIT
             EDITFLAG_DELETE
@@ -531,23 +548,22 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV322.Device.Common
             EDITFLAG_COPY
             EDITFLAG_RESTORE
             EDITFLAG_UNUSED
-            Edited
-            SendOnly
-            Added
-            Deleted
-            Updated
-            Cleared
             Modify
             Rewrite
             UPDATEINCLUDE
             NoChange
+            [NEW]
+            NON
+            Alteration
+            Keep
+            Cancel
             eCREATE
             eMODIFY
             eDELETE
-            Complete
             New_
-            [Nothing]
+            Complete
             Invalid
+            [Nothing]
             Created
             Modified
             DeleteRecoverable
@@ -558,12 +574,12 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV322.Device.Common
             LDAP
             BOX
             FXO
-            Broadcast
-            Util
-            DB
             NETWORK_FAX
             INTERNET_FAX
             IP_ADDRESS_FAX
+            Broadcast
+            Util
+            DB
         End Enum
     End Class
 End Namespace
@@ -675,10 +691,10 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV322.Device.UserAuth.Parameter
 
     Public Class CAuthMode
         Public Property AuthType As String
-        Public Property IsListOn As String
+        Public Property IsListOn As Boolean
         Public Property AssignedAuthUser As String
-        Public Property IsPublicUser As String
-        Public Property IsBoxAdmin As String
+        Public Property IsPublicUser As Boolean
+        Public Property IsBoxAdmin As Boolean
         Public Property ServerSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV322.Device.UserAuth.Parameter.CServerSetting
         Public Property ListOn As String
         Public Property PublicUser As String
@@ -762,8 +778,8 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV322.Device.UserAuth.Parameter
 
     Public Class CCommonMode
         Public Property LimitAction As String
-        Public Property IsNoAuthPrintOn As String
-        Public Property IsNoAuthPullScanOn As String
+        Public Property IsNoAuthPrintOn As Boolean
+        Public Property IsNoAuthPullScanOn As Boolean
         Public Property NoAuthPrintOn As String
         Public Property NoAuthPullScanOn As String
     End Class

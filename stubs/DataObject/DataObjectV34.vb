@@ -491,41 +491,38 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.Common
             ADD
             DELETE
             Authorality
-            eCREATE
-            eDELETE
-            SUBSTITUTED
-            [NEW]
-            RESTORE_OVERWRITED
-            NOEDIT
-            DELETED
-            SWITCH
-            Bypass
-            Update
-            Copy
-            Change
-            Work
             UPDATE_FLAG
             ENTRY_FLAG
             EDIT_FLAG
             EDIT_FLAG_ENTRY
             DELETE_FLAG
             NO_UPDATE_FLAG
+            SUBSTITUTED
+            [NEW]
+            RESTORE_OVERWRITED
+            NOEDIT
+            DELETED
+            SWITCH
+            eCREATE
+            eDELETE
             Unknown
+            Change
             Del
             Initialize
             Multiple
-            DefaultValue
-            Modify
-            ModifyImportData
-            ModifyUserSpecified
-            ModifyFlagOnly
-            FactoryDefault
-            Insert
-            MoveInNewSetting
-            MoveInCurSetting
-            MoveAtNewSetting
-            MoveAtCurSetting
+            Bypass
+            Update
+            Copy
+            Work
+            EDITADDDELETE
+            EDITADD
+            EDITDELETE
+            ADDDELETE
+            NotEdited
+            NotSetValue
+            NotGetValue
             Edited
+            NotInstalledOption
             SendOnly
             Added
             Updated
@@ -535,6 +532,17 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.Common
             Password
             Deleting
             Loading
+            Insert
+            MoveInNewSetting
+            MoveInCurSetting
+            MoveAtNewSetting
+            MoveAtCurSetting
+            DefaultValue
+            Modify
+            ModifyImportData
+            ModifyUserSpecified
+            ModifyFlagOnly
+            FactoryDefault
             DELETE_RECORD
             UPDATE_RECORD
             eAdd
@@ -542,30 +550,43 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.Common
             CHANGED
             AddCause
             EditCause
+            ReUseAdd
             EDIT_EDIT
             EDIT_NEW
-            ReUseAdd
             All
             Valid
             Empty
             SystemEmpty
+            INS
+            UPD
             ADD_REQUEST
             Invalid
+            UNSET
+            NoChange
+            NoCheck
+            DSBL_ENBL
+            None_
+            Add_
+            eAddition
+            eUpdate
+            eNone
+            NoSet
+            Normal
             EDIT_NONE
             EDIT_INSERT
             EDIT_UPDATE
-            Normal
-            INS
-            UPD
             InsertInfo
             notEdit
             UpdateInfo
             eEdited
             eOld
             eNew
-            NoSet
         End Enum
         Public Enum SendModeType
+            [NOTHING]
+            SMB_BOX_IFAX
+            SMB_BOX
+            IPADDRESSFAX_NOTIFICATION
             EmailWCS
             FtpWCS
             SmbWCS
@@ -574,6 +595,9 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.Common
             FtpMetro
             SmbMetro
             FaxUNKNOWN
+            FaxOrIFaxMode_
+            PcDelivery_
+            U3Delivery
             Box
             Print
             Program

@@ -254,16 +254,16 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address
     End Class
 
     Public Class CResolutionCapability
-        Public Property Resol200_100 As String
-        Public Property Resol200_200 As String
-        Public Property Resol300_300 As String
-        Public Property Resol400_400 As String
-        Public Property Resol600_600 As String
         Public Property IsResol200_100 As Boolean
         Public Property IsResol200_200 As Boolean
         Public Property IsResol300_300 As Boolean
         Public Property IsResol400_400 As Boolean
         Public Property IsResol600_600 As Boolean
+        Public Property Resol200_100 As String
+        Public Property Resol200_200 As String
+        Public Property Resol300_300 As String
+        Public Property Resol400_400 As String
+        Public Property Resol600_600 As String
     End Class
 
     Public Class CSendConfiguration
@@ -478,25 +478,31 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common
     Public Class CEnumDefine
         Public Enum EEditFlag
-            Add
-            Update
-            Disable
-            Delete
-            Show
-            Cancel
-            STRIDSET
-            Modify
             None
             Unkown
+            Add
+            Update
             DeviceOnly
             DbOnly
             UpdateFailed
+            Delete
+            Show
+            Cancel
+            Disable
+            STRIDSET
+            Modify
             Edit
             Del
             AddEditSkip
             AddDeleteSkip
             EditDeleteSkip
             AddEditDeleteSkip
+            [NEW]
+            RESTORE_OVERWRITED
+            NOEDIT
+            SUBSTITUTED
+            DELETED
+            SWITCH
             All
             Terminal
             Resource
@@ -504,16 +510,32 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common
             Connection
             Freetext
             Operation
-            [NEW]
-            RESTORE_OVERWRITED
-            NOEDIT
-            SUBSTITUTED
-            DELETED
-            SWITCH
             No
             Remove
             Replace
             [Select]
+            [DEFAULT]
+            HIDDEN
+            RESTRICTION
+            UNEDITABLE_BUT_MODIFYABLE
+            UNEDITABLE
+            Enable
+            NotSelect
+            DisableLock
+            EnablePwdLock
+            EnableLock
+            DisablePwdLock
+            Addition
+            Hide
+            Copy
+            Move
+            Edit_flag_blank_otherTab
+            Edit_flag_edit_noEmptyValue
+            Edit_flag_edit_noFullValue
+            Edit_flag_edit_secure
+            Edit_flag_init
+            Edit_flag_none
+            Edit_flag_add
             Nochange
             ClearPassword
             [Nothing]
@@ -521,27 +543,30 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common
             Password
             Deleting
             Loading
-            Addition
-            Hide
-            Copy
-            Move
             Original
             Origin
             Append
-            Change
-            ChangeSecret
             NEW_RECORD
             UPDATE_RECORD
-            Updated
+            Change
+            ChangeSecret
             eAdd
             eDelete
             eEdit
+            Updated
             CHANGED
             FORCE_CHANGED
             Undefined
             Sent
             Execute
+            post_delete
+            INS_DATA
+            UPD_DATA
+            [Get]
             Added
+            Unchanged
+            DEL_DATA
+            SourceData
             Refer
             Invalid
             Reference
@@ -556,6 +581,10 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common
             SendMode_SEP
             SendMode_DSMP
             SendMode_SIPFax
+            LDAP
+            SERVER_MODE_GROUP
+            SERVER_MODE_LDAP
+            INSIGHT_CENTER
         End Enum
     End Class
 End Namespace
@@ -568,9 +597,9 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth
         Public Property PublicUser As String
         Public Property BoxAdmin As String
         Public Property ServerSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CServerSetting
-        Public Property IsListOn As String
-        Public Property IsPublicUser As String
-        Public Property IsBoxAdmin As String
+        Public Property IsListOn As Boolean
+        Public Property IsPublicUser As Boolean
+        Public Property IsBoxAdmin As Boolean
     End Class
 
     Public Class CAuthSetting
@@ -585,8 +614,8 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth
         Public Property LimitAction As String
         Public Property NoAuthPrintOn As String
         Public Property NoAuthPullScanOn As String
-        Public Property IsNoAuthPrintOn As String
-        Public Property IsNoAuthPullScanOn As String
+        Public Property IsNoAuthPrintOn As Boolean
+        Public Property IsNoAuthPullScanOn As Boolean
     End Class
 
     Public Class CPublicUserSetting
@@ -717,15 +746,15 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter
         Public Property TargetTrackType As String
         Public Property TrackID As String
         Public Property TrackName As String
+        Public Property IconID As String
         Public Property FunctionLimit As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CFunctionLimit
         Public Property TotalPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CTotalPrint
         Public Property BwPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CBwPrint
         Public Property ColorPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CColorPrint
         Public Property ColorSend As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CColorSend
         Public Property BoxNumberLimit As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CBoxNumberLimit
-        Public Property IconID As String
-        Public Property CardAuthData As String
         Public Property ReferLicence As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.Parameter.CReferLicence
+        Public Property CardAuthData As String
     End Class
 
     Public Class CAuthenticationServerInfo

@@ -95,9 +95,9 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address
         Public Property IfaxMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CIfaxMode
         Public Property SipFaxMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CSipFaxMode
         Public Property IPAddressFaxMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CIPAddressFaxMode
-        Public Property WebDavMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CWebDavMode
         Public Property AbbrNo As String
         Public Property GroupAbbrNo As String
+        Public Property WebDavMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CWebDavMode
         Public Property SmimeSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CSmimeSetting
         Public Property SmimeData As String
     End Class
@@ -466,37 +466,62 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.Common
     Public Class CEnumDefine
         Public Enum EEditFlag
-            Add
-            Assign
-            Delete
-            Edit
-            Replace
-            ReEntry
-            [Get]
             DeviceOnly
             None
             Unkown
+            Add
             Update
             DbOnly
             UpdateFailed
-            Null
+            Replace
+            Assign
+            Delete
+            Edit
+            ReEntry
+            [Get]
             NEW_V2_0
-            Insert
-            UpdateInsert
-            DeleteInsert
             OLD_V1_0
             NORMAL
             REGIST
             NOT_EDIT
-            DefaultValue
+            Null
+            Insert
+            UpdateInsert
+            DeleteInsert
+            eNoChange
+            eNew
+            Unknow
             Modify
+            Original
+            Copy
+            External_copy
+            Nochange
+            ClearPassword
+            All
+            MoveInCurSetting
+            MoveInNewSetting
+            MoveAtNewSetting
+            MoveAtCurSetting
+            DefaultValue
             ModifyImportData
             ModifyUserSpecified
             ModifyFlagOnly
             FactoryDefault
-            Nochange
-            ClearPassword
-            All
+            EDIT_ADD
+            EDIT_DELETE
+            EDIT_DISP
+            EDIT_EDIT
+            EDIT_NONE
+            EDIT_NONE_DISP
+            EDIT_PINOK_DISP
+            SyncAdd
+            SyncDelete
+            eEdit
+            eNone
+            eDelete
+            eInherit
+            eCancel
+            eReplace
             EDITFLAG_ADD
             EDITFLAG_EDIT
             EDITFLAG_DELETE
@@ -504,16 +529,6 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.Common
             EDITFLAG_COPY
             EDITFLAG_RESTORE
             EDITFLAG_UNUSED
-            MoveInCurSetting
-            MoveInNewSetting
-            MoveAtNewSetting
-            MoveAtCurSetting
-            eNoChange
-            eNew
-            Unknow
-            Original
-            Copy
-            External_copy
             ReplaceFirst
             DeleteFirst
             Modified
@@ -527,30 +542,58 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.Common
             Updated
             Valid
             NoModified
-            Notice
-            EDIT_UPDATE
-            EDIT_OVERWRITE
-            Move
-            Edited
-            Appended
             MOV_INS
             MOV_UPD
             MOV
-            notEdit
-            UpdateInfo
+            Move
             NoTouch
+            Notice
+            Edited
+            Appended
             EditOnly
             EditAdd
             EditDelete
+            SAME
+            CREATE
+            VOID
+            Unchanged
+            EDIT_UPDATE
+            EDIT_OVERWRITE
+            notEdit
+            UpdateInfo
             eEdited
+            NOENTRY
+            NoEdit
+            eAdd
+            eUpdate
         End Enum
         Public Enum SendModeType
-            SmbFtpSeparate
-            SmbMode
-            FtpMode
             Smb
             Fax
             DirectIP_FAX
+            SendMode_FaxTx
+            SendMode_Memory
+            SendMode_IfaxTx
+            SmbFtpSeparate
+            SmbMode
+            FtpMode
+            copy_to_file
+            none
+            copy_to_file_box
+            file_to_ref
+            channel
+            Applications
+            NeedReleaseBox
+            email
+            ftp_single
+            smb_single
+            fax_tel
+            fax_single
+            ifax_single
+            win_server_smb
+            win_server_ftp
+            dsp_scan_to_embed
+            dsp_scan_to_email
         End Enum
     End Class
 End Namespace

@@ -1,6 +1,6 @@
 Imports CBaseV322 = DRADEVIO.bt.psa.v4.DataObjectV322
 Imports CBaseV30 = DRADEVIO.bt.psa.v3.DataObjectV30
-Imports CUtility32 = DRADEVIO.bt.psa.v4.DataConvertV322.UnityToUnity.V322toV30.Common.CCommon
+Imports CUtility32 = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V322toV30.Common.CCommon
 Namespace V322toV30.UserAuth
     Public Class CTrack
         Public Shared Function CreateCollection(ByVal sourceList As CBaseV322.Device.UserAuth.CTrackInfoCollection) As CBaseV30.Device.UserAuth.CTrackInfoCollection

@@ -2,7 +2,7 @@ Imports DRADEVIO.bt.psa.v4.DataObjectV322
 Imports DRADEVIO.bt.psa.v3.DataObjectV30
 Imports DRADEVIO.bt.psa.v3.DataObjectV30.Device.UserAuth
 Imports DRADEVIO.bt.psa.v3.DataObjectV30.Device.Common
-Imports DRADEVIO.bt.psa.v4.DataConvertV322.UnityToUnity.V322toV30.Common
+Imports DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V322toV30.Common
 Imports V322 = DRADEVIO.bt.psa.v4.DataObjectV322
 Imports V30 = DRADEVIO.bt.psa.v3.DataObjectV30
 

@@ -175,7 +175,7 @@ Namespace V322toV31.UserAuth
                 End If
 
                 '付加情報
-                .EditFlag = DRADEVIO.bt.psa.v4.DataConvertV322.UnityToUnity.V322toV31.Common.CCommon.GetEditFlag(source.EditFlag)
+                .EditFlag = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V322toV31.Common.CCommon.GetEditFlag(source.EditFlag)
                 ' The edit flag goes through the shared mapping rather than being copied, because
                 ' the two formats use separate enum types.
                 .IsExecuteCounterClear = source.IsExecuteCounterClear

@@ -1,4 +1,4 @@
-Imports DRADEVIO.bt.psa.v4.DataConvertV322.UnityToUnity.V322toV31.Common
+Imports DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V322toV31.Common
 
 Namespace V322toV31.UserAuth
     ''' <summary>ユーザー情報変換クラス</summary>

@@ -124,7 +124,7 @@ Public Class CTrack
 
                 End With
             End If
-            .EditFlag = v4.DataConvertV322.UnityToUnity.V322toV32.Common.CCommon.GetEditFlag(source.EditFlag)
+            .EditFlag = v4.DataConvertV401.UnityToUnity.V322toV32.Common.CCommon.GetEditFlag(source.EditFlag)
             .IsExecuteCounterClear = source.IsExecuteCounterClear
         End With
         Return dest

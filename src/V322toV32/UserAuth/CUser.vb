@@ -6,7 +6,7 @@ Imports DestUserAuth = DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth
 Imports DestParameter = DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.Parameter
 Imports DestCommon = DRADEVIO.bt.psa.v3.DataObjectV32.Device.Common
 
-Imports ConvertCommon = DRADEVIO.bt.psa.v4.DataConvertV322.UnityToUnity.V322toV32.Common
+Imports ConvertCommon = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V322toV32.Common
 
 Namespace V322toV32.UserAuth
 

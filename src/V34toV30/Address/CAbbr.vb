@@ -33,7 +33,7 @@ Namespace V34toV30.Address
             ' Defaults are set first so that fields the reflection copy does not fill keep their
             ' 3.0 defaults.
             dest.SetDefault(True)
-            CTransferByReflection.Transfer(source:=source, dest:=CObj(dest))
+            CTransferByReflection.Transfer(inSource:=source, outTarget:=CObj(dest))
             ' This is set after the transfer so that the mapped edit flag replaces whatever the
             ' copy left there.
             dest.EditFlag = V34toV30.Common.CCommon.GetEditFlag(source.EditFlag)

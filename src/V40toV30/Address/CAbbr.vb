@@ -2,7 +2,7 @@ Imports DRADEVIO.bt.psa.v3
 Imports DRADEVIO.bt.psa.v4.DataObjectV40
 Imports DRADEVIO.bt.psa.v3.DataObjectV30
 Imports DRADEVIO.bt.psa.v3.DataObjectV31
-Imports DRADEVIO.bt.psa.v3.DataConvertV30.CTransferByReflection
+Imports DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.CTransferByReflection
 Namespace V40toV30.Address
     ''' <summary>
     ''' 短縮設定データオブジェクトの変換を行うクラスです。
