@@ -433,23 +433,14 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV30.Device.Common
             EDIT
             INIT
             Authorality
-            Show
-            Cancel
-            Disable
-            STRIDSET
             Assign
             Replace
             ReEntry
             [Get]
-            Default_
-            Registration
-            Remove
-            Renewal
-            Skip
-            HIDDEN
-            READ_ONLY
-            INVISIBLE
-            INVALID
+            Show
+            Cancel
+            Disable
+            STRIDSET
             Edit_flag_blank_otherTab
             Edit_flag_edit_noEmptyValue
             Edit_flag_edit_noFullValue
@@ -461,31 +452,46 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV30.Device.Common
             Update
             SyncAdd
             SyncDelete
+            HIDDEN
+            READ_ONLY
+            INVISIBLE
+            INVALID
+            Default_
+            Registration
+            Remove
+            Renewal
+            Skip
+            NoItem
             eAdd
             eChange
             eDelete
-            NoItem
             NoChange
             Rewrite
             DeletePermanent
-            READY
             [NEW]
+            READY
+            Duplication
             Create
             CreateSecret
             ChangeSecret
-            Duplication
             Deleted
             Updated
             NotEdited
             Modified
             Added
             Change
-            SourceData
             AddNew
+            SourceData
             Edited
             NA
         End Enum
         Public Enum SendModeType
+            WsScan
+            WpsPrint
+            MsPrint
+            FAX
+            GROUP
+            UNKNOWN
             BoxMode
             AbbrMode
             GroupMode
@@ -496,15 +502,9 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV30.Device.Common
             IfaxMode
             FaxMode
             EmailMode
-            WsScan
-            WpsPrint
-            MsPrint
             ADDRESS_NONE
             ADDRESS_GROUP
             FORWARD_NONE
-            FAX
-            GROUP
-            UNKNOWN
             Invalid
             NotUse
         End Enum

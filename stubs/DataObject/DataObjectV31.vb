@@ -466,22 +466,14 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.Common
     Public Class CEnumDefine
         Public Enum EEditFlag
-            Edit
             Add
-            Del
-            AddEditSkip
-            AddDeleteSkip
-            EditDeleteSkip
-            AddEditDeleteSkip
-            NEW_V2_0
-            OLD_V1_0
-            NORMAL
-            REGIST
-            UPDATE
-            DELETE
-            NOT_EDIT
+            None
+            Update
+            Delete
+            All
+            Report
+            Restore
             UPDATE_FLAG
-            NONE
             ENTRY_FLAG
             EDIT_FLAG
             EDIT_FLAG_ENTRY
@@ -491,21 +483,12 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.Common
             DONE
             EDITTING
             GET_FROM_DEVICE
+            REGIST
             SET_TO_DEVICE
             UNDEFINED
-            All
-            Report
-            Restore
             NoUpdate
             Copy
             Move
-            CHANGE_NEED
-            CREATEALL_NEED
-            INVALID
-            USERAUTH_AUTHTYPE_ACTIVEDIRECTORY
-            MEMORY_RELEASE_NEED
-            FORMAT_NEED
-            UPDATE_NEED
             Enable
             Disable
             NotSelect
@@ -513,10 +496,6 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.Common
             EnablePwdLock
             EnableLock
             DisablePwdLock
-            EDITADDDELETE
-            EDITADD
-            EDITDELETE
-            ADDDELETE
             EDIT_ADD
             EDIT_DELETE
             EDIT_DISP
@@ -524,41 +503,62 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.Common
             EDIT_NONE
             EDIT_NONE_DISP
             EDIT_PINOK_DISP
+            EDIT
+            EDITADDDELETE
+            EDITADD
+            EDITDELETE
+            ADDDELETE
+            CHANGE_NEED
+            CREATEALL_NEED
+            INVALID
+            USERAUTH_AUTHTYPE_ACTIVEDIRECTORY
+            MEMORY_RELEASE_NEED
+            FORMAT_NEED
+            UPDATE_NEED
+            Del
+            AddEditSkip
+            AddDeleteSkip
+            EditDeleteSkip
+            AddEditDeleteSkip
+            NEW_V2_0
+            OLD_V1_0
+            NORMAL
+            NOT_EDIT
             EDIT_UP
             EDIT_DOWN
             ORG_EDIT_UP
+            Modify
             eEditAdd
             eEditChange
             eEditDelete
             eEditNon
             eEditReplace
             [DEFAULT]
-            Modify
             NON
             [MOD]
             AddCause
             EditCause
             DeleteCauseMeNotice
-            Insert
-            Reset
             EDIT_NEW
             EDIT_RESET
+            Reset
+            Insert
             Force
             NODATA
             ADDDATA
             UPDDATA
+            Clean
+            [Nothing]
+            DeleteAll
             DefValue
             NoEdit
             Alteration
             Added
             Deleted
             Changed
-            Clean
-            [Nothing]
-            DeleteAll
+            MODIFIED
             INS_DATA
             UPD_DATA
-            MODIFIED
             Change
             NoCheck
             DLT
@@ -573,11 +573,11 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.Common
             NONE
             FaxDriver
             BLANK
-            FCode
-            SipRegistration
             NONE_MODE
             FACSIMILE
             SERVER_FAX
+            FCode
+            SipRegistration
         End Enum
     End Class
 End Namespace

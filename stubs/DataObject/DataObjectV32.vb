@@ -485,9 +485,9 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.Common
             DeleteAdd
             Delete
             Conflict
-            All
             None
             Update
+            All
             Report
             Restore
             NonEdit
@@ -496,42 +496,12 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.Common
             Remove
             RE_RW_P
             RE_RW_A
-            HIDDEN
-            DEL
-            REPLACE
-            READ_ONLY
-            INVISIBLE
-            INVALID
-            CHANGE_NEED
-            CREATEALL_NEED
-            USERAUTH_AUTHTYPE_ACTIVEDIRECTORY
-            MEMORY_RELEASE_NEED
-            FORMAT_NEED
-            UPDATE_NEED
             [DEFAULT]
             DISABLE
+            HIDDEN
             RESTRICTION
             UNEDITABLE_BUT_MODIFYABLE
             UNEDITABLE
-            Copy
-            Work
-            Edit
-            Read
-            Clear
-            ResetAdmin
-            ResetAll
-            Hide
-            Addition
-            Move
-            Unknow
-            Original
-            External_copy
-            NotEdited
-            NotSetValue
-            NotGetValue
-            Edited
-            Unknown
-            NotInstalledOption
             eEdit
             eNone
             eNew
@@ -539,9 +509,39 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.Common
             eInherit
             eCancel
             eReplace
+            NotEdited
+            NotSetValue
+            NotGetValue
+            Edited
+            Unknown
+            NotInstalledOption
+            Unknow
+            Original
+            Copy
+            External_copy
+            Hide
+            Addition
+            Move
+            Work
+            Edit
+            Del
+            Read
+            Clear
+            ResetAdmin
+            ResetAll
+            CHANGE_NEED
+            CREATEALL_NEED
+            INVALID
+            USERAUTH_AUTHTYPE_ACTIVEDIRECTORY
+            MEMORY_RELEASE_NEED
+            FORMAT_NEED
+            UPDATE_NEED
+            REPLACE
+            READ_ONLY
+            INVISIBLE
+            NoItem
             eMove
             eNoChange
-            NoItem
             NoChange
             NEW_
             eEditAdd
@@ -553,27 +553,27 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.Common
             AddNew
             Modified
             REPLACED
-            ExceptionDelete
             NULL
             UPDATE_CONVERT
+            ExceptionDelete
             Canceled
             Created
-            INSERT
             [Nothing]
             Appended
-            CREATE
+            INSERT
             Add_
             eAddition
             eUpdate
+            CREATE
         End Enum
         Public Enum SendModeType
+            PCScanLanMode
+            AuthFTPTrn
+            SMBTrn
             SmtpForTwain
             SmtpForThirdParty
             SmtpForScanToMe
             CheckerWithSavedRules
-            PCScanLanMode
-            AuthFTPTrn
-            SMBTrn
             App
             NotUseable
             LinkScan

@@ -489,6 +489,8 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV322.Device.Common
             ModAdd
             Add
             None
+            alreadyReSetAtDeviceCopy
+            changed
             WRITE
             DONE
             EDITTING
@@ -496,8 +498,6 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV322.Device.Common
             REGIST
             SET_TO_DEVICE
             UNDEFINED
-            alreadyReSetAtDeviceCopy
-            changed
             Update
             Delete
             NoUpdate
@@ -509,38 +509,9 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV322.Device.Common
             Remove
             RE_RW_P
             RE_RW_A
-            Default_
-            Registration
-            Renewal
-            Skip
-            All
-            Terminal
-            Resource
-            Security
-            Connection
-            Freetext
-            Operation
-            Unknown
-            Initialize
-            Multiple
             No
             Replace
             [Select]
-            Insert
-            UpdateInsert
-            Null
-            DeleteInsert
-            Edit
-            Read
-            Clear
-            ResetAdmin
-            ResetAll
-            Edited
-            SendOnly
-            Added
-            Deleted
-            Updated
-            Cleared
             EDITFLAG_ADD
             EDITFLAG_EDIT
             EDITFLAG_DELETE
@@ -548,6 +519,35 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV322.Device.Common
             EDITFLAG_COPY
             EDITFLAG_RESTORE
             EDITFLAG_UNUSED
+            Edited
+            SendOnly
+            Added
+            Deleted
+            Updated
+            Cleared
+            ResetAdmin
+            Edit
+            Read
+            Clear
+            ResetAll
+            All
+            Terminal
+            Resource
+            Security
+            Connection
+            Freetext
+            Operation
+            Insert
+            UpdateInsert
+            Null
+            DeleteInsert
+            Default_
+            Registration
+            Renewal
+            Skip
+            Unknown
+            Initialize
+            Multiple
             Modify
             Rewrite
             UPDATEINCLUDE
@@ -560,10 +560,10 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV322.Device.Common
             eCREATE
             eMODIFY
             eDELETE
-            New_
-            Complete
-            Invalid
             [Nothing]
+            Complete
+            New_
+            Invalid
             Created
             Modified
             DeleteRecoverable
@@ -574,12 +574,12 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV322.Device.Common
             LDAP
             BOX
             FXO
-            NETWORK_FAX
-            INTERNET_FAX
-            IP_ADDRESS_FAX
             Broadcast
             Util
             DB
+            NETWORK_FAX
+            INTERNET_FAX
+            IP_ADDRESS_FAX
         End Enum
     End Class
 End Namespace
@@ -811,8 +811,8 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV322.Device.UserAuth.Parameter
     End Class
 
     Public Class CServerSetting
-        Public Property ServerType As String
         Public Property FunctionLimit As New Global.DRADEVIO.bt.psa.v4.DataObjectV322.Device.UserAuth.Parameter.CFunctionLimit
+        Public Property ServerType As String
         Public Property ActiveDirectoryDomain As String
         Public Property NtlmDomain As String
         Public Property NdsTree As String

@@ -497,52 +497,52 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.Common
             EDIT_FLAG_ENTRY
             DELETE_FLAG
             NO_UPDATE_FLAG
-            SUBSTITUTED
             [NEW]
             RESTORE_OVERWRITED
             NOEDIT
+            SUBSTITUTED
             DELETED
             SWITCH
-            eCREATE
-            eDELETE
-            Unknown
-            Change
-            Del
-            Initialize
-            Multiple
-            Bypass
-            Update
-            Copy
-            Work
-            EDITADDDELETE
-            EDITADD
-            EDITDELETE
-            ADDDELETE
-            NotEdited
-            NotSetValue
-            NotGetValue
-            Edited
-            NotInstalledOption
-            SendOnly
-            Added
-            Updated
-            Cleared
-            [Nothing]
-            Modified
-            Password
-            Deleting
-            Loading
-            Insert
-            MoveInNewSetting
-            MoveInCurSetting
-            MoveAtNewSetting
-            MoveAtCurSetting
             DefaultValue
             Modify
             ModifyImportData
             ModifyUserSpecified
             ModifyFlagOnly
             FactoryDefault
+            [Nothing]
+            Modified
+            Password
+            Deleting
+            Loading
+            Insert
+            Update
+            MoveInNewSetting
+            MoveInCurSetting
+            MoveAtNewSetting
+            MoveAtCurSetting
+            Edited
+            SendOnly
+            Added
+            Updated
+            Cleared
+            NotEdited
+            NotSetValue
+            NotGetValue
+            Unknown
+            NotInstalledOption
+            EDITADDDELETE
+            EDITADD
+            EDITDELETE
+            ADDDELETE
+            Bypass
+            Copy
+            Change
+            Work
+            eCREATE
+            eDELETE
+            Del
+            Initialize
+            Multiple
             DELETE_RECORD
             UPDATE_RECORD
             eAdd
@@ -550,21 +550,20 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.Common
             CHANGED
             AddCause
             EditCause
-            ReUseAdd
             EDIT_EDIT
             EDIT_NEW
+            ReUseAdd
             All
-            Valid
-            Empty
-            SystemEmpty
-            INS
-            UPD
             ADD_REQUEST
             Invalid
+            Valid
             UNSET
             NoChange
             NoCheck
             DSBL_ENBL
+            UPD
+            Empty
+            SystemEmpty
             None_
             Add_
             eAddition
@@ -572,17 +571,21 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.Common
             eNone
             NoSet
             Normal
+            INS
             EDIT_NONE
             EDIT_INSERT
             EDIT_UPDATE
-            InsertInfo
-            notEdit
-            UpdateInfo
             eEdited
             eOld
             eNew
+            InsertInfo
+            notEdit
+            UpdateInfo
         End Enum
         Public Enum SendModeType
+            FaxOrIFaxMode_
+            PcDelivery_
+            U3Delivery
             [NOTHING]
             SMB_BOX_IFAX
             SMB_BOX
@@ -595,9 +598,9 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.Common
             FtpMetro
             SmbMetro
             FaxUNKNOWN
-            FaxOrIFaxMode_
-            PcDelivery_
-            U3Delivery
+            FaxMode
+            IPAddressFaxMode
+            SipFaxMode
             Box
             Print
             Program
@@ -606,9 +609,6 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.Common
             SipFax
             IPAddressFax
             WebDav
-            FaxMode
-            IPAddressFaxMode
-            SipFaxMode
         End Enum
     End Class
 End Namespace

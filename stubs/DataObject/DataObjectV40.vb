@@ -82,9 +82,9 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address
         Public Property IfaxMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CIfaxMode
         Public Property SipFaxMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CSipFaxMode
         Public Property IPAddressFaxMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CIPAddressFaxMode
+        Public Property WebDavMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CWebDavMode
         Public Property AbbrNo As String
         Public Property GroupAbbrNo As String
-        Public Property WebDavMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CWebDavMode
         Public Property SmimeSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CSmimeSetting
         Public Property SmimeData As String
     End Class
@@ -254,16 +254,16 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address
     End Class
 
     Public Class CResolutionCapability
-        Public Property IsResol200_100 As Boolean
-        Public Property IsResol200_200 As Boolean
-        Public Property IsResol300_300 As Boolean
-        Public Property IsResol400_400 As Boolean
-        Public Property IsResol600_600 As Boolean
         Public Property Resol200_100 As String
         Public Property Resol200_200 As String
         Public Property Resol300_300 As String
         Public Property Resol400_400 As String
         Public Property Resol600_600 As String
+        Public Property IsResol200_100 As Boolean
+        Public Property IsResol200_200 As Boolean
+        Public Property IsResol300_300 As Boolean
+        Public Property IsResol400_400 As Boolean
+        Public Property IsResol600_600 As Boolean
     End Class
 
     Public Class CSendConfiguration
@@ -478,42 +478,27 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common
     Public Class CEnumDefine
         Public Enum EEditFlag
-            None
-            Unkown
             Add
             Update
+            None
+            Unkown
             DeviceOnly
             DbOnly
             UpdateFailed
+            Disable
             Delete
             Show
             Cancel
-            Disable
             STRIDSET
             Modify
-            Edit
-            Del
-            AddEditSkip
             AddDeleteSkip
-            EditDeleteSkip
-            AddEditDeleteSkip
+            Edit
             [NEW]
             RESTORE_OVERWRITED
             NOEDIT
             SUBSTITUTED
             DELETED
             SWITCH
-            All
-            Terminal
-            Resource
-            Security
-            Connection
-            Freetext
-            Operation
-            No
-            Remove
-            Replace
-            [Select]
             [DEFAULT]
             HIDDEN
             RESTRICTION
@@ -525,10 +510,10 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common
             EnablePwdLock
             EnableLock
             DisablePwdLock
-            Addition
-            Hide
-            Copy
-            Move
+            No
+            Remove
+            Replace
+            [Select]
             Edit_flag_blank_otherTab
             Edit_flag_edit_noEmptyValue
             Edit_flag_edit_noFullValue
@@ -538,22 +523,37 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common
             Edit_flag_add
             Nochange
             ClearPassword
+            All
             [Nothing]
             Modified
             Password
             Deleting
             Loading
+            Addition
+            Hide
+            Copy
+            Move
+            Del
+            AddEditSkip
+            EditDeleteSkip
+            AddEditDeleteSkip
+            Terminal
+            Resource
+            Security
+            Connection
+            Freetext
+            Operation
             Original
             Origin
             Append
-            NEW_RECORD
-            UPDATE_RECORD
             Change
             ChangeSecret
+            Updated
+            NEW_RECORD
+            UPDATE_RECORD
             eAdd
             eDelete
             eEdit
-            Updated
             CHANGED
             FORCE_CHANGED
             Undefined
@@ -753,8 +753,8 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter
         Public Property ColorPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CColorPrint
         Public Property ColorSend As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CColorSend
         Public Property BoxNumberLimit As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CBoxNumberLimit
-        Public Property ReferLicence As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.Parameter.CReferLicence
         Public Property CardAuthData As String
+        Public Property ReferLicence As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.Parameter.CReferLicence
     End Class
 
     Public Class CAuthenticationServerInfo

@@ -95,9 +95,9 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address
         Public Property IfaxMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CIfaxMode
         Public Property SipFaxMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CSipFaxMode
         Public Property IPAddressFaxMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CIPAddressFaxMode
+        Public Property WebDavMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CWebDavMode
         Public Property AbbrNo As String
         Public Property GroupAbbrNo As String
-        Public Property WebDavMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CWebDavMode
         Public Property SmimeSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CSmimeSetting
         Public Property SmimeData As String
     End Class
@@ -473,55 +473,21 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.Common
             Update
             DbOnly
             UpdateFailed
-            Replace
             Assign
             Delete
             Edit
+            Replace
             ReEntry
             [Get]
-            NEW_V2_0
-            OLD_V1_0
-            NORMAL
-            REGIST
-            NOT_EDIT
-            Null
-            Insert
-            UpdateInsert
-            DeleteInsert
-            eNoChange
-            eNew
-            Unknow
-            Modify
-            Original
-            Copy
-            External_copy
             Nochange
             ClearPassword
             All
-            MoveInCurSetting
-            MoveInNewSetting
-            MoveAtNewSetting
-            MoveAtCurSetting
             DefaultValue
+            Modify
             ModifyImportData
             ModifyUserSpecified
             ModifyFlagOnly
             FactoryDefault
-            EDIT_ADD
-            EDIT_DELETE
-            EDIT_DISP
-            EDIT_EDIT
-            EDIT_NONE
-            EDIT_NONE_DISP
-            EDIT_PINOK_DISP
-            SyncAdd
-            SyncDelete
-            eEdit
-            eNone
-            eDelete
-            eInherit
-            eCancel
-            eReplace
             EDITFLAG_ADD
             EDITFLAG_EDIT
             EDITFLAG_DELETE
@@ -529,54 +495,85 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.Common
             EDITFLAG_COPY
             EDITFLAG_RESTORE
             EDITFLAG_UNUSED
+            eEdit
+            eNone
+            eNew
+            eDelete
+            eInherit
+            eCancel
+            eReplace
+            EDIT_ADD
+            EDIT_DELETE
+            EDIT_DISP
+            EDIT_EDIT
+            EDIT_NONE
+            EDIT_NONE_DISP
+            EDIT_PINOK_DISP
+            Normal
+            SyncAdd
+            SyncDelete
+            MoveInCurSetting
+            Insert
+            MoveInNewSetting
+            MoveAtNewSetting
+            MoveAtCurSetting
+            eNoChange
+            Unknow
+            Original
+            Copy
+            External_copy
+            Null
+            UpdateInsert
+            DeleteInsert
+            NEW_V2_0
+            OLD_V1_0
+            REGIST
+            NOT_EDIT
             ReplaceFirst
             DeleteFirst
             Modified
             Added
             ADDDATA
             UPDDATA
-            [NEW]
             Overwrite
+            [NEW]
             Change
+            Notice
             NON
+            Edited
+            Appended
             Updated
             Valid
             NoModified
             MOV_INS
             MOV_UPD
             MOV
+            EDIT_UPDATE
+            EDIT_OVERWRITE
             Move
+            eEdited
+            NOENTRY
+            notEdit
+            UpdateInfo
             NoTouch
-            Notice
-            Edited
-            Appended
+            eAdd
+            eUpdate
+            Unchanged
+            NoEdit
+            Create
             EditOnly
             EditAdd
             EditDelete
             SAME
-            CREATE
             VOID
-            Unchanged
-            EDIT_UPDATE
-            EDIT_OVERWRITE
-            notEdit
-            UpdateInfo
-            eEdited
-            NOENTRY
-            NoEdit
-            eAdd
-            eUpdate
         End Enum
         Public Enum SendModeType
-            Smb
-            Fax
-            DirectIP_FAX
-            SendMode_FaxTx
-            SendMode_Memory
-            SendMode_IfaxTx
             SmbFtpSeparate
             SmbMode
             FtpMode
+            Smb
+            Fax
+            DirectIP_FAX
             copy_to_file
             none
             copy_to_file_box
@@ -594,6 +591,9 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.Common
             win_server_ftp
             dsp_scan_to_embed
             dsp_scan_to_email
+            SendMode_FaxTx
+            SendMode_Memory
+            SendMode_IfaxTx
         End Enum
     End Class
 End Namespace
