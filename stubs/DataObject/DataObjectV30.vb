@@ -415,12 +415,7 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v3.DataObjectV30.Device.Common
     Public Class CEnumDefine
         Public Enum EEditFlag
-            [Mod]
-            DbClear
-            Del
-            FactoryDefault
-            ModAddDel
-            ModAdd
+            NONE
             Add
             NoEdit
             Modify
@@ -428,19 +423,29 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV30.Device.Common
             DeleteNoEdit
             Delete
             Conflict
+            [Mod]
+            DbClear
+            Del
+            FactoryDefault
+            ModAddDel
+            ModAdd
             [DEFAULT]
-            NONE
             EDIT
             INIT
             Authorality
-            Assign
-            Replace
-            ReEntry
-            [Get]
             Show
             Cancel
             Disable
             STRIDSET
+            Assign
+            Replace
+            ReEntry
+            [Get]
+            Default_
+            Registration
+            Remove
+            Renewal
+            Skip
             Edit_flag_blank_otherTab
             Edit_flag_edit_noEmptyValue
             Edit_flag_edit_noFullValue
@@ -448,34 +453,29 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV30.Device.Common
             Edit_flag_init
             Edit_flag_none
             Edit_flag_add
-            [Nothing]
-            Update
-            SyncAdd
-            SyncDelete
             HIDDEN
             READ_ONLY
             INVISIBLE
             INVALID
-            Default_
-            Registration
-            Remove
-            Renewal
-            Skip
+            [Nothing]
+            Update
+            SyncAdd
+            SyncDelete
             NoItem
             eAdd
             eChange
             eDelete
             NoChange
+            READY
             Rewrite
             DeletePermanent
             [NEW]
-            READY
-            Duplication
+            Deleted
+            Updated
             Create
             CreateSecret
             ChangeSecret
-            Deleted
-            Updated
+            Duplication
             NotEdited
             Modified
             Added
@@ -486,12 +486,15 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV30.Device.Common
             NA
         End Enum
         Public Enum SendModeType
-            WsScan
-            WpsPrint
-            MsPrint
             FAX
             GROUP
             UNKNOWN
+            ADDRESS_NONE
+            ADDRESS_GROUP
+            FORWARD_NONE
+            WsScan
+            WpsPrint
+            MsPrint
             BoxMode
             AbbrMode
             GroupMode
@@ -502,9 +505,6 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV30.Device.Common
             IfaxMode
             FaxMode
             EmailMode
-            ADDRESS_NONE
-            ADDRESS_GROUP
-            FORWARD_NONE
             Invalid
             NotUse
         End Enum

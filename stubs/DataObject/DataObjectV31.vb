@@ -466,19 +466,13 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.Common
     Public Class CEnumDefine
         Public Enum EEditFlag
-            Add
             None
+            Add
             Update
             Delete
             All
             Report
             Restore
-            UPDATE_FLAG
-            ENTRY_FLAG
-            EDIT_FLAG
-            EDIT_FLAG_ENTRY
-            DELETE_FLAG
-            NO_UPDATE_FLAG
             WRITE
             DONE
             EDITTING
@@ -486,35 +480,13 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.Common
             REGIST
             SET_TO_DEVICE
             UNDEFINED
-            NoUpdate
-            Copy
-            Move
-            Enable
-            Disable
-            NotSelect
-            DisableLock
-            EnablePwdLock
-            EnableLock
-            DisablePwdLock
-            EDIT_ADD
-            EDIT_DELETE
-            EDIT_DISP
-            EDIT_EDIT
-            EDIT_NONE
-            EDIT_NONE_DISP
-            EDIT_PINOK_DISP
-            EDIT
-            EDITADDDELETE
-            EDITADD
-            EDITDELETE
-            ADDDELETE
-            CHANGE_NEED
-            CREATEALL_NEED
-            INVALID
-            USERAUTH_AUTHTYPE_ACTIVEDIRECTORY
-            MEMORY_RELEASE_NEED
-            FORMAT_NEED
-            UPDATE_NEED
+            UPDATE_FLAG
+            ENTRY_FLAG
+            EDIT_FLAG
+            EDIT_FLAG_ENTRY
+            DELETE_FLAG
+            NO_UPDATE_FLAG
+            Edit
             Del
             AddEditSkip
             AddDeleteSkip
@@ -524,16 +496,44 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.Common
             OLD_V1_0
             NORMAL
             NOT_EDIT
+            Enable
+            Disable
+            NotSelect
+            DisableLock
+            EnablePwdLock
+            EnableLock
+            DisablePwdLock
+            NoUpdate
+            Copy
+            Move
+            CHANGE_NEED
+            CREATEALL_NEED
+            INVALID
+            USERAUTH_AUTHTYPE_ACTIVEDIRECTORY
+            MEMORY_RELEASE_NEED
+            FORMAT_NEED
+            UPDATE_NEED
+            EDITADDDELETE
+            EDITADD
+            EDITDELETE
+            ADDDELETE
+            EDIT_ADD
+            EDIT_DELETE
+            EDIT_DISP
+            EDIT_EDIT
+            EDIT_NONE
+            EDIT_NONE_DISP
+            EDIT_PINOK_DISP
             EDIT_UP
             EDIT_DOWN
             ORG_EDIT_UP
-            Modify
             eEditAdd
             eEditChange
             eEditDelete
             eEditNon
             eEditReplace
             [DEFAULT]
+            Modify
             NON
             [MOD]
             AddCause
@@ -547,37 +547,37 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.Common
             NODATA
             ADDDATA
             UPDDATA
-            Clean
-            [Nothing]
-            DeleteAll
             DefValue
             NoEdit
             Alteration
+            Clean
+            [Nothing]
+            DeleteAll
             Added
             Deleted
             Changed
-            MODIFIED
             INS_DATA
             UPD_DATA
+            MODIFIED
             Change
             NoCheck
             DLT
         End Enum
         Public Enum SendModeType
+            NONE
             SuFaxCompositeMode
             SuFtpAndFaxCompoistMode
             SuSmbAndFaxCompoistMode
             FolderPSA_Invalid
             FolderREF_Invalid
             GroupPSA_Cast
-            NONE
             FaxDriver
             BLANK
+            FCode
+            SipRegistration
             NONE_MODE
             FACSIMILE
             SERVER_FAX
-            FCode
-            SipRegistration
         End Enum
     End Class
 End Namespace

@@ -478,6 +478,7 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.Common
     Public Class CEnumDefine
         Public Enum EEditFlag
+            None
             DeleteNoEdit
             Add
             NoEdit
@@ -485,23 +486,46 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.Common
             DeleteAdd
             Delete
             Conflict
-            None
-            Update
             All
+            Update
             Report
             Restore
-            NonEdit
-            Reset
-            Change
-            Remove
-            RE_RW_P
-            RE_RW_A
             [DEFAULT]
             DISABLE
             HIDDEN
             RESTRICTION
             UNEDITABLE_BUT_MODIFYABLE
             UNEDITABLE
+            NonEdit
+            Reset
+            Change
+            Remove
+            RE_RW_P
+            RE_RW_A
+            DEL
+            REPLACE
+            READ_ONLY
+            INVISIBLE
+            INVALID
+            CHANGE_NEED
+            CREATEALL_NEED
+            USERAUTH_AUTHTYPE_ACTIVEDIRECTORY
+            MEMORY_RELEASE_NEED
+            FORMAT_NEED
+            UPDATE_NEED
+            Copy
+            Work
+            Edit
+            Read
+            Clear
+            ResetAdmin
+            ResetAll
+            Hide
+            Addition
+            Move
+            Unknow
+            Original
+            External_copy
             eEdit
             eNone
             eNew
@@ -515,30 +539,6 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.Common
             Edited
             Unknown
             NotInstalledOption
-            Unknow
-            Original
-            Copy
-            External_copy
-            Hide
-            Addition
-            Move
-            Work
-            Edit
-            Del
-            Read
-            Clear
-            ResetAdmin
-            ResetAll
-            CHANGE_NEED
-            CREATEALL_NEED
-            INVALID
-            USERAUTH_AUTHTYPE_ACTIVEDIRECTORY
-            MEMORY_RELEASE_NEED
-            FORMAT_NEED
-            UPDATE_NEED
-            REPLACE
-            READ_ONLY
-            INVISIBLE
             NoItem
             eMove
             eNoChange
@@ -561,9 +561,9 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.Common
             [Nothing]
             Appended
             INSERT
-            Add_
             eAddition
             eUpdate
+            Add_
             CREATE
         End Enum
         Public Enum SendModeType
@@ -574,12 +574,12 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.Common
             SmtpForThirdParty
             SmtpForScanToMe
             CheckerWithSavedRules
-            App
-            NotUseable
-            LinkScan
             Fax
             SipFax
             IPAddressFax
+            App
+            NotUseable
+            LinkScan
             GROUP
             RELAYLOGIN
             RELAYSEARCH

@@ -481,6 +481,7 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v4.DataObjectV322.Device.Common
     Public Class CEnumDefine
         Public Enum EEditFlag
+            None
             ModAddDel
             [Mod]
             DbClear
@@ -488,7 +489,6 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV322.Device.Common
             FactoryDefault
             ModAdd
             Add
-            None
             alreadyReSetAtDeviceCopy
             changed
             WRITE
@@ -498,20 +498,43 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV322.Device.Common
             REGIST
             SET_TO_DEVICE
             UNDEFINED
+            No
+            Remove
+            Replace
+            [Select]
             Update
+            Default_
             Delete
+            Registration
+            Renewal
+            Skip
             NoUpdate
             Copy
             Move
             NonEdit
             Reset
             Change
-            Remove
             RE_RW_P
             RE_RW_A
-            No
-            Replace
-            [Select]
+            Unknown
+            Initialize
+            Multiple
+            All
+            Terminal
+            Resource
+            Security
+            Connection
+            Freetext
+            Operation
+            Insert
+            UpdateInsert
+            Null
+            DeleteInsert
+            ResetAdmin
+            Edit
+            Read
+            Clear
+            ResetAll
             EDITFLAG_ADD
             EDITFLAG_EDIT
             EDITFLAG_DELETE
@@ -525,32 +548,9 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV322.Device.Common
             Deleted
             Updated
             Cleared
-            ResetAdmin
-            Edit
-            Read
-            Clear
-            ResetAll
-            All
-            Terminal
-            Resource
-            Security
-            Connection
-            Freetext
-            Operation
-            Insert
-            UpdateInsert
-            Null
-            DeleteInsert
-            Default_
-            Registration
-            Renewal
-            Skip
-            Unknown
-            Initialize
-            Multiple
             Modify
-            Rewrite
             UPDATEINCLUDE
+            Rewrite
             NoChange
             [NEW]
             NON
@@ -571,12 +571,12 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV322.Device.Common
             EditAdd
         End Enum
         Public Enum SendModeType
-            LDAP
-            BOX
-            FXO
             Broadcast
             Util
             DB
+            LDAP
+            BOX
+            FXO
             NETWORK_FAX
             INTERNET_FAX
             IP_ADDRESS_FAX
@@ -811,8 +811,8 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV322.Device.UserAuth.Parameter
     End Class
 
     Public Class CServerSetting
-        Public Property FunctionLimit As New Global.DRADEVIO.bt.psa.v4.DataObjectV322.Device.UserAuth.Parameter.CFunctionLimit
         Public Property ServerType As String
+        Public Property FunctionLimit As New Global.DRADEVIO.bt.psa.v4.DataObjectV322.Device.UserAuth.Parameter.CFunctionLimit
         Public Property ActiveDirectoryDomain As String
         Public Property NtlmDomain As String
         Public Property NdsTree As String

@@ -484,65 +484,65 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.Common
     Public Class CEnumDefine
         Public Enum EEditFlag
+            NONE
             INIT
             [DEFAULT]
-            NONE
             EDIT
             ADD
             DELETE
             Authorality
+            SUBSTITUTED
+            [NEW]
+            RESTORE_OVERWRITED
+            NOEDIT
+            DELETED
+            SWITCH
             UPDATE_FLAG
             ENTRY_FLAG
             EDIT_FLAG
             EDIT_FLAG_ENTRY
             DELETE_FLAG
             NO_UPDATE_FLAG
-            [NEW]
-            RESTORE_OVERWRITED
-            NOEDIT
-            SUBSTITUTED
-            DELETED
-            SWITCH
+            eCREATE
+            eDELETE
+            Change
+            Del
+            Unknown
+            Initialize
+            Multiple
             DefaultValue
             Modify
             ModifyImportData
             ModifyUserSpecified
             ModifyFlagOnly
             FactoryDefault
-            [Nothing]
-            Modified
-            Password
-            Deleting
-            Loading
-            Insert
+            Bypass
             Update
-            MoveInNewSetting
-            MoveInCurSetting
-            MoveAtNewSetting
-            MoveAtCurSetting
-            Edited
-            SendOnly
-            Added
-            Updated
-            Cleared
+            Copy
+            Work
             NotEdited
             NotSetValue
             NotGetValue
-            Unknown
+            Edited
             NotInstalledOption
             EDITADDDELETE
             EDITADD
             EDITDELETE
             ADDDELETE
-            Bypass
-            Copy
-            Change
-            Work
-            eCREATE
-            eDELETE
-            Del
-            Initialize
-            Multiple
+            SendOnly
+            Added
+            Updated
+            Cleared
+            Insert
+            MoveInNewSetting
+            MoveInCurSetting
+            MoveAtNewSetting
+            MoveAtCurSetting
+            [Nothing]
+            Modified
+            Password
+            Deleting
+            Loading
             DELETE_RECORD
             UPDATE_RECORD
             eAdd
@@ -555,41 +555,41 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.Common
             ReUseAdd
             All
             ADD_REQUEST
-            Invalid
             Valid
             UNSET
             NoChange
             NoCheck
-            DSBL_ENBL
-            UPD
+            Invalid
             Empty
             SystemEmpty
-            None_
-            Add_
+            DSBL_ENBL
+            UPD
             eAddition
             eUpdate
             eNone
-            NoSet
             Normal
-            INS
             EDIT_NONE
             EDIT_INSERT
             EDIT_UPDATE
-            eEdited
-            eOld
-            eNew
+            None_
+            Add_
+            INS
             InsertInfo
             notEdit
             UpdateInfo
+            eEdited
+            eOld
+            eNew
+            NoSet
         End Enum
         Public Enum SendModeType
-            FaxOrIFaxMode_
-            PcDelivery_
-            U3Delivery
             [NOTHING]
             SMB_BOX_IFAX
             SMB_BOX
             IPADDRESSFAX_NOTIFICATION
+            FaxOrIFaxMode_
+            PcDelivery_
+            U3Delivery
             EmailWCS
             FtpWCS
             SmbWCS

@@ -40,6 +40,7 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address
     Public Class CAbbr
         Public Property EditFlag As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common.CEnumDefine.EEditFlag
+        Public Property WhatIsMySendMode As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common.CEnumDefine.SendModeType
         Public Property AbbrNo As String
         Public Property Name As String
         Public Property SearchKey As String
@@ -48,7 +49,6 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address
         Public Property ReferLicence As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.Parameter.CReferLicence
         Public Property SendConfiguration As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CSendConfiguration
         Public Property FaxConfiguration As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CFaxConfiguration
-        Public Property WhatIsMySendMode As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common.CEnumDefine.SendModeType
 
         Public Sub SetDefault(ByVal blnWithChildren As Boolean)
             Global.Stubs.CMapByName.SetDefault(Me, blnWithChildren)
@@ -82,9 +82,9 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address
         Public Property IfaxMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CIfaxMode
         Public Property SipFaxMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CSipFaxMode
         Public Property IPAddressFaxMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CIPAddressFaxMode
-        Public Property WebDavMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CWebDavMode
         Public Property AbbrNo As String
         Public Property GroupAbbrNo As String
+        Public Property WebDavMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CWebDavMode
         Public Property SmimeSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CSmimeSetting
         Public Property SmimeData As String
     End Class
@@ -95,11 +95,11 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address
     End Class
 
     Public Class CCapability
-        Public Property IfaxCapability As String
+        Public Property IsIfaxCapability As String
         Public Property ResolutionCapability As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CResolutionCapability
         Public Property PaperCapability As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CPaperCapability
         Public Property Compression As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CCompression
-        Public Property IsIfaxCapability As String
+        Public Property IfaxCapability As String
     End Class
 
     Public Class CCommLine
@@ -358,9 +358,9 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.Parameter
     End Class
 
     Public Class CReferLicence
-        Public Property ReferGroupNo As String
-        Public Property ReferPossibleLevel As String
         Public Property UseReferLicence As String
+        Public Property ReferPossibleLevel As String
+        Public Property ReferGroupNo As String
         Public Property ReferLevelSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.Parameter.CReferLevelSetting
         Public Property ReferGroupSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.Parameter.CReferGroupSetting
     End Class
@@ -478,10 +478,10 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common
     Public Class CEnumDefine
         Public Enum EEditFlag
-            Add
-            Update
             None
             Unkown
+            Add
+            Update
             DeviceOnly
             DbOnly
             UpdateFailed
@@ -491,14 +491,22 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common
             Cancel
             STRIDSET
             Modify
-            AddDeleteSkip
-            Edit
             [NEW]
             RESTORE_OVERWRITED
             NOEDIT
             SUBSTITUTED
             DELETED
             SWITCH
+            No
+            Remove
+            Replace
+            [Select]
+            Edit
+            Del
+            AddEditSkip
+            AddDeleteSkip
+            EditDeleteSkip
+            AddEditDeleteSkip
             [DEFAULT]
             HIDDEN
             RESTRICTION
@@ -510,10 +518,6 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common
             EnablePwdLock
             EnableLock
             DisablePwdLock
-            No
-            Remove
-            Replace
-            [Select]
             Edit_flag_blank_otherTab
             Edit_flag_edit_noEmptyValue
             Edit_flag_edit_noFullValue
@@ -521,34 +525,30 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common
             Edit_flag_init
             Edit_flag_none
             Edit_flag_add
-            Nochange
-            ClearPassword
             All
-            [Nothing]
-            Modified
-            Password
-            Deleting
-            Loading
-            Addition
-            Hide
-            Copy
-            Move
-            Del
-            AddEditSkip
-            EditDeleteSkip
-            AddEditDeleteSkip
             Terminal
             Resource
             Security
             Connection
             Freetext
             Operation
+            Nochange
+            ClearPassword
+            Addition
+            Hide
+            Copy
+            Move
+            [Nothing]
+            Modified
+            Password
+            Deleting
+            Loading
             Original
             Origin
             Append
+            Updated
             Change
             ChangeSecret
-            Updated
             NEW_RECORD
             UPDATE_RECORD
             eAdd

@@ -466,19 +466,28 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.Common
     Public Class CEnumDefine
         Public Enum EEditFlag
-            DeviceOnly
             None
+            DeviceOnly
             Unkown
             Add
             Update
             DbOnly
             UpdateFailed
+            Replace
             Assign
             Delete
             Edit
-            Replace
             ReEntry
             [Get]
+            NEW_V2_0
+            OLD_V1_0
+            NORMAL
+            REGIST
+            NOT_EDIT
+            Null
+            Insert
+            UpdateInsert
+            DeleteInsert
             Nochange
             ClearPassword
             All
@@ -495,9 +504,14 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.Common
             EDITFLAG_COPY
             EDITFLAG_RESTORE
             EDITFLAG_UNUSED
+            eNoChange
+            eNew
+            Unknow
+            Original
+            Copy
+            External_copy
             eEdit
             eNone
-            eNew
             eDelete
             eInherit
             eCancel
@@ -509,34 +523,20 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.Common
             EDIT_NONE
             EDIT_NONE_DISP
             EDIT_PINOK_DISP
-            Normal
-            SyncAdd
-            SyncDelete
             MoveInCurSetting
-            Insert
             MoveInNewSetting
             MoveAtNewSetting
             MoveAtCurSetting
-            eNoChange
-            Unknow
-            Original
-            Copy
-            External_copy
-            Null
-            UpdateInsert
-            DeleteInsert
-            NEW_V2_0
-            OLD_V1_0
-            REGIST
-            NOT_EDIT
+            SyncAdd
+            SyncDelete
             ReplaceFirst
             DeleteFirst
             Modified
             Added
             ADDDATA
             UPDDATA
-            Overwrite
             [NEW]
+            Overwrite
             Change
             Notice
             NON
@@ -545,37 +545,31 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.Common
             Updated
             Valid
             NoModified
+            EDIT_UPDATE
+            EDIT_OVERWRITE
             MOV_INS
             MOV_UPD
             MOV
-            EDIT_UPDATE
-            EDIT_OVERWRITE
-            Move
-            eEdited
-            NOENTRY
             notEdit
             UpdateInfo
-            NoTouch
+            eEdited
+            NOENTRY
+            Unchanged
+            SAME
+            Move
             eAdd
             eUpdate
-            Unchanged
+            CREATE
+            VOID
+            NoTouch
             NoEdit
-            Create
             EditOnly
             EditAdd
             EditDelete
-            SAME
-            VOID
         End Enum
         Public Enum SendModeType
-            SmbFtpSeparate
-            SmbMode
-            FtpMode
-            Smb
-            Fax
-            DirectIP_FAX
-            copy_to_file
             none
+            copy_to_file
             copy_to_file_box
             file_to_ref
             channel
@@ -591,9 +585,15 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.Common
             win_server_ftp
             dsp_scan_to_embed
             dsp_scan_to_email
+            SmbFtpSeparate
+            SmbMode
+            FtpMode
             SendMode_FaxTx
             SendMode_Memory
             SendMode_IfaxTx
+            Smb
+            Fax
+            DirectIP_FAX
         End Enum
     End Class
 End Namespace
