@@ -1,6 +1,30 @@
 ' Stand-in for the outside assembly DRADEVIO.bt.psa.v4.DataConvertV40 (an older converter of the same product line).
 ' It holds only the members that this library calls; each builds the target object from the source by property name.
 
+Namespace DRADEVIO.bt.psa.v4.DataConvertV40.UnityToUnity.V20toV40
+    Public Class CConvertDevice
+        Public Shared Function DeviceToV40(ByVal _Device As Global.DRADEVIO.bt.psa.v2.DataObject.CDevice) As Global.DRADEVIO.bt.psa.v4.DataObjectV40.CDevice
+            Return CType(Global.Stubs.CMapByName.Fill(_Device, Nothing, GetType(Global.DRADEVIO.bt.psa.v4.DataObjectV40.CDevice)), Global.DRADEVIO.bt.psa.v4.DataObjectV40.CDevice)
+        End Function
+
+        Public Shared Function DataDataToV40(ByVal source As Global.DRADEVIO.bt.psa.v2.DataObject.Device.CDeviceData) As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.CDeviceData
+            Return CType(Global.Stubs.CMapByName.Fill(source, Nothing, GetType(Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.CDeviceData)), Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.CDeviceData)
+        End Function
+    End Class
+End Namespace
+
+Namespace DRADEVIO.bt.psa.v4.DataConvertV40.UnityToUnity.V23toV40
+    Public Class CConvertDevice
+        Public Shared Function DeviceToV40(ByVal _Device As Global.DRADEVIO.bt.psa.v2.DataObjectV23.CDevice) As Global.DRADEVIO.bt.psa.v4.DataObjectV40.CDevice
+            Return CType(Global.Stubs.CMapByName.Fill(_Device, Nothing, GetType(Global.DRADEVIO.bt.psa.v4.DataObjectV40.CDevice)), Global.DRADEVIO.bt.psa.v4.DataObjectV40.CDevice)
+        End Function
+
+        Public Shared Function DataDataToV40(ByVal source As Global.DRADEVIO.bt.psa.v2.DataObjectV23.Device.CDeviceData) As Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.CDeviceData
+            Return CType(Global.Stubs.CMapByName.Fill(source, Nothing, GetType(Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.CDeviceData)), Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.CDeviceData)
+        End Function
+    End Class
+End Namespace
+
 Namespace DRADEVIO.bt.psa.v4.DataConvertV40.UnityToUnity.V30toV40
     Public Class CConvertDevice
         Public Shared Function DeviceToV40(ByVal _Device As Global.DRADEVIO.bt.psa.v3.DataObjectV30.CDevice) As Global.DRADEVIO.bt.psa.v4.DataObjectV40.CDevice

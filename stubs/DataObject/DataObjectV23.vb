@@ -3,6 +3,12 @@
 
 Namespace DRADEVIO.bt.psa.v2.DataObjectV23
     Public Class CDevice
+        Public Property FWVersion As String
+        Public Property HostAddress As String
+        Public Property MacAddress As String
+        Public Property ModelName As String
+        Public Property SysName As String
+        Public Property SysObjectId As String
     End Class
 End Namespace
 
@@ -79,7 +85,41 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v2.DataObjectV23.Device.Common
     Public Class CEnumDefine
         Public Enum EEditFlag
-            PendingMember
+            None
+            [New]
+            [Nothing]
+            Modified
+            NewModified
+            Deleted
+            NewDeleted
+            ModifiedDeleted
+            EnableCurrentScreen
+            DisableAll
+            DisableCurrentScreen
+            DisableTopScreen
+            Hide
+            ShowWithoutGray
+            Gray
+            Add
+            Replace
+            Remove
+            Import
+            Export
+            Test
+            Delete
+            Nochange
+            Move
+            New_
+            Update
+            Requested
+            Arrival
+            eAdd
+            eNone
+            eModify
+            eDelete
+            eGroupDelete
+            eRegister
+            eRename
         End Enum
     End Class
 End Namespace

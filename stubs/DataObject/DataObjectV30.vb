@@ -416,6 +416,13 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV30.Device.Common
     Public Class CEnumDefine
         Public Enum EEditFlag
             NONE
+            Change
+            NonEdit
+            Renew
+            AlreadyRegistration
+            AsProvided
+            RegistrationNew
+            Refresh
             Add
             NoEdit
             Modify
@@ -466,22 +473,21 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV30.Device.Common
             eChange
             eDelete
             NoChange
-            READY
-            Rewrite
-            DeletePermanent
             [NEW]
+            READY
             Deleted
             Updated
             Create
             CreateSecret
             ChangeSecret
             Duplication
+            Rewrite
+            DeletePermanent
             NotEdited
             Modified
             Added
-            Change
-            AddNew
             SourceData
+            AddNew
             Edited
             NA
         End Enum

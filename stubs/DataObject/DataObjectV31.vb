@@ -496,6 +496,9 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.Common
             OLD_V1_0
             NORMAL
             NOT_EDIT
+            NoUpdate
+            Copy
+            Move
             Enable
             Disable
             NotSelect
@@ -503,9 +506,6 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.Common
             EnablePwdLock
             EnableLock
             DisablePwdLock
-            NoUpdate
-            Copy
-            Move
             CHANGE_NEED
             CREATEALL_NEED
             INVALID
@@ -534,47 +534,47 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.Common
             eEditReplace
             [DEFAULT]
             Modify
-            NON
-            [MOD]
             AddCause
             EditCause
             DeleteCauseMeNotice
+            NON
+            [MOD]
+            Reset
             EDIT_NEW
             EDIT_RESET
-            Reset
+            Added
+            Deleted
             Insert
-            Force
             NODATA
             ADDDATA
             UPDDATA
+            Changed
+            Force
             DefValue
             NoEdit
-            Alteration
+            INS_DATA
+            UPD_DATA
             Clean
             [Nothing]
             DeleteAll
-            Added
-            Deleted
-            Changed
-            INS_DATA
-            UPD_DATA
+            Alteration
             MODIFIED
             Change
             NoCheck
             DLT
         End Enum
         Public Enum SendModeType
-            NONE
-            SuFaxCompositeMode
-            SuFtpAndFaxCompoistMode
-            SuSmbAndFaxCompoistMode
+            None
             FolderPSA_Invalid
             FolderREF_Invalid
             GroupPSA_Cast
-            FaxDriver
-            BLANK
+            SuFaxCompositeMode
+            SuFtpAndFaxCompoistMode
+            SuSmbAndFaxCompoistMode
             FCode
             SipRegistration
+            FaxDriver
+            BLANK
             NONE_MODE
             FACSIMILE
             SERVER_FAX

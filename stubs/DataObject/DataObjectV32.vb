@@ -479,11 +479,18 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.Common
     Public Class CEnumDefine
         Public Enum EEditFlag
             None
-            DeleteNoEdit
+            [New]
+            [Nothing]
+            Modified
+            NewModified
+            Deleted
+            NewDeleted
+            ModifiedDeleted
             Add
             NoEdit
             Modify
             DeleteAdd
+            DeleteNoEdit
             Delete
             Conflict
             All
@@ -513,8 +520,6 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.Common
             MEMORY_RELEASE_NEED
             FORMAT_NEED
             UPDATE_NEED
-            Copy
-            Work
             Edit
             Read
             Clear
@@ -522,10 +527,18 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.Common
             ResetAll
             Hide
             Addition
+            Copy
             Move
+            Work
             Unknow
             Original
             External_copy
+            NotEdited
+            NotSetValue
+            NotGetValue
+            Edited
+            Unknown
+            NotInstalledOption
             eEdit
             eNone
             eNew
@@ -533,12 +546,6 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.Common
             eInherit
             eCancel
             eReplace
-            NotEdited
-            NotSetValue
-            NotGetValue
-            Edited
-            Unknown
-            NotInstalledOption
             NoItem
             eMove
             eNoChange
@@ -549,40 +556,37 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV32.Device.Common
             post_insert
             put_update
             updated
-            deleted
             AddNew
-            Modified
             REPLACED
+            ExceptionDelete
             NULL
             UPDATE_CONVERT
-            ExceptionDelete
             Canceled
             Created
-            [Nothing]
             Appended
             INSERT
+            Add_
             eAddition
             eUpdate
-            Add_
             CREATE
         End Enum
         Public Enum SendModeType
-            PCScanLanMode
-            AuthFTPTrn
-            SMBTrn
             SmtpForTwain
             SmtpForThirdParty
             SmtpForScanToMe
             CheckerWithSavedRules
-            Fax
-            SipFax
-            IPAddressFax
+            PCScanLanMode
+            AuthFTPTrn
+            SMBTrn
             App
             NotUseable
             LinkScan
             GROUP
             RELAYLOGIN
             RELAYSEARCH
+            Fax
+            SipFax
+            IPAddressFax
         End Enum
     End Class
 End Namespace

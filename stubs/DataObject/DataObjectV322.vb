@@ -482,6 +482,13 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV322.Device.Common
     Public Class CEnumDefine
         Public Enum EEditFlag
             None
+            EnableCurrentScreen
+            DisableAll
+            DisableCurrentScreen
+            DisableTopScreen
+            Hide
+            ShowWithoutGray
+            Gray
             ModAddDel
             [Mod]
             DbClear
@@ -491,6 +498,11 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV322.Device.Common
             Add
             alreadyReSetAtDeviceCopy
             changed
+            No
+            Remove
+            Replace
+            [Select]
+            Update
             WRITE
             DONE
             EDITTING
@@ -498,11 +510,6 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV322.Device.Common
             REGIST
             SET_TO_DEVICE
             UNDEFINED
-            No
-            Remove
-            Replace
-            [Select]
-            Update
             Default_
             Delete
             Registration
@@ -550,8 +557,8 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV322.Device.Common
             Cleared
             Modify
             UPDATEINCLUDE
-            Rewrite
             NoChange
+            Rewrite
             [NEW]
             NON
             Alteration
@@ -561,22 +568,22 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV322.Device.Common
             eMODIFY
             eDELETE
             [Nothing]
-            Complete
             New_
+            Complete
             Invalid
+            DeleteRecoverable
             Created
             Modified
-            DeleteRecoverable
             EditOnly
             EditAdd
         End Enum
         Public Enum SendModeType
-            Broadcast
-            Util
-            DB
             LDAP
             BOX
             FXO
+            Broadcast
+            Util
+            DB
             NETWORK_FAX
             INTERNET_FAX
             IP_ADDRESS_FAX

@@ -484,19 +484,24 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.Common
     Public Class CEnumDefine
         Public Enum EEditFlag
-            NONE
-            INIT
-            [DEFAULT]
-            EDIT
-            ADD
-            DELETE
-            Authorality
+            None
+            Add
+            Replace
+            Remove
+            Import
+            Export
+            Test
             SUBSTITUTED
             [NEW]
             RESTORE_OVERWRITED
             NOEDIT
             DELETED
             SWITCH
+            INIT
+            [DEFAULT]
+            EDIT
+            DELETE
+            Authorality
             UPDATE_FLAG
             ENTRY_FLAG
             EDIT_FLAG
@@ -505,44 +510,44 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.Common
             NO_UPDATE_FLAG
             eCREATE
             eDELETE
+            Unknown
             Change
             Del
-            Unknown
             Initialize
             Multiple
+            Bypass
+            Update
+            Copy
+            Work
             DefaultValue
             Modify
             ModifyImportData
             ModifyUserSpecified
             ModifyFlagOnly
             FactoryDefault
-            Bypass
-            Update
-            Copy
-            Work
+            EDITADDDELETE
+            EDITADD
+            EDITDELETE
+            ADDDELETE
             NotEdited
             NotSetValue
             NotGetValue
             Edited
             NotInstalledOption
-            EDITADDDELETE
-            EDITADD
-            EDITDELETE
-            ADDDELETE
             SendOnly
             Added
             Updated
             Cleared
-            Insert
-            MoveInNewSetting
-            MoveInCurSetting
-            MoveAtNewSetting
-            MoveAtCurSetting
             [Nothing]
             Modified
             Password
             Deleting
             Loading
+            Insert
+            MoveInNewSetting
+            MoveInCurSetting
+            MoveAtNewSetting
+            MoveAtCurSetting
             DELETE_RECORD
             UPDATE_RECORD
             eAdd
@@ -550,46 +555,46 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.Common
             CHANGED
             AddCause
             EditCause
+            ReUseAdd
             EDIT_EDIT
             EDIT_NEW
-            ReUseAdd
             All
-            ADD_REQUEST
             Valid
+            Empty
+            SystemEmpty
+            INS
+            UPD
+            ADD_REQUEST
+            Invalid
             UNSET
             NoChange
             NoCheck
-            Invalid
-            Empty
-            SystemEmpty
-            DSBL_ENBL
-            UPD
+            None_
+            Add_
             eAddition
             eUpdate
             eNone
-            Normal
+            DSBL_ENBL
+            NoSet
             EDIT_NONE
             EDIT_INSERT
             EDIT_UPDATE
-            None_
-            Add_
-            INS
             InsertInfo
             notEdit
             UpdateInfo
+            Normal
             eEdited
             eOld
             eNew
-            NoSet
         End Enum
         Public Enum SendModeType
+            FaxOrIFaxMode_
+            PcDelivery_
+            U3Delivery
             [NOTHING]
             SMB_BOX_IFAX
             SMB_BOX
             IPADDRESSFAX_NOTIFICATION
-            FaxOrIFaxMode_
-            PcDelivery_
-            U3Delivery
             EmailWCS
             FtpWCS
             SmbWCS
@@ -598,9 +603,6 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.Common
             FtpMetro
             SmbMetro
             FaxUNKNOWN
-            FaxMode
-            IPAddressFaxMode
-            SipFaxMode
             Box
             Print
             Program
@@ -609,6 +611,9 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.Common
             SipFax
             IPAddressFax
             WebDav
+            FaxMode
+            IPAddressFaxMode
+            SipFaxMode
         End Enum
     End Class
 End Namespace
@@ -652,12 +657,12 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth
         Public Property TargetTrackType As String
         Public Property TrackID As String
         Public Property TrackName As String
+        Public Property IconID As String
         Public Property FunctionLimit As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CFunctionLimit
         Public Property TotalPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CTotalPrint
         Public Property BwPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CBwPrint
         Public Property ColorPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CColorPrint
         Public Property ColorSend As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CColorSend
-        Public Property IconID As String
     End Class
 
     Public Class CTrackInfo
@@ -770,13 +775,13 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter
         Public Property TargetTrackType As String
         Public Property TrackID As String
         Public Property TrackName As String
+        Public Property IconID As String
         Public Property FunctionLimit As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CFunctionLimit
         Public Property TotalPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CTotalPrint
         Public Property BwPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CBwPrint
         Public Property ColorPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CColorPrint
         Public Property ColorSend As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CColorSend
         Public Property BoxNumberLimit As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CBoxNumberLimit
-        Public Property IconID As String
         Public Property ReferLicence As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.Address.Parameter.CReferLicence
         Public Property CardAuthData As String
     End Class

@@ -82,9 +82,9 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address
         Public Property IfaxMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CIfaxMode
         Public Property SipFaxMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CSipFaxMode
         Public Property IPAddressFaxMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CIPAddressFaxMode
+        Public Property WebDavMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CWebDavMode
         Public Property AbbrNo As String
         Public Property GroupAbbrNo As String
-        Public Property WebDavMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CWebDavMode
         Public Property SmimeSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CSmimeSetting
         Public Property SmimeData As String
     End Class
@@ -95,11 +95,11 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address
     End Class
 
     Public Class CCapability
-        Public Property IsIfaxCapability As String
+        Public Property IfaxCapability As String
         Public Property ResolutionCapability As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CResolutionCapability
         Public Property PaperCapability As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CPaperCapability
         Public Property Compression As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CCompression
-        Public Property IfaxCapability As String
+        Public Property IsIfaxCapability As String
     End Class
 
     Public Class CCommLine
@@ -254,16 +254,16 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address
     End Class
 
     Public Class CResolutionCapability
-        Public Property Resol200_100 As String
-        Public Property Resol200_200 As String
-        Public Property Resol300_300 As String
-        Public Property Resol400_400 As String
-        Public Property Resol600_600 As String
         Public Property IsResol200_100 As Boolean
         Public Property IsResol200_200 As Boolean
         Public Property IsResol300_300 As Boolean
         Public Property IsResol400_400 As Boolean
         Public Property IsResol600_600 As Boolean
+        Public Property Resol200_100 As String
+        Public Property Resol200_200 As String
+        Public Property Resol300_300 As String
+        Public Property Resol400_400 As String
+        Public Property Resol600_600 As String
     End Class
 
     Public Class CSendConfiguration
@@ -358,8 +358,8 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.Parameter
     End Class
 
     Public Class CReferLicence
-        Public Property UseReferLicence As String
         Public Property ReferPossibleLevel As String
+        Public Property UseReferLicence As String
         Public Property ReferGroupNo As String
         Public Property ReferLevelSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.Parameter.CReferLevelSetting
         Public Property ReferGroupSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.Parameter.CReferGroupSetting
@@ -479,52 +479,50 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common
     Public Class CEnumDefine
         Public Enum EEditFlag
             None
+            Delete
+            Nochange
+            Move
+            New_
+            Update
+            Requested
+            Arrival
             Unkown
             Add
-            Update
             DeviceOnly
             DbOnly
             UpdateFailed
-            Disable
-            Delete
-            Show
-            Cancel
-            STRIDSET
-            Modify
             [NEW]
             RESTORE_OVERWRITED
             NOEDIT
             SUBSTITUTED
             DELETED
             SWITCH
+            Show
+            Cancel
+            Disable
+            STRIDSET
+            Modify
             No
             Remove
             Replace
             [Select]
-            Edit
-            Del
-            AddEditSkip
-            AddDeleteSkip
-            EditDeleteSkip
-            AddEditDeleteSkip
             [DEFAULT]
             HIDDEN
             RESTRICTION
             UNEDITABLE_BUT_MODIFYABLE
             UNEDITABLE
+            AddDeleteSkip
+            Edit
+            Del
+            AddEditSkip
+            EditDeleteSkip
+            AddEditDeleteSkip
             Enable
             NotSelect
             DisableLock
             EnablePwdLock
             EnableLock
             DisablePwdLock
-            Edit_flag_blank_otherTab
-            Edit_flag_edit_noEmptyValue
-            Edit_flag_edit_noFullValue
-            Edit_flag_edit_secure
-            Edit_flag_init
-            Edit_flag_none
-            Edit_flag_add
             All
             Terminal
             Resource
@@ -532,12 +530,17 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common
             Connection
             Freetext
             Operation
-            Nochange
+            Edit_flag_blank_otherTab
+            Edit_flag_edit_noEmptyValue
+            Edit_flag_edit_noFullValue
+            Edit_flag_edit_secure
+            Edit_flag_init
+            Edit_flag_none
+            Edit_flag_add
             ClearPassword
             Addition
             Hide
             Copy
-            Move
             [Nothing]
             Modified
             Password
@@ -546,9 +549,6 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common
             Original
             Origin
             Append
-            Updated
-            Change
-            ChangeSecret
             NEW_RECORD
             UPDATE_RECORD
             eAdd
@@ -558,6 +558,9 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common
             FORCE_CHANGED
             Undefined
             Sent
+            Updated
+            Change
+            ChangeSecret
             Execute
             post_delete
             INS_DATA

@@ -467,6 +467,13 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.Common
     Public Class CEnumDefine
         Public Enum EEditFlag
             None
+            eAdd
+            eNone
+            eModify
+            eDelete
+            eGroupDelete
+            eRegister
+            eRename
             DeviceOnly
             Unkown
             Add
@@ -497,6 +504,12 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.Common
             ModifyUserSpecified
             ModifyFlagOnly
             FactoryDefault
+            eNoChange
+            eNew
+            Unknow
+            Original
+            Copy
+            External_copy
             EDITFLAG_ADD
             EDITFLAG_EDIT
             EDITFLAG_DELETE
@@ -504,18 +517,16 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.Common
             EDITFLAG_COPY
             EDITFLAG_RESTORE
             EDITFLAG_UNUSED
-            eNoChange
-            eNew
-            Unknow
-            Original
-            Copy
-            External_copy
             eEdit
-            eNone
-            eDelete
             eInherit
             eCancel
             eReplace
+            MoveInCurSetting
+            MoveInNewSetting
+            MoveAtNewSetting
+            MoveAtCurSetting
+            SyncAdd
+            SyncDelete
             EDIT_ADD
             EDIT_DELETE
             EDIT_DISP
@@ -523,12 +534,6 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.Common
             EDIT_NONE
             EDIT_NONE_DISP
             EDIT_PINOK_DISP
-            MoveInCurSetting
-            MoveInNewSetting
-            MoveAtNewSetting
-            MoveAtCurSetting
-            SyncAdd
-            SyncDelete
             ReplaceFirst
             DeleteFirst
             Modified
@@ -537,38 +542,46 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.Common
             UPDDATA
             [NEW]
             Overwrite
-            Change
-            Notice
             NON
-            Edited
-            Appended
             Updated
+            Change
             Valid
             NoModified
-            EDIT_UPDATE
-            EDIT_OVERWRITE
             MOV_INS
             MOV_UPD
             MOV
-            notEdit
-            UpdateInfo
-            eEdited
-            NOENTRY
-            Unchanged
-            SAME
             Move
-            eAdd
-            eUpdate
-            CREATE
-            VOID
             NoTouch
-            NoEdit
+            Notice
+            Edited
+            Appended
             EditOnly
             EditAdd
             EditDelete
+            SAME
+            EDIT_UPDATE
+            EDIT_OVERWRITE
+            CREATE
+            VOID
+            NOENTRY
+            notEdit
+            UpdateInfo
+            eUpdate
+            Unchanged
+            NoEdit
+            eEdited
         End Enum
         Public Enum SendModeType
             none
+            SmbFtpSeparate
+            SmbMode
+            FtpMode
+            Smb
+            Fax
+            DirectIP_FAX
+            SendMode_FaxTx
+            SendMode_Memory
+            SendMode_IfaxTx
             copy_to_file
             copy_to_file_box
             file_to_ref
@@ -585,15 +598,6 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.Common
             win_server_ftp
             dsp_scan_to_embed
             dsp_scan_to_email
-            SmbFtpSeparate
-            SmbMode
-            FtpMode
-            SendMode_FaxTx
-            SendMode_Memory
-            SendMode_IfaxTx
-            Smb
-            Fax
-            DirectIP_FAX
         End Enum
     End Class
 End Namespace

@@ -4,7 +4,10 @@ Namespace V20toV30.DeviceManagementInfo
                                            ByRef dest As DRADEVIO.bt.psa.v3.BackupV30.MfpData.DeviceManagement.CBackupDeviceManagementInfo) _
                                            As DRADEVIO.bt.psa.v3.BackupV30.MfpData.DeviceManagement.CBackupDeviceManagementInfo
 
-            Return Nothing
+            If dest Is Nothing Then
+                dest = New DRADEVIO.bt.psa.v3.BackupV30.MfpData.DeviceManagement.CBackupDeviceManagementInfo()
+            End If
+            Return dest
 
         End Function
     End Class

@@ -13,7 +13,22 @@ Namespace V20toV32.Common
         ''' </returns>
         Public Shared Function GetEditFlag(ByVal objEditFlag As DRADEVIO.bt.psa.v2.DataObject.Device.Common.CEnumDefine.EEditFlag) As EEditFlag
             Try
-
+                Select Case objEditFlag
+                Case DRADEVIO.bt.psa.v2.DataObject.Device.Common.CEnumDefine.EEditFlag.[New]
+                    Return EEditFlag.[New]
+                Case DRADEVIO.bt.psa.v2.DataObject.Device.Common.CEnumDefine.EEditFlag.[Nothing]
+                    Return EEditFlag.[Nothing]
+                Case DRADEVIO.bt.psa.v2.DataObject.Device.Common.CEnumDefine.EEditFlag.Modified
+                    Return EEditFlag.Modified
+                Case DRADEVIO.bt.psa.v2.DataObject.Device.Common.CEnumDefine.EEditFlag.NewModified
+                    Return EEditFlag.NewModified
+                Case DRADEVIO.bt.psa.v2.DataObject.Device.Common.CEnumDefine.EEditFlag.Deleted
+                    Return EEditFlag.Deleted
+                Case DRADEVIO.bt.psa.v2.DataObject.Device.Common.CEnumDefine.EEditFlag.NewDeleted
+                    Return EEditFlag.NewDeleted
+                Case DRADEVIO.bt.psa.v2.DataObject.Device.Common.CEnumDefine.EEditFlag.ModifiedDeleted
+                    Return EEditFlag.ModifiedDeleted
+                End Select
             Catch ex As Exception
                 ' A bare Throw rethrows with the original stack trace.
                 Throw

@@ -1,5 +1,5 @@
-Imports v2 = DRADEVIO.bt.psa.v2.DataObjectV23.Device.Address
-Imports v3 = DRADEVIO.bt.psa.v3.DataObjectV32.Device.Address
+Imports v23 = DRADEVIO.bt.psa.v2.DataObjectV23.Device.Address
+Imports v32 = DRADEVIO.bt.psa.v3.DataObjectV32.Device.Address
 
 Namespace V23toV32.Address
 ''' <summary>
@@ -15,7 +15,7 @@ Public Class CAbbr
     ''' </summary>
     ''' <returns>新しい項目コレクション</returns>
     ''' <remarks>失敗時にはNOTHINGが返ります</remarks>
-    Public Overloads Shared Function CreateCollection(ByVal sourceList As v2.CAbbrCollection) As v3.CAbbrCollection
+    Public Overloads Shared Function CreateCollection(ByVal sourceList As v23.CAbbrCollection) As v32.CAbbrCollection
 
         ' The inner call runs first. Its result, Nothing included, is handed on without a check
         ' here.
@@ -31,8 +31,8 @@ Public Class CAbbr
     ''' <param name="intStartIndex">この項目（INDEX:identifier）以降を複製する</param>
     ''' <returns>追加された数</returns>
     ''' <remarks>-1がエラー</remarks>
-    Public Overloads Shared Function MoveCollection(ByVal sourceList As v2.CAbbrCollection, _
-                            ByRef destList As v3.CAbbrCollection, ByVal intStartIndex As Integer) As Integer
+    Public Overloads Shared Function MoveCollection(ByVal sourceList As v23.CAbbrCollection, _
+                            ByRef destList As v32.CAbbrCollection, ByVal intStartIndex As Integer) As Integer
 
         ' The whole source is converted to V30 before intStartIndex is applied. The count or -1
         ' comes from the V30 to V32 step.
@@ -48,7 +48,7 @@ Public Class CAbbr
     ''' <param name="dest">その時点で存在するデータ、コリククションの終端</param>
     ''' <returns>新しいデータ</returns>
     ''' <remarks></remarks>
-    Public Overloads Shared Function ConvertItem(ByVal source As v2.CAbbr, ByRef dest As v3.CAbbr) As v3.CAbbr
+    Public Overloads Shared Function ConvertItem(ByVal source As v23.CAbbr, ByRef dest As v32.CAbbr) As v32.CAbbr
 
         ' The first step gets Nothing, so dest is only read or replaced by the V30 to V32 step.
         Return DataConvertV401.UnityToUnity.V30toV32.Address.CAbbr.ConvertItem( _

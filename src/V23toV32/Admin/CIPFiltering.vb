@@ -1,5 +1,5 @@
-Imports v2 = DRADEVIO.bt.psa.v2.DataObjectV23.Device.AdminSetting.Network
-Imports v3 = DRADEVIO.bt.psa.v3.DataObjectV32.Device.AdminSetting.Network
+Imports v23 = DRADEVIO.bt.psa.v2.DataObjectV23.Device.AdminSetting.Network
+Imports v32 = DRADEVIO.bt.psa.v3.DataObjectV32.Device.AdminSetting.Network
 Imports v30 = DRADEVIO.bt.psa.v3.DataObjectV32.Device.AdminSetting.Network.Parameter
 
 Namespace V23toV32.Admin
@@ -9,8 +9,8 @@ Namespace V23toV32.Admin
 Public Class CIPFiltering
 
 
-    Public Overloads Shared Function ConvertItem(ByVal source As v2.CIPFiltering, _
-                                   ByRef dest As v3.CIPFiltering) As v3.CIPFiltering
+    Public Overloads Shared Function ConvertItem(ByVal source As v23.CIPFiltering, _
+                                   ByRef dest As v32.CIPFiltering) As v32.CIPFiltering
         ' The V30 object is built fresh. Only the final step receives dest.
         Return DataConvertV401.UnityToUnity.V30toV32.Admin.CIPFiltering.ConvertItem(DataConvertV401.UnityToUnity.V23toV30.Admin.CIPFiltering.ConvertItem(source, Nothing), dest)
     End Function
@@ -18,7 +18,7 @@ Public Class CIPFiltering
     ''' <summary>
     ''' Address ranges take the same two steps and have no destination object.
     ''' </summary>
-    Public Overloads Shared Function ConvertList(ByVal source As v2.Parameter.CFilteringAddressRange) As v3.Parameter.CFilteringAddressRange
+    Public Overloads Shared Function ConvertList(ByVal source As v23.Parameter.CFilteringAddressRange) As v32.Parameter.CFilteringAddressRange
         Return DataConvertV401.UnityToUnity.V30toV32.Admin.CIPFiltering.ConvertList(DataConvertV401.UnityToUnity.V23toV30.Admin.CIPFiltering.ConvertList(source))
     End Function
 

@@ -1,5 +1,5 @@
-Imports v2 = DRADEVIO.bt.psa.v2.DataObjectV23.Device.AdminSetting.Permanent
-Imports v3 = DRADEVIO.bt.psa.v3.DataObjectV32.Device.AdminSetting.Permanent
+Imports v23 = DRADEVIO.bt.psa.v2.DataObjectV23.Device.AdminSetting.Permanent
+Imports v32 = DRADEVIO.bt.psa.v3.DataObjectV32.Device.AdminSetting.Permanent
 Imports v30 = DRADEVIO.bt.psa.v3.DataObjectV32.Device.AdminSetting.Permanent.Parameter
 Imports v2C = DRADEVIO.bt.psa.v2.DataObjectV23.Device.AdminSetting.Permanent.Parameter
 
@@ -9,8 +9,8 @@ Namespace V23toV32.Admin
 ''' at the V32 parameter namespace.
 ''' </summary>
 Public Class CWeeklyTimer
-    Public Overloads Shared Function ConvertItem(ByVal source As v2.CWeeklyTimer, _
-                        ByRef dest As v3.CWeeklyTimer) As v3.CWeeklyTimer
+    Public Overloads Shared Function ConvertItem(ByVal source As v23.CWeeklyTimer, _
+                        ByRef dest As v32.CWeeklyTimer) As v32.CWeeklyTimer
 
         ' The intermediate V30 timer is built from Nothing. The caller's dest reaches only the V30
         ' to V32 step.

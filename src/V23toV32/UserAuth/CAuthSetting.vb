@@ -1,5 +1,5 @@
-Imports v2 = DRADEVIO.bt.psa.v2.DataObjectV23.Device.UserAuth
-Imports v3 = DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth
+Imports v23 = DRADEVIO.bt.psa.v2.DataObjectV23.Device.UserAuth
+Imports v32 = DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth
 
 Namespace V23toV32.UserAuth
 ''' <summary>
@@ -16,15 +16,15 @@ Public Class CAuthSetting
     ''' <param name="dest">変換先</param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Overloads Shared Function ConvertItem(ByVal source As v2.CAuthSetting, _
-                 ByRef dest As v3.CAuthSetting) As v3.CAuthSetting
+    Public Overloads Shared Function ConvertItem(ByVal source As v23.CAuthSetting, _
+                 ByRef dest As v32.CAuthSetting) As v32.CAuthSetting
         ' The V30 object is built from Nothing. dest is used only by the V30 to V32 step.
         Return DataConvertV401.UnityToUnity.V30toV32.UserAuth.CAuthSetting.ConvertItem( _
                             DataConvertV401.UnityToUnity.V23toV30.UserAuth.CAuthSetting.ConvertItem(source, Nothing), dest)
     End Function
 
-    Public Shared Function ConvertList(ByVal source As v2.Parameter.CActiveDirectoryDomainInfo, _
-                ByRef dest As v3.Parameter.CActiveDirectoryDomainInfo) As v3.Parameter.CActiveDirectoryDomainInfo
+    Public Shared Function ConvertList(ByVal source As v23.Parameter.CActiveDirectoryDomainInfo, _
+                ByRef dest As v32.Parameter.CActiveDirectoryDomainInfo) As v32.Parameter.CActiveDirectoryDomainInfo
 
         ' Active Directory domain info takes the same route. The first step gets Nothing as its
         ' destination.

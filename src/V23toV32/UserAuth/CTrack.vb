@@ -1,5 +1,5 @@
-Imports v2 = DRADEVIO.bt.psa.v2.DataObjectV23.Device.UserAuth
-Imports v3 = DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth
+Imports v23 = DRADEVIO.bt.psa.v2.DataObjectV23.Device.UserAuth
+Imports v32 = DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth
 Imports v30 = DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.Parameter
 
 Namespace V23toV32.UserAuth
@@ -13,7 +13,7 @@ Public Class CTrack
 #Region "コンバートVer2３→Ver３０"
 
     Public Overloads Shared Function CreateCollection( _
-    ByVal sourceList As v2.CTrackInfoCollection) As v3.CTrackInfoCollection
+    ByVal sourceList As v23.CTrackInfoCollection) As v32.CTrackInfoCollection
 
         ' The V30 collection from the first step is passed on unchecked. The V32 collection comes
         ' only from the second step.
@@ -22,8 +22,8 @@ Public Class CTrack
 
     End Function
 
-    Public Overloads Shared Function MoveCollection(ByVal sourceList As v2.CTrackInfoCollection, _
-         ByRef destList As v3.CTrackInfoCollection, ByVal intStartIndex As Integer) As Integer
+    Public Overloads Shared Function MoveCollection(ByVal sourceList As v23.CTrackInfoCollection, _
+         ByRef destList As v32.CTrackInfoCollection, ByVal intStartIndex As Integer) As Integer
 
         ' The whole source list is converted to V30 before intStartIndex is applied. The moved
         ' items and the returned count come from the V30 to V32 step.
@@ -39,8 +39,8 @@ Public Class CTrack
     ''' <param name="dest">変換先（最後の項目）</param>
     ''' <returns>コレクションの最終行</returns>
     ''' <remarks>30で終端から何行書き込んだかを返す</remarks>
-    Public Overloads Shared Function ConvertItem(ByVal source As v2.CTrackInfo, _
-            ByVal dest As v3.CTrackInfo) As v3.CTrackInfo
+    Public Overloads Shared Function ConvertItem(ByVal source As v23.CTrackInfo, _
+            ByVal dest As v32.CTrackInfo) As v32.CTrackInfo
 
         ' The first step always starts from Nothing. The caller's dest, taken ByVal here, reaches
         ' only the second step, which returns the result.
@@ -57,7 +57,7 @@ Public Class CTrack
     ''' <param name="dest">変換先</param>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Overloads Shared Function ConvertTrackSetting(ByVal source As v2.Parameter.CTrackSetting, _
+    Public Overloads Shared Function ConvertTrackSetting(ByVal source As v23.Parameter.CTrackSetting, _
                  ByRef dest As v30.CTrackSetting) As v30.CTrackSetting
         ' Department settings follow the same two steps. dest goes to the second step only.
         Return DataConvertV401.UnityToUnity.V30toV32.UserAuth.CTrack.ConvertTrackSetting( _
@@ -67,7 +67,7 @@ Public Class CTrack
 
 #End Region
 
-    Public Overloads Shared Function ConvertTypeCounter(ByVal source As v2.Parameter.CTypeCounter, _
+    Public Overloads Shared Function ConvertTypeCounter(ByVal source As v23.Parameter.CTypeCounter, _
         ByRef dest As v30.CTypeCounter) As v30.CTypeCounter
 
         ' Counters by type start as a fresh V30 object. dest is applied in the V30 to V32 step.
@@ -76,7 +76,7 @@ Public Class CTrack
 
     End Function
 
-    Public Overloads Shared Function ConvertSizeCounter(ByVal source As v2.Parameter.CSizeCounter, _
+    Public Overloads Shared Function ConvertSizeCounter(ByVal source As v23.Parameter.CSizeCounter, _
         ByRef dest As v30.CSizeCounter) As v30.CSizeCounter
 
         ' Counters by size start as a fresh V30 object. dest is applied in the V30 to V32 step.
