@@ -49,6 +49,30 @@ Namespace DRADEVIO.bt.psa.v4.DataConvertV322.UnityToUnity.V31toV322
     End Class
 End Namespace
 
+Namespace DRADEVIO.bt.psa.v4.DataConvertV322.UnityToUnity.V322toV20
+    Public Class CConvertDevice
+        Public Shared Function DeviceToV20(ByVal _Device As Global.DRADEVIO.bt.psa.v4.DataObjectV322.CDevice) As Global.DRADEVIO.bt.psa.v2.DataObject.CDevice
+            Return CType(Global.Stubs.CMapByName.Fill(_Device, Nothing, GetType(Global.DRADEVIO.bt.psa.v2.DataObject.CDevice)), Global.DRADEVIO.bt.psa.v2.DataObject.CDevice)
+        End Function
+
+        Public Shared Function DataDataToV20(ByVal source As Global.DRADEVIO.bt.psa.v4.DataObjectV322.Device.CDeviceData) As Global.DRADEVIO.bt.psa.v2.DataObject.Device.CDeviceData
+            Return CType(Global.Stubs.CMapByName.Fill(source, Nothing, GetType(Global.DRADEVIO.bt.psa.v2.DataObject.Device.CDeviceData)), Global.DRADEVIO.bt.psa.v2.DataObject.Device.CDeviceData)
+        End Function
+    End Class
+End Namespace
+
+Namespace DRADEVIO.bt.psa.v4.DataConvertV322.UnityToUnity.V322toV23
+    Public Class CConvertDevice
+        Public Shared Function DeviceToV23(ByVal _Device As Global.DRADEVIO.bt.psa.v4.DataObjectV322.CDevice) As Global.DRADEVIO.bt.psa.v2.DataObjectV23.CDevice
+            Return CType(Global.Stubs.CMapByName.Fill(_Device, Nothing, GetType(Global.DRADEVIO.bt.psa.v2.DataObjectV23.CDevice)), Global.DRADEVIO.bt.psa.v2.DataObjectV23.CDevice)
+        End Function
+
+        Public Shared Function DataDataToV23(ByVal source As Global.DRADEVIO.bt.psa.v4.DataObjectV322.Device.CDeviceData) As Global.DRADEVIO.bt.psa.v2.DataObjectV23.Device.CDeviceData
+            Return CType(Global.Stubs.CMapByName.Fill(source, Nothing, GetType(Global.DRADEVIO.bt.psa.v2.DataObjectV23.Device.CDeviceData)), Global.DRADEVIO.bt.psa.v2.DataObjectV23.Device.CDeviceData)
+        End Function
+    End Class
+End Namespace
+
 Namespace DRADEVIO.bt.psa.v4.DataConvertV322.UnityToUnity.V322toV30
     Public Class CConvertDevice
         Public Shared Function DeviceToV30(ByVal _Device As Global.DRADEVIO.bt.psa.v4.DataObjectV322.CDevice) As Global.DRADEVIO.bt.psa.v3.DataObjectV30.CDevice

@@ -120,6 +120,13 @@ Namespace DRADEVIO.bt.psa.v2.DataObjectV23.Device.Common
             eGroupDelete
             eRegister
             eRename
+            Change
+            NonEdit
+            Renew
+            AlreadyRegistration
+            AsProvided
+            RegistrationNew
+            Refresh
         End Enum
     End Class
 End Namespace

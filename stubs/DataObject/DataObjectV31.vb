@@ -543,7 +543,6 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.Common
             EDIT_NEW
             EDIT_RESET
             Added
-            Deleted
             Insert
             NODATA
             ADDDATA
@@ -562,6 +561,7 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.Common
             Change
             NoCheck
             DLT
+            DELETED
         End Enum
         Public Enum SendModeType
             None

@@ -657,12 +657,12 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth
         Public Property TargetTrackType As String
         Public Property TrackID As String
         Public Property TrackName As String
-        Public Property IconID As String
         Public Property FunctionLimit As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CFunctionLimit
         Public Property TotalPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CTotalPrint
         Public Property BwPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CBwPrint
         Public Property ColorPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CColorPrint
         Public Property ColorSend As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CColorSend
+        Public Property IconID As String
     End Class
 
     Public Class CTrackInfo
@@ -775,13 +775,13 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter
         Public Property TargetTrackType As String
         Public Property TrackID As String
         Public Property TrackName As String
-        Public Property IconID As String
         Public Property FunctionLimit As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CFunctionLimit
         Public Property TotalPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CTotalPrint
         Public Property BwPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CBwPrint
         Public Property ColorPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CColorPrint
         Public Property ColorSend As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CColorSend
         Public Property BoxNumberLimit As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CBoxNumberLimit
+        Public Property IconID As String
         Public Property ReferLicence As New Global.DRADEVIO.bt.psa.v4.DataObjectV34.Device.Address.Parameter.CReferLicence
         Public Property CardAuthData As String
     End Class

@@ -82,9 +82,9 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address
         Public Property IfaxMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CIfaxMode
         Public Property SipFaxMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CSipFaxMode
         Public Property IPAddressFaxMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CIPAddressFaxMode
-        Public Property WebDavMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CWebDavMode
         Public Property AbbrNo As String
         Public Property GroupAbbrNo As String
+        Public Property WebDavMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CWebDavMode
         Public Property SmimeSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.CSmimeSetting
         Public Property SmimeData As String
     End Class
@@ -254,16 +254,16 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address
     End Class
 
     Public Class CResolutionCapability
-        Public Property IsResol200_100 As Boolean
-        Public Property IsResol200_200 As Boolean
-        Public Property IsResol300_300 As Boolean
-        Public Property IsResol400_400 As Boolean
-        Public Property IsResol600_600 As Boolean
         Public Property Resol200_100 As String
         Public Property Resol200_200 As String
         Public Property Resol300_300 As String
         Public Property Resol400_400 As String
         Public Property Resol600_600 As String
+        Public Property IsResol200_100 As Boolean
+        Public Property IsResol200_200 As Boolean
+        Public Property IsResol300_300 As Boolean
+        Public Property IsResol400_400 As Boolean
+        Public Property IsResol600_600 As Boolean
     End Class
 
     Public Class CSendConfiguration
@@ -358,8 +358,8 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.Parameter
     End Class
 
     Public Class CReferLicence
-        Public Property ReferPossibleLevel As String
         Public Property UseReferLicence As String
+        Public Property ReferPossibleLevel As String
         Public Property ReferGroupNo As String
         Public Property ReferLevelSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.Parameter.CReferLevelSetting
         Public Property ReferGroupSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.Address.Parameter.CReferGroupSetting
@@ -420,6 +420,9 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.AdminSetting.Permanent
         Public Property LunchTime As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.AdminSetting.Permanent.Parameter.CLunchTime
         Public Property OverTime As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.AdminSetting.Permanent.Parameter.COverTime
         Public Property Permission As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.AdminSetting.Permanent.CPermission
+    End Class
+
+    Public Class CWeeklyTimerSetting
     End Class
 End Namespace
 
@@ -595,14 +598,14 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth
     Public Class CAuthMode
         Public Property AuthType As String
-        Public Property ListOn As String
-        Public Property AssignedAuthUser As String
-        Public Property PublicUser As String
-        Public Property BoxAdmin As String
-        Public Property ServerSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CServerSetting
         Public Property IsListOn As Boolean
+        Public Property AssignedAuthUser As String
         Public Property IsPublicUser As Boolean
         Public Property IsBoxAdmin As Boolean
+        Public Property ServerSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CServerSetting
+        Public Property ListOn As String
+        Public Property PublicUser As String
+        Public Property BoxAdmin As String
     End Class
 
     Public Class CAuthSetting
@@ -615,10 +618,10 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth
 
     Public Class CCommonMode
         Public Property LimitAction As String
-        Public Property NoAuthPrintOn As String
-        Public Property NoAuthPullScanOn As String
         Public Property IsNoAuthPrintOn As Boolean
         Public Property IsNoAuthPullScanOn As Boolean
+        Public Property NoAuthPrintOn As String
+        Public Property NoAuthPullScanOn As String
     End Class
 
     Public Class CPublicUserSetting
@@ -631,12 +634,12 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth
         Public Property TargetTrackType As String
         Public Property TrackID As String
         Public Property TrackName As String
-        Public Property IconID As String
         Public Property FunctionLimit As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CFunctionLimit
         Public Property TotalPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CTotalPrint
         Public Property BwPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CBwPrint
         Public Property ColorPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CColorPrint
         Public Property ColorSend As New Global.DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CColorSend
+        Public Property IconID As String
     End Class
 
     Public Class CTrackInfo

@@ -95,9 +95,9 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address
         Public Property IfaxMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CIfaxMode
         Public Property SipFaxMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CSipFaxMode
         Public Property IPAddressFaxMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CIPAddressFaxMode
-        Public Property WebDavMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CWebDavMode
         Public Property AbbrNo As String
         Public Property GroupAbbrNo As String
+        Public Property WebDavMode As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CWebDavMode
         Public Property SmimeSetting As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.Address.CSmimeSetting
         Public Property SmimeData As String
     End Class
@@ -642,12 +642,12 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.UserAuth
         Public Property TargetTrackType As String
         Public Property TrackID As String
         Public Property TrackName As String
-        Public Property IconID As String
         Public Property FunctionLimit As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.UserAuth.Parameter.CFunctionLimit
         Public Property TotalPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.UserAuth.Parameter.CTotalPrint
         Public Property BwPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.UserAuth.Parameter.CBwPrint
         Public Property ColorPrint As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.UserAuth.Parameter.CColorPrint
         Public Property ColorSend As New Global.DRADEVIO.bt.psa.v4.DataObjectV401.Device.UserAuth.Parameter.CColorSend
+        Public Property IconID As String
     End Class
 
     Public Class CServerSetting
@@ -837,14 +837,14 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.UserAuth.Parameter
     End Class
 
     Public Class CFunctionLimit
+        Public Property IsEnableAddressManualInput As String
+        Public Property IsEnableScanToUsb As String
         Public Property IsEnablePrint As Boolean
         Public Property IsEnableScan As Boolean
         Public Property IsEnablePrintSend As Boolean
         Public Property IsEnableCopy As Boolean
         Public Property IsEnableFaxSend As Boolean
         Public Property IsEnableBox As Boolean
-        Public Property IsEnableAddressManualInput As String
-        Public Property IsEnableScanToUsb As String
     End Class
 
     Public Class CNdsInfo
