@@ -42,7 +42,7 @@ Public Class V2toV3V4Tests
         Return Two(Of D23.UserAuth.CTrackInfoCollection, D23.UserAuth.CTrackInfo)()
     End Function
 
-    Private Shared Sub AssertAllArrive(ParamArray lists() As ICollection)
+    Friend Shared Sub AssertAllArrive(ParamArray lists() As ICollection)
         For Each list As ICollection In lists
             Assert.Equal(2, list.Count)
             For Each item As Object In list

@@ -150,7 +150,29 @@ Public Class V3toV3Tests
     End Sub
 
     <Fact>
-    Public Sub V32toV30_ConvertsUsersTracksAndWeeklyTimer()
+    Public Sub V32toV30_ConvertsAddressBookIPFilteringUsersTracksAndWeeklyTimer()
+        Dim abbrs As New D32.Address.CAbbrCollection
+        For Each name As String In {"alice", ""}
+            abbrs.Add(New D32.Address.CAbbr With {.AbbrNo = "no-" & name, .Name = name, .WhatIsMySendMode = CType(OtherMode, D32.Common.CEnumDefine.SendModeType)})
+        Next
+        Dim abbrs30 As D30.Address.CAbbrCollection = L.V32toV30.Address.CAbbr.CreateCollection(abbrs)
+        Assert.Equal(2, abbrs30.Count)
+        Assert.Equal("alice", abbrs30(0).Name)
+        Assert.Equal("no-", abbrs30(1).AbbrNo)
+
+        Dim filter As New D32.AdminSetting.Network.CIPFiltering
+        filter.Rejection.IsEnable = "True"
+        filter.Rejection.AddressRangeList.Add(New D32.AdminSetting.Network.Parameter.CFilteringAddressRange With {.Index = "1", .StartAddress = "10.0.0.1", .EndAddress = "10.0.0.9"})
+        filter.Rejection.AddressRangeList.Add(New D32.AdminSetting.Network.Parameter.CFilteringAddressRange With {.Index = "2", .StartAddress = "", .EndAddress = ""})
+        ' ranges are appended after those the given dest already holds
+        Dim filter30 As New D30.AdminSetting.Network.CIPFiltering
+        filter30.Rejection.AddressRangeList.Add(New D30.AdminSetting.Network.Parameter.CFilteringAddressRange With {.Index = "0"})
+        L.V32toV30.Admin.CIPFiltering.ConvertItem(filter, filter30)
+        Assert.Equal("True", filter30.Rejection.IsEnable)
+        Assert.Equal({"0", "1", "2"}, filter30.Rejection.AddressRangeList.Cast(Of D30.AdminSetting.Network.Parameter.CFilteringAddressRange).Select(Function(r) r.Index).ToArray())
+        Assert.Equal("10.0.0.9", filter30.Rejection.AddressRangeList(1).EndAddress)
+        Assert.Equal("", filter30.Rejection.AddressRangeList(2).StartAddress)
+
         Dim users As New D32.UserAuth.CUserInfoCollection
         For Each name As String In {"alice", ""}
             Dim user As New D32.UserAuth.CUserInfo
