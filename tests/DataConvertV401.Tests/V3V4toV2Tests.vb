@@ -1,7 +1,6 @@
 Imports Xunit
 Imports L = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity
 Imports D30 = DRADEVIO.bt.psa.v3.DataObjectV30.Device
-Imports D32 = DRADEVIO.bt.psa.v3.DataObjectV32.Device
 
 ' One test per folder that converts V3 or V4 data down to V2.3 or V2.0: two address entries, two
 ' users and two tracks, one of each with an empty field, go through the folder's own converters and
@@ -66,6 +65,15 @@ Public Class V3V4toV2Tests
     <Fact>
     Public Sub V401toV20_ConvertsAddressBookUsersAndTracks()
         V2toV3V4Tests.AssertAllArrive(L.V401toV20.Address.CAbbr.CreateCollection(V4toV4Tests.Abbrs401()), L.V401toV20.UserAuth.CUser.CreateCollection(V4toV4Tests.Users401()), L.V401toV20.UserAuth.CTrack.CreateCollection(V4toV4Tests.Tracks401()))
+    End Sub
+
+    <Fact>
+    Public Sub V30toV23_GetEditFlag_MapsEachFlagToItsNamesakeAndAnyOtherToZero()
+        For Each name As String In {"Change", "NonEdit", "Renew", "AlreadyRegistration", "AsProvided", "RegistrationNew", "Refresh"}
+            Dim flag = CType([Enum].Parse(GetType(D30.Common.CEnumDefine.EEditFlag), name), D30.Common.CEnumDefine.EEditFlag)
+            Assert.Equal(name, L.V30toV23.Common.CCommon.GetEditFlag(flag).ToString())
+        Next
+        Assert.Equal(0, CInt(L.V30toV23.Common.CCommon.GetEditFlag(CType(99, D30.Common.CEnumDefine.EEditFlag))))
     End Sub
 
 End Class
