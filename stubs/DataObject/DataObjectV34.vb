@@ -475,12 +475,6 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.AdminSetting.Permanent.Paramet
     End Class
 End Namespace
 
-Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.CEnumDefine
-    Public Enum EEditFlag
-        PendingMember
-    End Enum
-End Namespace
-
 Namespace DRADEVIO.bt.psa.v4.DataObjectV34.Device.Common
     Public Class CEnumDefine
         Public Enum EEditFlag
