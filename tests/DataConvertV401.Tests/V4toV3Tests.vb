@@ -10,17 +10,6 @@ Imports T = DataConvertV401.Tests.V4toV4Tests
 ' each takes two address entries, two users and two tracks, one of each with an empty field.
 Public Class V4toV3Tests
 
-    Private Shared Sub AssertConverted(abbrs As Object, users As Object, tracks As Object)
-        Assert.Equal(2, CInt(abbrs.Count))
-        Assert.Equal("alice", CStr(abbrs(0).Name))
-        Assert.Equal("", CStr(abbrs(1).Name))
-        Assert.Equal("no-", CStr(abbrs(1).AbbrNo))
-        Assert.Equal("alice", CStr(users(0).AuthUserSetting.UserName))
-        Assert.Equal("", CStr(users(1).AuthUserSetting.UserName))
-        Assert.Equal("sales", CStr(tracks(0).TrackSetting.TrackName))
-        Assert.Equal("", CStr(tracks(1).TrackSetting.TrackName))
-    End Sub
-
     Private Shared Function Data401() As DV401.Device.CDeviceData
         Dim data As New DV401.Device.CDeviceData
         data.Address.AbbrCollection = T.Abbrs401()
@@ -31,68 +20,68 @@ Public Class V4toV3Tests
 
     <Fact>
     Public Sub V322toV30_ConvertsAddressBookUsersAndTracks()
-        AssertConverted(L.V322toV30.Address.CAbbr.CreateCollection(T.Abbrs322()), L.V322toV30.UserAuth.CUser.CreateCollection(T.Users322()), L.V322toV30.UserAuth.CTrack.CreateCollection(T.Tracks322()))
+        T.AssertConverted(L.V322toV30.Address.CAbbr.CreateCollection(T.Abbrs322()), L.V322toV30.UserAuth.CUser.CreateCollection(T.Users322()), L.V322toV30.UserAuth.CTrack.CreateCollection(T.Tracks322()))
     End Sub
 
     <Fact>
     Public Sub V322toV31_ConvertsAddressBookUsersAndTracks()
-        AssertConverted(L.V322toV31.Address.CAbbr.CreateCollection(T.Abbrs322()), L.V322toV31.UserAuth.CUser.CreateCollection(T.Users322()), L.V322toV31.UserAuth.CTrack.CreateCollection(T.Tracks322()))
+        T.AssertConverted(L.V322toV31.Address.CAbbr.CreateCollection(T.Abbrs322()), L.V322toV31.UserAuth.CUser.CreateCollection(T.Users322()), L.V322toV31.UserAuth.CTrack.CreateCollection(T.Tracks322()))
     End Sub
 
     <Fact>
     Public Sub V322toV32_ConvertsAddressBookUsersAndTracks()
-        AssertConverted(L.V322toV32.Address.CAbbr.CreateCollection(T.Abbrs322()), L.V322toV32.UserAuth.CUser.CreateCollection(T.Users322()), L.V322toV32.UserAuth.CTrack.CreateCollection(T.Tracks322()))
+        T.AssertConverted(L.V322toV32.Address.CAbbr.CreateCollection(T.Abbrs322()), L.V322toV32.UserAuth.CUser.CreateCollection(T.Users322()), L.V322toV32.UserAuth.CTrack.CreateCollection(T.Tracks322()))
     End Sub
 
     <Fact>
     Public Sub V34toV30_ConvertsAddressBookUsersAndTracks()
-        AssertConverted(L.V34toV30.Address.CAbbr.CreateCollection(T.Abbrs34()), L.V34toV30.UserAuth.CUser.CreateCollection(T.Users34()), L.V34toV30.UserAuth.CTrack.CreateCollection(T.Tracks34()))
+        T.AssertConverted(L.V34toV30.Address.CAbbr.CreateCollection(T.Abbrs34()), L.V34toV30.UserAuth.CUser.CreateCollection(T.Users34()), L.V34toV30.UserAuth.CTrack.CreateCollection(T.Tracks34()))
     End Sub
 
     <Fact>
     Public Sub V34toV31_ConvertsAddressBookUsersAndTracks()
-        AssertConverted(L.V34toV31.Address.CAbbr.CreateCollection(T.Abbrs34()), L.V34toV31.UserAuth.CUser.CreateCollection(T.Users34()), L.V34toV31.UserAuth.CTrack.CreateCollection(T.Tracks34()))
+        T.AssertConverted(L.V34toV31.Address.CAbbr.CreateCollection(T.Abbrs34()), L.V34toV31.UserAuth.CUser.CreateCollection(T.Users34()), L.V34toV31.UserAuth.CTrack.CreateCollection(T.Tracks34()))
     End Sub
 
     <Fact>
     Public Sub V34toV32_ConvertsAddressBookUsersAndTracks()
-        AssertConverted(L.V34toV32.Address.CAbbr.CreateCollection(T.Abbrs34()), L.V34toV32.UserAuth.CUser.CreateCollection(T.Users34()), L.V34toV32.UserAuth.CTrack.CreateCollection(T.Tracks34()))
+        T.AssertConverted(L.V34toV32.Address.CAbbr.CreateCollection(T.Abbrs34()), L.V34toV32.UserAuth.CUser.CreateCollection(T.Users34()), L.V34toV32.UserAuth.CTrack.CreateCollection(T.Tracks34()))
     End Sub
 
     <Fact>
     Public Sub V40toV30_ConvertsAddressBookUsersAndTracks()
-        AssertConverted(L.V40toV30.Address.CAbbr.CreateCollection(T.Abbrs40()), L.V40toV30.UserAuth.CUser.CreateCollection(T.Users40()), L.V40toV30.UserAuth.CTrack.CreateCollection(T.Tracks40()))
+        T.AssertConverted(L.V40toV30.Address.CAbbr.CreateCollection(T.Abbrs40()), L.V40toV30.UserAuth.CUser.CreateCollection(T.Users40()), L.V40toV30.UserAuth.CTrack.CreateCollection(T.Tracks40()))
     End Sub
 
     <Fact>
     Public Sub V40toV31_ConvertsAddressBookUsersAndTracks()
-        AssertConverted(L.V40toV31.Address.CAbbr.CreateCollection(T.Abbrs40()), L.V40toV31.UserAuth.CUser.CreateCollection(T.Users40()), L.V40toV31.UserAuth.CTrack.CreateCollection(T.Tracks40()))
+        T.AssertConverted(L.V40toV31.Address.CAbbr.CreateCollection(T.Abbrs40()), L.V40toV31.UserAuth.CUser.CreateCollection(T.Users40()), L.V40toV31.UserAuth.CTrack.CreateCollection(T.Tracks40()))
     End Sub
 
     <Fact>
     Public Sub V40toV32_ConvertsAddressBookUsersAndTracks()
-        AssertConverted(L.V40toV32.Address.CAbbr.CreateCollection(T.Abbrs40()), L.V40toV32.UserAuth.CUser.CreateCollection(T.Users40()), L.V40toV32.UserAuth.CTrack.CreateCollection(T.Tracks40()))
+        T.AssertConverted(L.V40toV32.Address.CAbbr.CreateCollection(T.Abbrs40()), L.V40toV32.UserAuth.CUser.CreateCollection(T.Users40()), L.V40toV32.UserAuth.CTrack.CreateCollection(T.Tracks40()))
     End Sub
 
     <Fact>
     Public Sub V401toV30_ConvertsAddressBookUsersTracksAndDeviceData()
-        AssertConverted(L.V401toV30.Address.CAbbr.CreateCollection(T.Abbrs401()), L.V401toV30.UserAuth.CUser.CreateCollection(T.Users401()), L.V401toV30.UserAuth.CTrack.CreateCollection(T.Tracks401()))
+        T.AssertConverted(L.V401toV30.Address.CAbbr.CreateCollection(T.Abbrs401()), L.V401toV30.UserAuth.CUser.CreateCollection(T.Users401()), L.V401toV30.UserAuth.CTrack.CreateCollection(T.Tracks401()))
         Dim data = L.V401toV30.CConvertDevice.DataDataToV30(Data401())
-        AssertConverted(data.Address.AbbrCollection, data.Authentication.UserCollection, data.Authentication.TrackCollection)
+        T.AssertConverted(data.Address.AbbrCollection, data.Authentication.UserCollection, data.Authentication.TrackCollection)
     End Sub
 
     <Fact>
     Public Sub V401toV31_ConvertsAddressBookUsersTracksAndDeviceData()
-        AssertConverted(L.V401toV31.Address.CAbbr.CreateCollection(T.Abbrs401()), L.V401toV31.UserAuth.CUser.CreateCollection(T.Users401()), L.V401toV31.UserAuth.CTrack.CreateCollection(T.Tracks401()))
+        T.AssertConverted(L.V401toV31.Address.CAbbr.CreateCollection(T.Abbrs401()), L.V401toV31.UserAuth.CUser.CreateCollection(T.Users401()), L.V401toV31.UserAuth.CTrack.CreateCollection(T.Tracks401()))
         Dim data = L.V401toV31.CConvertDevice.DataDataToV31(Data401())
-        AssertConverted(data.Address.AbbrCollection, data.Authentication.UserCollection, data.Authentication.TrackCollection)
+        T.AssertConverted(data.Address.AbbrCollection, data.Authentication.UserCollection, data.Authentication.TrackCollection)
     End Sub
 
     <Fact>
     Public Sub V401toV32_ConvertsAddressBookUsersTracksAndDeviceData()
-        AssertConverted(L.V401toV32.Address.CAbbr.CreateCollection(T.Abbrs401()), L.V401toV32.UserAuth.CUser.CreateCollection(T.Users401()), L.V401toV32.UserAuth.CTrack.CreateCollection(T.Tracks401()))
+        T.AssertConverted(L.V401toV32.Address.CAbbr.CreateCollection(T.Abbrs401()), L.V401toV32.UserAuth.CUser.CreateCollection(T.Users401()), L.V401toV32.UserAuth.CTrack.CreateCollection(T.Tracks401()))
         Dim data = L.V401toV32.CConvertDevice.DataDataToV32(Data401())
-        AssertConverted(data.Address.AbbrCollection, data.Authentication.UserCollection, data.Authentication.TrackCollection)
+        T.AssertConverted(data.Address.AbbrCollection, data.Authentication.UserCollection, data.Authentication.TrackCollection)
     End Sub
 
     <Theory>

@@ -13,6 +13,17 @@ Imports DV401 = DRADEVIO.bt.psa.v4.DataObjectV401
 ' address entries, two users and two tracks, one of each with an empty field.
 Public Class V4toV4Tests
 
+    Friend Shared Sub AssertConverted(abbrs As Object, users As Object, tracks As Object)
+        Assert.Equal(2, CInt(abbrs.Count))
+        Assert.Equal("alice", CStr(abbrs(0).Name))
+        Assert.Equal("", CStr(abbrs(1).Name))
+        Assert.Equal("no-", CStr(abbrs(1).AbbrNo))
+        Assert.Equal("alice", CStr(users(0).AuthUserSetting.UserName))
+        Assert.Equal("", CStr(users(1).AuthUserSetting.UserName))
+        Assert.Equal("sales", CStr(tracks(0).TrackSetting.TrackName))
+        Assert.Equal("", CStr(tracks(1).TrackSetting.TrackName))
+    End Sub
+
     Friend Shared Function Abbrs322() As D322.Address.CAbbrCollection
         Dim list As New D322.Address.CAbbrCollection
         For Each name As String In {"alice", ""}
@@ -127,47 +138,17 @@ Public Class V4toV4Tests
 
     <Fact>
     Public Sub V322toV34_ConvertsAddressBookUsersAndTracks()
-        Dim abbrs = L.V322toV34.Address.CAbbr.CreateCollection(Abbrs322())
-        Assert.Equal(2, abbrs.Count)
-        Assert.Equal("alice", abbrs(0).Name)
-        Assert.Equal("", abbrs(1).Name)
-        Assert.Equal("no-", abbrs(1).AbbrNo)
-        Dim users = L.V322toV34.UserAuth.CUser.CreateCollection(Users322())
-        Assert.Equal("alice", users(0).AuthUserSetting.UserName)
-        Assert.Equal("", users(1).AuthUserSetting.UserName)
-        Dim tracks = L.V322toV34.UserAuth.CTrack.CreateCollection(Tracks322())
-        Assert.Equal("sales", tracks(0).TrackSetting.TrackName)
-        Assert.Equal("", tracks(1).TrackSetting.TrackName)
+        AssertConverted(L.V322toV34.Address.CAbbr.CreateCollection(Abbrs322()), L.V322toV34.UserAuth.CUser.CreateCollection(Users322()), L.V322toV34.UserAuth.CTrack.CreateCollection(Tracks322()))
     End Sub
 
     <Fact>
     Public Sub V322toV40_ConvertsAddressBookUsersAndTracks()
-        Dim abbrs = L.V322toV40.Address.CAbbr.CreateCollection(Abbrs322())
-        Assert.Equal(2, abbrs.Count)
-        Assert.Equal("alice", abbrs(0).Name)
-        Assert.Equal("", abbrs(1).Name)
-        Assert.Equal("no-", abbrs(1).AbbrNo)
-        Dim users = L.V322toV40.UserAuth.CUser.CreateCollection(Users322())
-        Assert.Equal("alice", users(0).AuthUserSetting.UserName)
-        Assert.Equal("", users(1).AuthUserSetting.UserName)
-        Dim tracks = L.V322toV40.UserAuth.CTrack.CreateCollection(Tracks322())
-        Assert.Equal("sales", tracks(0).TrackSetting.TrackName)
-        Assert.Equal("", tracks(1).TrackSetting.TrackName)
+        AssertConverted(L.V322toV40.Address.CAbbr.CreateCollection(Abbrs322()), L.V322toV40.UserAuth.CUser.CreateCollection(Users322()), L.V322toV40.UserAuth.CTrack.CreateCollection(Tracks322()))
     End Sub
 
     <Fact>
     Public Sub V322toV401_ConvertsAddressBookUsersAndTracks()
-        Dim abbrs = L.V322toV401.Address.CAbbr.CreateCollection(Abbrs322())
-        Assert.Equal(2, abbrs.Count)
-        Assert.Equal("alice", abbrs(0).Name)
-        Assert.Equal("", abbrs(1).Name)
-        Assert.Equal("no-", abbrs(1).AbbrNo)
-        Dim users = L.V322toV401.UserAuth.CUser.CreateCollection(Users322())
-        Assert.Equal("alice", users(0).AuthUserSetting.UserName)
-        Assert.Equal("", users(1).AuthUserSetting.UserName)
-        Dim tracks = L.V322toV401.UserAuth.CTrack.CreateCollection(Tracks322())
-        Assert.Equal("sales", tracks(0).TrackSetting.TrackName)
-        Assert.Equal("", tracks(1).TrackSetting.TrackName)
+        AssertConverted(L.V322toV401.Address.CAbbr.CreateCollection(Abbrs322()), L.V322toV401.UserAuth.CUser.CreateCollection(Users322()), L.V322toV401.UserAuth.CTrack.CreateCollection(Tracks322()))
         Dim data As New DV322.Device.CDeviceData
         data.Address.AbbrCollection = Abbrs322()
         data.Authentication.UserCollection = Users322()
@@ -178,47 +159,17 @@ Public Class V4toV4Tests
 
     <Fact>
     Public Sub V34toV322_ConvertsAddressBookUsersAndTracks()
-        Dim abbrs = L.V34toV322.Address.CAbbr.CreateCollection(Abbrs34())
-        Assert.Equal(2, abbrs.Count)
-        Assert.Equal("alice", abbrs(0).Name)
-        Assert.Equal("", abbrs(1).Name)
-        Assert.Equal("no-", abbrs(1).AbbrNo)
-        Dim users = L.V34toV322.UserAuth.CUser.CreateCollection(Users34())
-        Assert.Equal("alice", users(0).AuthUserSetting.UserName)
-        Assert.Equal("", users(1).AuthUserSetting.UserName)
-        Dim tracks = L.V34toV322.UserAuth.CTrack.CreateCollection(Tracks34())
-        Assert.Equal("sales", tracks(0).TrackSetting.TrackName)
-        Assert.Equal("", tracks(1).TrackSetting.TrackName)
+        AssertConverted(L.V34toV322.Address.CAbbr.CreateCollection(Abbrs34()), L.V34toV322.UserAuth.CUser.CreateCollection(Users34()), L.V34toV322.UserAuth.CTrack.CreateCollection(Tracks34()))
     End Sub
 
     <Fact>
     Public Sub V34toV40_ConvertsAddressBookUsersAndTracks()
-        Dim abbrs = L.V34toV40.Address.CAbbr.CreateCollection(Abbrs34())
-        Assert.Equal(2, abbrs.Count)
-        Assert.Equal("alice", abbrs(0).Name)
-        Assert.Equal("", abbrs(1).Name)
-        Assert.Equal("no-", abbrs(1).AbbrNo)
-        Dim users = L.V34toV40.UserAuth.CUser.CreateCollection(Users34())
-        Assert.Equal("alice", users(0).AuthUserSetting.UserName)
-        Assert.Equal("", users(1).AuthUserSetting.UserName)
-        Dim tracks = L.V34toV40.UserAuth.CTrack.CreateCollection(Tracks34())
-        Assert.Equal("sales", tracks(0).TrackSetting.TrackName)
-        Assert.Equal("", tracks(1).TrackSetting.TrackName)
+        AssertConverted(L.V34toV40.Address.CAbbr.CreateCollection(Abbrs34()), L.V34toV40.UserAuth.CUser.CreateCollection(Users34()), L.V34toV40.UserAuth.CTrack.CreateCollection(Tracks34()))
     End Sub
 
     <Fact>
     Public Sub V34toV401_ConvertsAddressBookUsersAndTracks()
-        Dim abbrs = L.V34toV401.Address.CAbbr.CreateCollection(Abbrs34())
-        Assert.Equal(2, abbrs.Count)
-        Assert.Equal("alice", abbrs(0).Name)
-        Assert.Equal("", abbrs(1).Name)
-        Assert.Equal("no-", abbrs(1).AbbrNo)
-        Dim users = L.V34toV401.UserAuth.CUser.CreateCollection(Users34())
-        Assert.Equal("alice", users(0).AuthUserSetting.UserName)
-        Assert.Equal("", users(1).AuthUserSetting.UserName)
-        Dim tracks = L.V34toV401.UserAuth.CTrack.CreateCollection(Tracks34())
-        Assert.Equal("sales", tracks(0).TrackSetting.TrackName)
-        Assert.Equal("", tracks(1).TrackSetting.TrackName)
+        AssertConverted(L.V34toV401.Address.CAbbr.CreateCollection(Abbrs34()), L.V34toV401.UserAuth.CUser.CreateCollection(Users34()), L.V34toV401.UserAuth.CTrack.CreateCollection(Tracks34()))
         Dim data As New DV34.Device.CDeviceData
         data.Address.AbbrCollection = Abbrs34()
         data.Authentication.UserCollection = Users34()
@@ -229,47 +180,17 @@ Public Class V4toV4Tests
 
     <Fact>
     Public Sub V40toV322_ConvertsAddressBookUsersAndTracks()
-        Dim abbrs = L.V40toV322.Address.CAbbr.CreateCollection(Abbrs40())
-        Assert.Equal(2, abbrs.Count)
-        Assert.Equal("alice", abbrs(0).Name)
-        Assert.Equal("", abbrs(1).Name)
-        Assert.Equal("no-", abbrs(1).AbbrNo)
-        Dim users = L.V40toV322.UserAuth.CUser.CreateCollection(Users40())
-        Assert.Equal("alice", users(0).AuthUserSetting.UserName)
-        Assert.Equal("", users(1).AuthUserSetting.UserName)
-        Dim tracks = L.V40toV322.UserAuth.CTrack.CreateCollection(Tracks40())
-        Assert.Equal("sales", tracks(0).TrackSetting.TrackName)
-        Assert.Equal("", tracks(1).TrackSetting.TrackName)
+        AssertConverted(L.V40toV322.Address.CAbbr.CreateCollection(Abbrs40()), L.V40toV322.UserAuth.CUser.CreateCollection(Users40()), L.V40toV322.UserAuth.CTrack.CreateCollection(Tracks40()))
     End Sub
 
     <Fact>
     Public Sub V40toV34_ConvertsAddressBookUsersAndTracks()
-        Dim abbrs = L.V40toV34.Address.CAbbr.CreateCollection(Abbrs40())
-        Assert.Equal(2, abbrs.Count)
-        Assert.Equal("alice", abbrs(0).Name)
-        Assert.Equal("", abbrs(1).Name)
-        Assert.Equal("no-", abbrs(1).AbbrNo)
-        Dim users = L.V40toV34.UserAuth.CUser.CreateCollection(Users40())
-        Assert.Equal("alice", users(0).AuthUserSetting.UserName)
-        Assert.Equal("", users(1).AuthUserSetting.UserName)
-        Dim tracks = L.V40toV34.UserAuth.CTrack.CreateCollection(Tracks40())
-        Assert.Equal("sales", tracks(0).TrackSetting.TrackName)
-        Assert.Equal("", tracks(1).TrackSetting.TrackName)
+        AssertConverted(L.V40toV34.Address.CAbbr.CreateCollection(Abbrs40()), L.V40toV34.UserAuth.CUser.CreateCollection(Users40()), L.V40toV34.UserAuth.CTrack.CreateCollection(Tracks40()))
     End Sub
 
     <Fact>
     Public Sub V40toV401_ConvertsAddressBookUsersAndTracks()
-        Dim abbrs = L.V40toV401.Address.CAbbr.CreateCollection(Abbrs40())
-        Assert.Equal(2, abbrs.Count)
-        Assert.Equal("alice", abbrs(0).Name)
-        Assert.Equal("", abbrs(1).Name)
-        Assert.Equal("no-", abbrs(1).AbbrNo)
-        Dim users = L.V40toV401.UserAuth.CUser.CreateCollection(Users40())
-        Assert.Equal("alice", users(0).AuthUserSetting.UserName)
-        Assert.Equal("", users(1).AuthUserSetting.UserName)
-        Dim tracks = L.V40toV401.UserAuth.CTrack.CreateCollection(Tracks40())
-        Assert.Equal("sales", tracks(0).TrackSetting.TrackName)
-        Assert.Equal("", tracks(1).TrackSetting.TrackName)
+        AssertConverted(L.V40toV401.Address.CAbbr.CreateCollection(Abbrs40()), L.V40toV401.UserAuth.CUser.CreateCollection(Users40()), L.V40toV401.UserAuth.CTrack.CreateCollection(Tracks40()))
         Dim data As New DV40.Device.CDeviceData
         data.Address.AbbrCollection = Abbrs40()
         data.Authentication.UserCollection = Users40()
@@ -280,32 +201,12 @@ Public Class V4toV4Tests
 
     <Fact>
     Public Sub V401toV322_ConvertsAddressBookUsersAndTracks()
-        Dim abbrs = L.V401toV322.Address.CAbbr.CreateCollection(Abbrs401())
-        Assert.Equal(2, abbrs.Count)
-        Assert.Equal("alice", abbrs(0).Name)
-        Assert.Equal("", abbrs(1).Name)
-        Assert.Equal("no-", abbrs(1).AbbrNo)
-        Dim users = L.V401toV322.UserAuth.CUser.CreateCollection(Users401())
-        Assert.Equal("alice", users(0).AuthUserSetting.UserName)
-        Assert.Equal("", users(1).AuthUserSetting.UserName)
-        Dim tracks = L.V401toV322.UserAuth.CTrack.CreateCollection(Tracks401())
-        Assert.Equal("sales", tracks(0).TrackSetting.TrackName)
-        Assert.Equal("", tracks(1).TrackSetting.TrackName)
+        AssertConverted(L.V401toV322.Address.CAbbr.CreateCollection(Abbrs401()), L.V401toV322.UserAuth.CUser.CreateCollection(Users401()), L.V401toV322.UserAuth.CTrack.CreateCollection(Tracks401()))
     End Sub
 
     <Fact>
     Public Sub V401toV34_ConvertsAddressBookUsersAndTracks()
-        Dim abbrs = L.V401toV34.Address.CAbbr.CreateCollection(Abbrs401())
-        Assert.Equal(2, abbrs.Count)
-        Assert.Equal("alice", abbrs(0).Name)
-        Assert.Equal("", abbrs(1).Name)
-        Assert.Equal("no-", abbrs(1).AbbrNo)
-        Dim users = L.V401toV34.UserAuth.CUser.CreateCollection(Users401())
-        Assert.Equal("alice", users(0).AuthUserSetting.UserName)
-        Assert.Equal("", users(1).AuthUserSetting.UserName)
-        Dim tracks = L.V401toV34.UserAuth.CTrack.CreateCollection(Tracks401())
-        Assert.Equal("sales", tracks(0).TrackSetting.TrackName)
-        Assert.Equal("", tracks(1).TrackSetting.TrackName)
+        AssertConverted(L.V401toV34.Address.CAbbr.CreateCollection(Abbrs401()), L.V401toV34.UserAuth.CUser.CreateCollection(Users401()), L.V401toV34.UserAuth.CTrack.CreateCollection(Tracks401()))
     End Sub
 
 
