@@ -20,6 +20,8 @@ Namespace Stubs
             If destType Is GetType(String) Then Return Convert.ToString(source)
             If destType.IsPrimitive Then
                 If source.ToString() = "" Then Return Activator.CreateInstance(destType)
+                ' text becomes a Boolean as the library's CCommon.ChengeBoolean does it: "0" is False, "1" is True
+                If destType Is GetType(Boolean) AndAlso TypeOf source Is String Then Return CBool(source)
                 Return Convert.ChangeType(source, destType)
             End If
             If dest Is Nothing Then dest = Activator.CreateInstance(destType)

@@ -109,6 +109,15 @@ Public Class V3toV4Tests
     <Fact>
     Public Sub V30toV40_ConvertsAddressBookUsersAndTracks()
         V4toV4Tests.AssertConverted(L.V30toV40.Address.CAbbr.CreateCollection(Abbrs30()), L.V30toV40.UserAuth.CUser.CreateCollection(Users30()), L.V30toV40.UserAuth.CTrack.CreateCollection(Tracks30()))
+        ' whole device data: the V3.0 on/off text flags "1" and "0" arrive as V4.0 Booleans
+        Dim data As New DV30.Device.CDeviceData
+        data.Address.AbbrCollection = Abbrs30()
+        data.Authentication.AuthSetting.AuthMode.IsListOn = "1"
+        data.Authentication.AuthSetting.CommonMode.IsNoAuthPrintOn = "0"
+        Dim data40 = L.V30toV40.CConvertDevice.DataDataToV40(data)
+        Assert.Equal("alice", data40.Address.AbbrCollection(0).Name)
+        Assert.True(data40.Authentication.AuthSetting.AuthMode.IsListOn)
+        Assert.False(data40.Authentication.AuthSetting.CommonMode.IsNoAuthPrintOn)
     End Sub
 
     <Fact>
