@@ -36,7 +36,7 @@ Public Class CTransferByReflection
 
             For Each oTgtInfo In oTgtPropInfo
 
-                If (oTgtInfo.CanRead = True) AndAlso (oTgtInfo.CanWrite = True) Then
+                If (oTgtInfo.CanRead = True) AndAlso (oTgtInfo.CanWrite = True) AndAlso (oTgtInfo.GetIndexParameters().Length = 0) Then
 
                     oSrcPropInfo = typeSource.GetProperty(oTgtInfo.Name)
 
