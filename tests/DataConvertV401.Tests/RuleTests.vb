@@ -58,13 +58,17 @@ Public Class RuleTests
     End Sub
 
     <Fact>
-    Public Sub V30toV32_MoveCollection_ReturnsZeroWithoutASlot()
+    Public Sub V30toV32_MoveCollection_ReturnsZeroWithoutASlotAndFillsASlotOnTheLastIndex()
         Dim dest As D32.Address.CAbbrCollection = Slots(D32.Common.CEnumDefine.EEditFlag.Add, D32.Common.CEnumDefine.EEditFlag.Delete)
         Assert.Equal(0, L.V30toV32.Address.CAbbr.MoveCollection(Changed30("a"), dest, 0))
-        ' a start index on the last entry leaves no room either
+        ' a start index on the last entry still fills that entry
         Dim last As D32.Address.CAbbrCollection = Slots(D32.Common.CEnumDefine.EEditFlag.Add, D32.Common.CEnumDefine.EEditFlag.eNoChange)
-        Assert.Equal(0, L.V30toV32.Address.CAbbr.MoveCollection(Changed30("a"), last, 1))
-        Assert.Equal("slot", last(1).Name)
+        Assert.Equal(1, L.V30toV32.Address.CAbbr.MoveCollection(Changed30("a"), last, 1))
+        Assert.Equal("a", last(1).Name)
+        ' more changed entries than slots fill the slots and leave the rest out
+        Dim one As D32.Address.CAbbrCollection = Slots(D32.Common.CEnumDefine.EEditFlag.eMove)
+        Assert.Equal(1, L.V30toV32.Address.CAbbr.MoveCollection(Changed30("a", "b"), one, 0))
+        Assert.Equal("a", one(0).Name)
     End Sub
 
     <Theory>

@@ -46,7 +46,7 @@ Namespace V30toV32.Address
             ' Get no change index
             intCount = 0
             With destList
-                If intStartIndex < .Count - 1 Then
+                If intStartIndex <= .Count - 1 Then
                     For intAddCount = intStartIndex To .Count - 1
                         ' Only eMove and eNoChange entries can be reused as slots. Entries with
                         ' other flags keep their content.
@@ -78,7 +78,7 @@ Namespace V30toV32.Address
                              V30Common.CEnumDefine.EEditFlag.eDelete
                             ' Uses the same filter as CreateCollection, so a skipped entry does
                             ' not use up a slot.
-                            If IsEnableSendMode(v30Item) = True Then
+                            If IsEnableSendMode(v30Item) = True AndAlso intAddCount < intCount Then
                                 ' The slot was just read, so it is not Nothing. ConvertItem
                                 ' overwrites its fields in place instead of creating a new entry.
                                 ConvertItem(v30Item, destList(intNoChangeIndex(intAddCount)))
