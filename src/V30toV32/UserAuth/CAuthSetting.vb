@@ -113,7 +113,7 @@ Public Class CAuthSetting
                     End If
 
                     '残り項目を作成
-                    If k < 20 Then
+                    If k <= 20 Then
                         ' Example: Nds or Ntlm leaves k = 2, so slots 2 to 20 are added after the
                         ' one real entry, 20 entries in all.
                         For j = k To 20
