@@ -42,9 +42,9 @@ Namespace V30toV32.UserAuth
             Dim arrLength As Integer = 0
             Dim intCnt As Integer = 0
 
-            ' This runs only when at least two dest entries lie at or after intStartIndex. If
-            ' intStartIndex is Count - 1 or more, nothing is copied and 0 is returned.
-            If intStartIndex < destList.Count - 1 Then
+            ' This runs only when at least one dest entry lies at or after intStartIndex. If
+            ' intStartIndex is Count or more, nothing is copied and 0 is returned.
+            If intStartIndex <= destList.Count - 1 Then
 
                 For i As Integer = intStartIndex To destList.Count - 1
 
@@ -83,11 +83,14 @@ Namespace V30toV32.UserAuth
                         End Select
 
                         ' Each accepted source item overwrites the next collected slot in order.
-                        ' There is no bound check on intCnt, so accepted source items must not
-                        ' outnumber the collected slots. Example: dest flags Add, NoChange,
+                        ' Once all collected slots are used, the remaining source items are
+                        ' not copied. Example: dest flags Add, NoChange,
                         ' Update, Delete with intStartIndex 0 give slots {1, 3}. Sources Add,
                         ' Delete, Update then write into dest 1 and dest 3, and the function
                         ' returns 2.
+                        If intCnt >= arrLength Then
+                            Exit For
+                        End If
                         ConvertItem(sourceItem, destList.Item(tblIndex(intCnt)))
                         intCnt += 1
 
