@@ -66,9 +66,9 @@ Public Class CAbbr
         ' inside the caller's collection.
         Dim dataList As DataObjV322.CAbbrCollection = destList
 
-        ' The scan runs only when at least two destination entries lie at or after intStartIndex.
+        ' The scan runs only when at least one destination entry lies at or after intStartIndex.
         ' Otherwise nothing is overwritten and 0 is returned.
-        If intStartIndex < dataList.Count - 1 Then
+        If intStartIndex <= dataList.Count - 1 Then
             '新SDKで更新された項目を抽出
             For j = intStartIndex To dataList.Count - 1
                 ' Only destination entries flagged Add or Rewrite become slots to overwrite. All
@@ -98,10 +98,10 @@ Public Class CAbbr
                             Continue For
                     End Select
                     ' Source entries skipped for their send mode do not use up a slot.
-                    If (IsEnableSendMode(source)) Then
+                    If (IsEnableSendMode(source)) AndAlso setCount < editCount Then
                         ' Matching is by position: the nth qualifying source entry overwrites the
-                        ' nth slot. If qualifying source entries outnumber the slots,
-                        ' editIndex(setCount) throws IndexOutOfRangeException.
+                        ' nth slot. If qualifying source entries outnumber the slots, the
+                        ' entries beyond the last slot are not written.
                         ConvertItem(source, dataList.Item(editIndex(setCount)))
                         setCount = setCount + 1
                     End If
