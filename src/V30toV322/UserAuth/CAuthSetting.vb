@@ -142,7 +142,7 @@ Public Class CAuthSetting
                     ' Ntlm leaves iCounter at 2, so Indexes 2 to 20 add 19 blanks for 20 rows in
                     ' all. Active Directory with 3 domains gives iCounter 5 and 16 blanks. No
                     ' server rows gives Indexes 1 to 20.
-                    If iCounter < 20 Then
+                    If iCounter <= 20 Then
                         For iIndex = iCounter To 20
                             objAuthenticationServerInfo = New DataObjectV322.Device.UserAuth.Parameter.CAuthenticationServerInfo
                             objAuthenticationServerInfo.Index = iIndex.ToString
