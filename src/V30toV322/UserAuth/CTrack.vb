@@ -34,9 +34,9 @@ Public Class CTrack
         Dim tmpIndex As Integer = 0
         With destList
 
-            ' The scan only runs when intStartIndex is below .Count - 1. Otherwise nothing is
+            ' The scan only runs when intStartIndex is at most .Count - 1. Otherwise nothing is
             ' written and 0 is returned.
-            If intStartIndex < .Count - 1 Then
+            If intStartIndex <= .Count - 1 Then
                 'Get position to which to add
                 For intCnt = intStartIndex To .Count - 1
                     ' Collects, in order, the indexes of destination entries flagged ADD or
@@ -64,6 +64,7 @@ Public Class CTrack
                                 DRADEVIO.bt.psa.v3.DataObjectV30.Device.Common.CEnumDefine.EEditFlag.Delete, _
                                 DRADEVIO.bt.psa.v3.DataObjectV30.Device.Common.CEnumDefine.EEditFlag.Update
                                 'Put data into each position
+                                If tmpIndex >= intHasNumber Then Exit For
                                 ConvertItem(item, (.Item(arrIndex(tmpIndex))))
                                 ' Each item converted in place advances to the next collected
                                 ' slot. The final value is the count of entries filled.
