@@ -86,7 +86,7 @@ Public Class CAbbr
                                  v3.DataObjectV30.Device.Common.CEnumDefine.EEditFlag.MODIFY
                                 ' Uses the same send-mode filter as CreateCollection, so a skipped
                                 ' source entry does not use up a slot.
-                                If CAbbr.IsEnableSendMode(objV20AbbrSource) Then
+                                If intSoruceIndex < intAddCount AndAlso CAbbr.IsEnableSendMode(objV20AbbrSource) Then
                                     CAbbr.ConvertItem(objV20AbbrSource, .Item(intIndexList(intSoruceIndex)))
                                     intSoruceIndex = intSoruceIndex + 1
                                 End If
