@@ -127,7 +127,7 @@ Namespace V30toV34.UserAuth
                                     iWrite = 2
                             End Select
                         End If
-                        If iWrite < 20 Then
+                        If iWrite <= 20 Then
                             ' The bound 20 is inclusive. Padding indexes continue from iWrite,
                             ' which counts entries added, not from the Index values copied out of
                             ' the domains.
