@@ -33,9 +33,9 @@ Namespace V30toV34.UserAuth
             Dim intDestCount As Integer = 0
 
             With destList
-                ' Runs only when intStartIndex is below Count - 1, so a start at the last index or
-                ' beyond overwrites nothing and returns 0.
-                If (intStartIndex < .Count - 1) Then    ' Destñ™[ÓÝ(w¤intStartIndexÈºÌv fÛlÌõÌÝO
+                ' Runs only when intStartIndex is at most Count - 1, so a start beyond the last
+                ' index overwrites nothing and returns 0.
+                If (intStartIndex <= .Count - 1) Then    ' Destñ™[ÓÝ(w¤intStartIndexÈºÌv fÛlÌõÌÝO
                     ' Collects, in ascending order, the indexes of destination entries flagged
                     ' UPDATE or DELETE; only these slots may be overwritten.
                     For i = intStartIndex To .Count - 1
