@@ -40,7 +40,7 @@ Namespace V30toV40.Address
 
             '更新・削除対象データのレコード位置を検索
             With destList
-                If intStartIndex < (.Count - 1) Then
+                If intStartIndex <= (.Count - 1) Then
                     ' Only entries from intStartIndex on are scanned. Their indexes are collected
                     ' in list order, so slots are reused first to last.
                     For intLoop As Integer = intStartIndex To (.Count - 1)
