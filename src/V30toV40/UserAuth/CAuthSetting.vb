@@ -146,7 +146,7 @@ Namespace V30toV40.UserAuth
 						End If
 
 						' 空いている情報作成
-						If index2 < 20 Then
+						If index2 <= 20 Then
 							' Adds blank entries numbered from index2 through 20 inclusive.
 							' Example: index2 = 2 adds 19 entries with Index "2" to "20", and
 							' index2 = 1 adds 20 entries.
