@@ -44,7 +44,7 @@ Namespace V30toV40.UserAuth
             With destList
                 ' Editflag条件にマッチする要素番号を配列に保存
                 '  (あらかじめ変換先リストの全部の要素(EditFlag=Non)を生成しておきます。)
-                If intStartIndex < .Count - 1 Then
+                If intStartIndex < .Count Then
                     For idx = intStartIndex To .Count - 1
                         Select Case .Item(idx).EditFlag
                             Case DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common.CEnumDefine.EEditFlag.Change, _
