@@ -55,10 +55,10 @@ Public Class CAbbr
 
         '指定開始位置を調べて、更新行を調べる
         With destList
-            ' Scanning happens only when intStartIndex is below the last index. Otherwise nothing
+            ' Scanning happens only when intStartIndex is at most the last index. Otherwise nothing
             ' is collected and 0 is returned. For example, with Count = 5, a start of 3 scans
-            ' indices 3 and 4, and a start of 4 scans nothing.
-            If intStartIndex < .Count - 1 Then
+            ' indices 3 and 4, and a start of 4 scans index 4 only.
+            If intStartIndex <= .Count - 1 Then
                 For iLoop_Idx = intStartIndex To .Count - 1
                     Select Case destList(iLoop_Idx).EditFlag
                         Case v4.DataObjectV401.Device.Common.CEnumDefine.EEditFlag.Modified _
@@ -87,6 +87,9 @@ Public Class CAbbr
                                     , v3.DataObjectV30.Device.Common.CEnumDefine.EEditFlag.Added
                                 If IsEnableSendMode(source) = False Then
                                     Continue For
+                                End If
+                                If UpdateConvertCount >= UpdateCount Then
+                                    Exit For
                                 End If
                                 'Save
                                 ConvertItem(source, destList(updateIndices(UpdateConvertCount)))
