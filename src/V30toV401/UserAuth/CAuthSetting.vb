@@ -126,7 +126,7 @@ Namespace V30toV401.UserAuth
                         ' example, Nds gives index 2 and adds slots 2 to 20, which is 19
                         ' placeholders and 20 entries in all. Active Directory with 5 domains
                         ' gives index 7 and 14 placeholders.
-                        If index < 20 Then
+                        If index <= 20 Then
                             Dim objAuthSvr As DataObjectV401.Device.UserAuth.Parameter.CAuthenticationServerInfo
                             For intInd = index To 20
                                 objAuthSvr = New DataObjectV401.Device.UserAuth.Parameter.CAuthenticationServerInfo
@@ -250,8 +250,8 @@ Namespace V30toV401.UserAuth
             With objV401AuthenticationServerInfo
                 ' Index is taken from the V3.0 entry, not from the slot the entry is added to.
                 .Index = objV30ActiveDirectoryDomainInfo.Index
-                ' Unlike ChengeBoolean, CBool throws on empty Entry text.
-                .IsEntryInfo = CBool(objV30ActiveDirectoryDomainInfo.Entry)
+                ' Empty Entry text becomes False, as with the other flags.
+                .IsEntryInfo = CC401.UnityToUnity.V30toV401.Common.CCommon.ChengeBoolean(objV30ActiveDirectoryDomainInfo.Entry)
                 .ServerType = "ActiveDirectory"
                 .ServerName = objV30ActiveDirectoryDomainInfo.ActiveDirectoryDomain
                 .ActiveDirectoryInfo.ActiveDirectoryDomain = objV30ActiveDirectoryDomainInfo.ActiveDirectoryDomain
