@@ -23,9 +23,9 @@ Public Class CTrack
         Dim lngProcessNo As Integer = 0
         Dim lngListCount As Integer = 0
         Dim alngDestIndex() As Integer = Nothing
-        ' Only runs when at least two destination entries remain from intStartIndex onward;
+        ' Only runs when at least one destination entry remains from intStartIndex onward;
         ' otherwise 0 is returned and destList is untouched.
-        If intStartIndex < destList.Count - 1 Then
+        If intStartIndex <= destList.Count - 1 Then
             For lngIndex = intStartIndex To destList.Count - 1
                 ' Collects the indices of destination entries flagged Delete or Add, in list
                 ' order. For example, flags None, Add, None, Delete at indices 2 to 5 give {3, 5}.
@@ -41,13 +41,14 @@ Public Class CTrack
             Next
             If lngListCount > 0 Then
                 ' The n-th source item flagged Delete, Update or Add is written into the n-th
-                ' collected destination index. This assumes there are no more such source items
-                ' than collected indices.
+                ' collected destination index. Such source items beyond the collected indices
+                ' are not written.
                 For Each sourceItem As v3.DataObjectV30.Device.UserAuth.CTrackInfo In sourceList
                     Select Case sourceItem.EditFlag
                         Case v3.DataObjectV30.Device.Common.CEnumDefine.EEditFlag.Delete, _
                              v3.DataObjectV30.Device.Common.CEnumDefine.EEditFlag.Update, _
                              v3.DataObjectV30.Device.Common.CEnumDefine.EEditFlag.Add
+                            If lngProcessNo >= lngListCount Then Exit For
                             ' The converted result is written into the existing destination
                             ' object, so the return value is not needed.
                             ConvertItem(sourceItem, destList.Item(alngDestIndex(lngProcessNo)))
