@@ -50,9 +50,9 @@ Namespace V30toV401.UserAuth
 
             '変換するインスタンスのインデックスをList化しておく
             With destList
-                ' Slots are scanned only when intStartIndex is below Count - 1. For example, Count
-                ' 5 and start 3 scans slots 3 and 4, while start 4 scans none and returns 0.
-                If (intStartIndex < (.Count - 1)) Then
+                ' Slots are scanned only when intStartIndex is at most Count - 1. For example, Count
+                ' 5 and start 3 scans slots 3 and 4, while start 4 scans slot 4 only.
+                If (intStartIndex <= (.Count - 1)) Then
                     For i = intStartIndex To (.Count - 1)
                         Select Case .Item(i).EditFlag
                             Case CEnumDefine.EEditFlag.ReplaceFirst, _
@@ -168,23 +168,25 @@ Namespace V30toV401.UserAuth
                         End With
                     End If
 
-                    ' Refer level values are copied here rather than in ConvertAuthUserSetting,
-                    ' and they are read from both dest and source AuthUserSetting.
-                    With .AuthUserSetting.ReferLicence.ReferLevelSetting
-                        .IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
-                        .ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
-                    End With
+                    If Not IsNothing(source.AuthUserSetting) Then
+                        ' Refer level values are copied here rather than in ConvertAuthUserSetting,
+                        ' and they are read from both dest and source AuthUserSetting.
+                        With .AuthUserSetting.ReferLicence.ReferLevelSetting
+                            .IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
+                            .ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
+                        End With
 
-                    ' ReferGroupNoの初期化
-                    With .AuthUserSetting.ReferLicence.ReferGroupSetting
-                        ' Refer groups are not taken from the source. Twenty groups numbered "1"
-                        ' through "20" (as strings) are appended with no other fields set.
-                        For i As Integer = 1 To 20      '1～20
-                            Dim ReferLicenceGroup As New CUserReferLicenceGroup()
-                            ReferLicenceGroup.ReferGroupNo = i.ToString
-                            .ReferGroupList.Add(ReferLicenceGroup)
-                        Next
-                    End With
+                        ' ReferGroupNoの初期化
+                        With .AuthUserSetting.ReferLicence.ReferGroupSetting
+                            ' Refer groups are not taken from the source. Twenty groups numbered "1"
+                            ' through "20" (as strings) are appended with no other fields set.
+                            For i As Integer = 1 To 20      '1～20
+                                Dim ReferLicenceGroup As New CUserReferLicenceGroup()
+                                ReferLicenceGroup.ReferGroupNo = i.ToString
+                                .ReferGroupList.Add(ReferLicenceGroup)
+                            Next
+                        End With
+                    End If
 
                     'EditFlag
                     .EditFlag = CCommon.GetEditFlag(source.EditFlag)
