@@ -40,9 +40,8 @@ Namespace V31toV32.Address
             Dim aryDestEditIndex() As Integer = Nothing
             Dim intArrayIndex As Integer = 0
 
-            ' Nothing is touched and 0 is returned unless intStartIndex is below destList.Count -
-            ' 1.
-            If intStartIndex < destList.Count - 1 Then
+            ' Nothing is touched and 0 is returned unless intStartIndex is below destList.Count.
+            If intStartIndex < destList.Count Then
                 ' Example: with intStartIndex 2 and flags Add, Non, Change at indexes 2, 3 and 4,
                 ' the slots are 2 and 4.
                 For i = intStartIndex To destList.Count - 1
@@ -71,7 +70,7 @@ Namespace V31toV32.Address
                             Case DRADEVIO.bt.psa.v3.DataObjectV31.Device.Common.CEnumDefine.EEditFlag.eEditDelete, _
                                  DRADEVIO.bt.psa.v3.DataObjectV31.Device.Common.CEnumDefine.EEditFlag.eEditNon, _
                                  DRADEVIO.bt.psa.v3.DataObjectV31.Device.Common.CEnumDefine.EEditFlag.eEditReplace
-                                If IsEnableSendMode(objSource) Then
+                                If IsEnableSendMode(objSource) AndAlso cnt < intArrayIndex Then
                                     ' The slot entry is not Nothing, so ConvertItem overwrites
                                     ' that existing object instead of creating a new one. cnt
                                     ' advances only for entries actually written.
