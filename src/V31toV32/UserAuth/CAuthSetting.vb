@@ -142,12 +142,12 @@ Namespace V31toV32.UserAuth
                                     intInfoCnt = 2
                             End Select
                         End If
-                        ' Padding runs only while intInfoCnt is below 20 and adds Index values
+                        ' Padding runs only while intInfoCnt is at most 20 and adds Index values
                         ' intInfoCnt through 20 inclusive. For Nds there is one entry and
                         ' intInfoCnt is 2, so blanks 2 to 20 follow, 20 in all. ActiveDirectory
                         ' with 3 added domains gives 4 entries, intInfoCnt 5, and blanks 5 to 20,
                         ' again 20.
-                        If intInfoCnt < 20 Then
+                        If intInfoCnt <= 20 Then
                             For i = intInfoCnt To 20
                                 objServerInfo = New V32Parameter.CAuthenticationServerInfo
                                 ' A blank entry is a new object with only Index set, as text. It
