@@ -50,7 +50,7 @@ Namespace V31toV32.UserAuth
             '初期化
             With destList
                 '追記・修正・削除リストのインデックス抽出
-                If intStartIndex < .Count - 1 Then
+                If intStartIndex <= .Count - 1 Then
                     ' Entries before intStartIndex are never examined or overwritten.
                     For i = intStartIndex To .Count - 1
                         '追記・修正・削除判定
