@@ -57,9 +57,9 @@ Namespace V31toV322.Address
             '   フォーマット範囲の削除・追加対象のテーブルを検索する
             '--------------------------------------------------------------------------------
             With destList
-                ' Slots are searched only when intStartIndex is below Count - 1. Otherwise nothing
+                ' Slots are searched only when intStartIndex is below Count. Otherwise nothing
                 ' is written and 0 is returned.
-                If intStartIndex < .Count - 1 Then
+                If intStartIndex < .Count Then
                     For i = intStartIndex To .Count - 1
                         Select Case .Item(i).EditFlag
                             Case VSI322.Device.Common.CEnumDefine.EEditFlag.Add _
