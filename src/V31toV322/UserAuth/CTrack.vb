@@ -36,7 +36,7 @@ Namespace V31toV322.UserAuth
             Dim destCount As Integer = 0
 
             With destList
-                If intStartIndex >= .Count - 1 Then Return destCount
+                If intStartIndex >= .Count Then Return destCount
                 ' Collects, in list order, the indexes of destination records flagged MOD or ADD;
                 ' only these are overwritten.
                 For i = intStartIndex To .Count - 1
