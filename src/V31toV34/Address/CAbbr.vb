@@ -37,9 +37,9 @@ Namespace V31toV34.Address
             Dim intTargetIndex As Integer = 0
 
             With destList
-                ' Nothing is written unless intStartIndex is below the last index. With Count 5, a
-                ' start of 4 or more returns 0.
-                If intStartIndex < .Count - 1 Then
+                ' Nothing is written unless intStartIndex is at or below the last index. With Count 5, a
+                ' start of 5 or more returns 0.
+                If intStartIndex <= .Count - 1 Then
                     ' Example: with Count 6, start 1 and EDIT_NEW or EDIT_EDIT only at 1, 3 and 5,
                     ' the slot list becomes {1, 3, 5}.
                     For intIndex = intStartIndex To .Count - 1
