@@ -108,7 +108,7 @@ Namespace V31toV34.UserAuth
                         ' Padding entries carry only a sequential Index, from intListCount up to
                         ' 20 inclusive. For an Nds server this gives entry "1" plus padding "2" to
                         ' "20", 20 entries in all.
-                        If intListCount < 20 Then
+                        If intListCount <= 20 Then
                             For intIndex = intListCount To 20
                                 objV30AuthenticationServerInfo = New DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.Parameter.CAuthenticationServerInfo
                                 objV30AuthenticationServerInfo.Index = intIndex.ToString
