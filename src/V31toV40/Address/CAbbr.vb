@@ -57,9 +57,9 @@ Namespace V31toV40.Address
             posCount = 0
             Dim insertAt As Integer = 0
 
-            ' Nothing is moved and 0 is returned unless intStartIndex is below the last index of
-            ' destList. For a list of 5, a start index of 4 or higher does nothing.
-            If intStartIndex < destList.Count - 1 Then
+            ' Nothing is moved and 0 is returned unless intStartIndex is at or below the last index
+            ' of destList. For a list of 5, a start index of 5 or higher does nothing.
+            If intStartIndex <= destList.Count - 1 Then
 
                 For idx = intStartIndex To destList.Count - 1
 
