@@ -143,7 +143,7 @@ Namespace V31toV40.UserAuth
 
                     'entry = falseでEntry
                     Dim objAuthenticationServerInfo As DataObjectV40.Device.UserAuth.Parameter.CAuthenticationServerInfo
-                    If intCnt < 20 Then
+                    If intCnt <= 20 Then
                         'for entry
                         For intdex = intCnt To 20
 
