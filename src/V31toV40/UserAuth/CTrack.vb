@@ -87,6 +87,7 @@ Namespace V31toV40.UserAuth
                                      DataObjectV31.Device.Common.CEnumDefine.EEditFlag.Force
                                     ' The slot's existing object is overwritten in place. The n-th
                                     ' moved source goes to the n-th free slot.
+                                    If intIndexSource >= intCntDest Then Exit For
                                     ConvertItem(source, destList.Item(aryIndex(intIndexSource)))
                                     intIndexSource = intIndexSource + 1
 
