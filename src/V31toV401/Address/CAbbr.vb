@@ -70,9 +70,9 @@ Namespace V31toV401.Address
 
             With destList
 
-                ' The move runs only when intStartIndex is below the last index of destList.
+                ' The move runs only when intStartIndex is not past the last index of destList.
                 ' Otherwise no entry is touched and 0 is returned.
-                If intStartIndex < (.Count - 1) Then
+                If intStartIndex <= (.Count - 1) Then
 
                     ' This scans destList from intStartIndex to its end.
                     For intIdx As Integer = intStartIndex To (.Count - 1)
