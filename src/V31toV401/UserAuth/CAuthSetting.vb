@@ -125,7 +125,7 @@ Public Class CAuthSetting
                             iCounter = 2
                         End If
                     End If
-                    If iCounter < 20 Then '9→19
+                    If iCounter <= 20 Then '9→19
                         ' Pads with blank entries up to Index 20 inclusive. Example: three domains
                         ' give iCounter 5, so blanks 5 to 20 are added and the list holds 1 + 3 +
                         ' 16 = 20 entries.
