@@ -65,6 +65,7 @@ Namespace V31toV401.UserAuth
                               v3.DataObjectV31.Device.Common.CEnumDefine.EEditFlag.Delete
                             ' The return value is ignored because the existing destination object
                             ' is updated in place.
+                            If j >= intCopyCount Then Exit For
                             ConvertItem(sourceItem, destList.Item(aryIndex(j)))
                             j += 1
                     End Select
