@@ -36,7 +36,7 @@ Namespace V322toV30.UserAuth
             Dim intIndexCtr As Integer = 0
             Dim intMoveCount As Integer = 0
             With destList
-                If intStartIndex < .Count - DBL_NUM_INIT Then
+                If intStartIndex <= .Count - DBL_NUM_INIT Then
                     For intLoop = intStartIndex To .Count - DBL_NUM_INIT
                         Select Case .Item(intLoop).EditFlag
                             Case CBaseV30.Device.Common.CEnumDefine.EEditFlag.Replace _
