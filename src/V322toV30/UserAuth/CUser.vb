@@ -49,8 +49,8 @@ Namespace V322toV30.UserAuth
 	    Dim intCopyCount As Integer = 0
 
 	    With destList
-		' Nothing is copied and 0 is returned unless intStartIndex is below destList.Count - 1.
-		If intStartIndex < .Count - 1 Then
+		' Nothing is copied and 0 is returned unless intStartIndex is below destList.Count.
+		If intStartIndex <= .Count - 1 Then
 		    '追加・更新対象のインデックスを取得
 		    For i = intStartIndex To .Count - 1
 			' Only NEW or MODIFY slots from intStartIndex onward are targets; the index array
@@ -69,7 +69,7 @@ Namespace V322toV30.UserAuth
 		    If intIndexCount > 0 Then
 			' Non-deleted sources fill the collected slots in order. Example: slots 3 and 5 with
 			' sources A (NEW), B (DELETE), C (MODIFY) put A into 3 and C into 5, and 2 is
-			' returned. More such sources than slots runs past arrIndex and throws.
+			' returned. Sources beyond the collected slots are not copied.
 			For Each source As V322.Device.UserAuth.CUserInfo In sourceList
 			    Select Case source.EditFlag
 				Case V322.Device.Common.CEnumDefine.EEditFlag.DELETE
@@ -82,6 +82,7 @@ Namespace V322toV30.UserAuth
 				    ' needed.
 				    ConvertItem(source, .Item(arrIndex(intCopyCount)))
 				    intCopyCount = intCopyCount + 1
+				    If intCopyCount >= intIndexCount Then Exit For
 
 			    End Select
 
