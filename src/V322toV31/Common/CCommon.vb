@@ -31,6 +31,9 @@ Public Class CCommon
 
             Case V322.Device.Common.CEnumDefine.EEditFlag.Move
                 Return V31.Device.Common.CEnumDefine.EEditFlag.Move
+
+            Case V322.Device.Common.CEnumDefine.EEditFlag.Insert
+                Return V31.Device.Common.CEnumDefine.EEditFlag.Insert
         End Select
 
     End Function
