@@ -46,7 +46,7 @@ Namespace V322toV31.UserAuth
             With destList
 
                 '追加・交換の対象項目を抽出し変換先インデックス番号をwork領域へ格納
-                If intStartIndex < (.Count - 1) Then
+                If intStartIndex <= (.Count - 1) Then
                     For i As Integer = intStartIndex To .Count - 1
                         ' Only destination entries flagged ADD or INSERT from intStartIndex onward
                         ' can be overwritten. Their positions are collected first so they can be
@@ -70,6 +70,7 @@ Namespace V322toV31.UserAuth
                     '変換先作成
                     If setCount > 0 Then
                         For Each Item As SrcAuth.CTrackInfo In sourceList
+                            If cnt >= setCount Then Exit For
                             ' Only source entries flagged ADD, REPLACE or INSERT consume a slot.
                             ' All other source entries are skipped and use no slot.
                             Select Case Item.EditFlag
