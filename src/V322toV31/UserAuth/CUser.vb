@@ -36,9 +36,9 @@ Namespace V322toV31.UserAuth
             Dim index As Integer = 0
 
             With destList
-                ' Nothing is scanned or written unless intStartIndex is below Count - 1. In that
+                ' Nothing is scanned or written unless intStartIndex is below Count. In that
                 ' case the result is 0.
-                If intStartIndex < .Count - 1 Then
+                If intStartIndex < .Count Then
                     For i = intStartIndex To .Count - 1
                         Select Case .Item(i).EditFlag
                             Case Global.DRADEVIO.bt.psa.v3.DataObjectV31.Device.Common.CEnumDefine.EEditFlag.Add, _
@@ -60,6 +60,7 @@ Namespace V322toV31.UserAuth
                                     Global.DRADEVIO.bt.psa.v4.DataObjectV322.Device.Common.CEnumDefine.EEditFlag.Keep
                                     ' The existing destination entry is overwritten in place and
                                     ' is not swapped out of the list.
+                                    If index >= j Then Exit For
                                     CUser.ConvertItem(sourceItem, .Item(intListIndex(index)))
                                     index += 1
                             End Select
