@@ -71,7 +71,7 @@ Namespace V322toV34.Address
             Dim i As Integer = 0
             
             'snddestIndexへの抽出処理
-            If intStartIndex < destList.Count - 1 Then
+            If intStartIndex <= destList.Count - 1 Then
                 ' Only entries at or after intStartIndex are considered, so earlier entries are
                 ' never touched.
                 For i = intStartIndex To destList.Count - 1
@@ -106,7 +106,7 @@ Namespace V322toV34.Address
                                  DataObjectV322.Device.Common.CEnumDefine.EEditFlag.Modify
                                 ' Uses the same send-mode filter as CreateCollection, so a skipped
                                 ' entry does not use up a slot.
-                                If True = IsEnableSendMode(_Source) Then
+                                If True = IsEnableSendMode(_Source) AndAlso srcCount < destCount Then
                                     ConvertItem(_Source, destList(snddestIndex(srcCount)))
                                     'src_destIndexを更新
                                     srcCount += 1
