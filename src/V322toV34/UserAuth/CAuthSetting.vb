@@ -93,7 +93,7 @@ Public Class CAuthSetting
                     ' Any other authentication type, or a server type other than the three below,
                     ' adds no server entry and leaves DefaultServer as dest had it.
                     If strAuthType = "Server" Then
-                        strServerType = source.AuthMode.ServerSetting.ServerType
+                        strServerType = .ServerType
                         ' サーバー種別ごとに処理を行う
                         Select Case strServerType
                             'Active Directory
@@ -133,7 +133,7 @@ Public Class CAuthSetting
                         End Select
                     End If
                     ' 足りない分を生成する
-                    If intLoopCount < 20 Then
+                    If intLoopCount <= 20 Then
                         ' Both ends are inclusive. Starting at 2 adds 19 blanks, which makes 20
                         ' entries together with the one server entry.
                         For intIndex = intLoopCount To 20
@@ -251,7 +251,7 @@ Public Class CAuthSetting
                     .ServerType = "ActiveDirectory"
                     .ActiveDirectoryInfo.ActiveDirectoryDomain = source.ActiveDirectoryDomain
                     SetEditFlag(.EditFlag)
-                Case "Nds"
+                Case "Nds", "NdsOverTcpIp"
                     .Index = "1"                                                        ' INDEXに固定値を設定
                     .IsEntryInfo = True                                                 '登録情報1件目に対する設定
                     .ServerType = "Nds"
