@@ -45,9 +45,9 @@ Namespace V322toV34.UserAuth
             Dim destCount As Integer
             With destList
                 Dim startIndex As Integer = intStartIndex
-                ' Returns 0 whenever intStartIndex is not below .Count - 1, so a start at the last
-                ' element also copies nothing.
-                If intStartIndex >= .Count - 1 Then Return destCount '範囲外ならば0
+                ' Returns 0 whenever intStartIndex is not below .Count, so a start past the last
+                ' element copies nothing.
+                If intStartIndex >= .Count Then Return destCount '範囲外ならば0
 
                 '変換先コレクションの転送先インデックスを記録
                 cnt = 0
@@ -73,6 +73,7 @@ Namespace V322toV34.UserAuth
                     For Each sourceItem As V322.Device.UserAuth.CTrackInfo In sourceList
                         Select Case sourceItem.EditFlag
                             Case V322enum.EEditFlag.Add, V322enum.EEditFlag.Edit, V322enum.EEditFlag.Delete
+                                If destCount >= cnt Then Exit For
                                 ConvertItem(sourceItem, .Item(destIndex(destCount)))
                                 destCount += 1
                             Case Else
