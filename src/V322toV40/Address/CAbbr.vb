@@ -51,7 +51,7 @@ Namespace V322toV40.Address
 
             '' Caculated to find number of items that need to update in selection sort
             '' i.e, does not have EditFlag = "None"
-            If intStartIndex < destList.Count - 1 Then
+            If intStartIndex <= destList.Count - 1 Then
                 ' Collects, in ascending order, the dest indexes from intStartIndex onward whose
                 ' flag is Add or Modify. Example: start 2 and flags Add, None, Modify, Add at
                 ' indexes 2 to 5 give {2, 4, 5} and a count of 3.
@@ -95,7 +95,7 @@ Namespace V322toV40.Address
 
 
             ' This is the number of dest items overwritten, never more than the slots collected.
-            ' It is 0 when intStartIndex is at or past the last dest index, because the scan above
+            ' It is 0 when intStartIndex is past the last dest index, because the scan above
             ' then does not run.
             Return intCurrentIndexDestList
         End Function
