@@ -38,6 +38,18 @@ Namespace V322toV40.Common
 
                 Case DataObjectV322.Device.Common.CEnumDefine.EEditFlag.Operation
                     Return DataObjectV40.Device.Common.CEnumDefine.EEditFlag.Operation
+
+                Case DataObjectV322.Device.Common.CEnumDefine.EEditFlag.New_
+                    Return DataObjectV40.Device.Common.CEnumDefine.EEditFlag.New_
+
+                Case DataObjectV322.Device.Common.CEnumDefine.EEditFlag.Modify
+                    Return DataObjectV40.Device.Common.CEnumDefine.EEditFlag.Modify
+
+                Case DataObjectV322.Device.Common.CEnumDefine.EEditFlag.Delete
+                    Return DataObjectV40.Device.Common.CEnumDefine.EEditFlag.Delete
+
+                Case DataObjectV322.Device.Common.CEnumDefine.EEditFlag.None
+                    Return DataObjectV40.Device.Common.CEnumDefine.EEditFlag.None
             End Select
         End Function
 
