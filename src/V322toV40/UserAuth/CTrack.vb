@@ -53,9 +53,9 @@ Namespace V322toV40.UserAuth
             Dim intIndex As Integer = 0
 
             With destList
-                ' Runs only when intStartIndex is below the last index of destList. Otherwise
+                ' Runs only when intStartIndex is at or below the last index of destList. Otherwise
                 ' nothing is overwritten and 0 is returned.
-                If (intStartIndex < .Count - 1) Then
+                If (intStartIndex <= .Count - 1) Then
                     For i = intStartIndex To .Count - 1
                         ' Only items from intStartIndex on that are flagged Modify or None become
                         ' targets. Any other flag leaves the item untouched. Target indexes are
