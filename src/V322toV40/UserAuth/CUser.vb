@@ -50,10 +50,10 @@ Public Class CUser
         Dim intCount As Integer = 0
 
         With destList
-            ' Runs only when intStartIndex is at least two below destList.Count; otherwise nothing
+            ' Runs only when intStartIndex is below destList.Count; otherwise nothing
             ' is moved and 0 is returned. Example: with 5 entries, start 3 scans indexes 3 and 4,
-            ' while start 4 moves nothing.
-            If intStartIndex < .Count - 1 Then
+            ' start 4 scans index 4, while start 5 moves nothing.
+            If intStartIndex < .Count Then
 
                 '■■■ 移し換えるデータ件数と元データと先データの位置を調べる ■■■
                 For intDestIndex = intStartIndex To CInt(.Count) - 1
