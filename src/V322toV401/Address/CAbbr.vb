@@ -104,7 +104,7 @@ Namespace V322toV401.Address
                                      DRADEVIO.bt.psa.v4.DataObjectV322.Device.Common.CEnumDefine.EEditFlag.Add, _
                                      DRADEVIO.bt.psa.v4.DataObjectV322.Device.Common.CEnumDefine.EEditFlag.Update
 
-                                    If IsEnableSendMode(source) = True Then
+                                    If IsEnableSendMode(source) = True AndAlso myIndex < myEditFlagCount Then
                                         ' The existing slot object is filled in place instead of
                                         ' being replaced, so fields ConvertItem does not set keep
                                         ' their old values.
