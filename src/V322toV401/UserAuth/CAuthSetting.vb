@@ -141,7 +141,7 @@ Namespace V322toV401.UserAuth
                             ' Pads with blank entries numbered from intJISCount through 20. For
                             ' example, intJISCount 2 adds 19 entries with Index "2" to "20", and
                             ' intJISCount 1 adds 20.
-                            If intJISCount < 20 Then
+                            If intJISCount <= 20 Then
                                 Dim objServerInfo As DataObjectV401.Device.UserAuth.Parameter.CAuthenticationServerInfo
                                 For i = intJISCount To 20
                                     objServerInfo = New DataObjectV401.Device.UserAuth.Parameter.CAuthenticationServerInfo()
