@@ -56,6 +56,7 @@ Namespace V322toV401.UserAuth
                     ' to slot 2, the second to slot 5. Items with any other flag are skipped and
                     ' use no slot.
                     For Each item As V322.Device.UserAuth.CTrackInfo In sourceList
+                        If intUseCount >= intCount Then Exit For
                         Select Case item.EditFlag
                             Case V322.Device.Common.CEnumDefine.EEditFlag.ADD, V322.Device.Common.CEnumDefine.EEditFlag.Update, V322.Device.Common.CEnumDefine.EEditFlag.NONE
                                 CTrack.ConvertItem(item, destList(intAddIndex(intUseCount)))
