@@ -29,6 +29,10 @@ Namespace V32toV30.Common
             ' not listed raises no error; _value then keeps its default, which is whatever V3.0
             ' member has the number 0.
             Select Case objEditFlag
+                Case DataObjectV32.Device.Common.CEnumDefine.EEditFlag.NONE
+                    _value = DataObjectV30.Device.Common.CEnumDefine.EEditFlag.NONE
+                Case DataObjectV32.Device.Common.CEnumDefine.EEditFlag.EDIT
+                    _value = DataObjectV30.Device.Common.CEnumDefine.EEditFlag.EDIT
                 Case DataObjectV32.Device.Common.CEnumDefine.EEditFlag.HIDDEN
                     _value = DataObjectV30.Device.Common.CEnumDefine.EEditFlag.HIDDEN
                 Case DataObjectV32.Device.Common.CEnumDefine.EEditFlag.ADD
