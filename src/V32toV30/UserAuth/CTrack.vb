@@ -32,7 +32,7 @@ Public Class CTrack
 
         'get copy data list index
         With destList
-            If intStartIndex < .Count - 1 Then
+            If intStartIndex <= .Count - 1 Then
                 For j = intStartIndex To .Count - 1
                     Select Case .Item(j).EditFlag
                         Case CommonV30.CEnumDefine.EEditFlag.Edit, CommonV30.CEnumDefine.EEditFlag.Add
