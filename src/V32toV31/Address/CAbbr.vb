@@ -51,6 +51,7 @@ Namespace V32toV31.Address
                                 ' Entries skipped by IsEnableSendMode use up no slot, so the later
                                 ' entries shift forward to fill it.
                                 If IsEnableSendMode(item) Then
+                                    If intSend >= intEditCount Then Exit For
                                     ConvertItem(item, destList(index(intSend)))
                                     intSend = intSend + 1
                                 End If
