@@ -63,6 +63,7 @@ Public Class CTrack
                                 DataObjectV32.Device.Common.CEnumDefine.EEditFlag.Add, _
                                 DataObjectV32.Device.Common.CEnumDefine.EEditFlag.Change
                                 'V3.2で一覧にフラグが立っているものをV3.1側に渡す
+                                If cntSourceIndex >= cntDestIndex Then Exit For
                                 ConvertItem(objTrackInfoSource, .Item(arrDestIndex(cntSourceIndex)))
                                 cntSourceIndex += 1
                         End Select
