@@ -38,9 +38,9 @@ Namespace V32toV322.Address
             Dim destListCount As Integer = 0
 
             With destList
-                ' When intStartIndex is not below the last index (Count - 1), nothing is changed
+                ' When intStartIndex is past the last index (Count - 1), nothing is changed
                 ' and 0 is returned.
-                If Not intStartIndex >= (.Count - 1) Then
+                If Not intStartIndex > (.Count - 1) Then
                     For i = intStartIndex To (.Count - 1)
 
                         ' Only entries flagged Add or Update are collected as slots to overwrite.
