@@ -119,7 +119,7 @@ Namespace V32toV322.UserAuth
                                 End Select
                         End Select
                         'DFのデフォルト追加．UI上必須項目（２０個全て）
-                        If (nDFServerInfoNo < 20) Then
+                        If (nDFServerInfoNo <= 20) Then
                             Dim objDFSetting As DataObjectV322.Device.UserAuth.Parameter.CAuthenticationServerInfo
                             For i = nDFServerInfoNo To 20
                                 objDFSetting = New DataObjectV322.Device.UserAuth.Parameter.CAuthenticationServerInfo
