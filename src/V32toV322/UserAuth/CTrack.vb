@@ -45,9 +45,9 @@ Namespace V32toV322.UserAuth
             '■ 移送先の要素をサーチする。
             '　編集モードのままレコードの上書きを行う。
             With destList
-                ' Nothing is written and 0 is returned when intStartIndex is not below the last
+                ' Nothing is written and 0 is returned when intStartIndex is beyond the last
                 ' index of destList.
-                If intStartIndex < .Count - 1 Then
+                If intStartIndex <= .Count - 1 Then
                     For i As Integer = intStartIndex To .Count - 1
 
                         ' Only Created or Modified destination records become slots, kept in
