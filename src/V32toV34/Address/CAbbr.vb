@@ -51,7 +51,7 @@ Namespace V32toV34.Address
             Dim intIdx As Integer = 0
 
             With destList
-                If intStartIndex < .Count - 1 Then
+                If intStartIndex < .Count Then
                     'Get deleted and add-requested Items
                     For i = intStartIndex To .Count - 1
                         Select Case .Item(i).EditFlag
