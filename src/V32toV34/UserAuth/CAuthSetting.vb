@@ -131,8 +131,8 @@ Namespace V32toV34.UserAuth
                         ' number. For example, Active Directory with 3 domain entries leaves
                         ' intAuthGroupIndex at 5, so slots 5 to 20 (16 entries) are added. A
                         ' non-Server auth type adds 20 blanks, "1" to "20". When the next slot is
-                        ' 20 or more, nothing is added.
-                        If (Not (intAuthGroupIndex) >= 20) Then
+                        ' beyond 20, nothing is added.
+                        If (Not (intAuthGroupIndex) > 20) Then
                             'デフォルト点を残りから作成
                             For intIndex = intAuthGroupIndex To 20
                                 objAuthenticationServerInfo = New CAuthenticationServerInfo()
