@@ -31,14 +31,14 @@ Namespace V32toV34.UserAuth
         Public Shared Function MoveCollection(ByVal sourceList As v3.DataObjectV32.Device.UserAuth.CTrackInfoCollection, _
                                               ByRef destList As v4.DataObjectV34.Device.UserAuth.CTrackInfoCollection, _
                                               ByVal intStartIndex As Integer) As Integer
-            ' Only runs when at least two destination entries lie at or after intStartIndex; with
-            ' one or none, nothing is copied and 0 is returned.
+            ' Only runs when at least one destination entry lies at or after intStartIndex; with
+            ' none, nothing is copied and 0 is returned.
             Dim intIndex As Integer
             Dim intIndexes() As Integer = Nothing
             Dim intNewCnt As Integer = 0
             Dim intCnt As Integer = 0
             With destList
-                If intStartIndex < .Count - 1 Then
+                If intStartIndex < .Count Then
                     For intIndex = intStartIndex To .Count - 1
                         Select Case .Item(intIndex).EditFlag
                             Case v4.DataObjectV34.Device.Common.CEnumDefine.EEditFlag.ADD, v4.DataObjectV34.Device.Common.CEnumDefine.EEditFlag.UPDATE
@@ -57,6 +57,7 @@ Namespace V32toV34.UserAuth
                                 Case v3.DataObjectV32.Device.Common.CEnumDefine.EEditFlag.ADD, _
                                      v3.DataObjectV32.Device.Common.CEnumDefine.EEditFlag.DELETE, _
                                      v3.DataObjectV32.Device.Common.CEnumDefine.EEditFlag.UPDATE
+                                    If intCnt >= intNewCnt Then Exit For
                                     ' Overwrites the existing destination object in place, so
                                     ' references held elsewhere see the new values.
                                     ConvertItem(destItem, .Item(intIndexes(intCnt)))
