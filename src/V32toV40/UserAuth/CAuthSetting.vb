@@ -189,7 +189,7 @@ Namespace V32toV40.UserAuth
                         ' example, Nds gives entry 1 plus blanks 2 to 20, which is 20 entries.
                         ' ActiveDirectory with 3 domains gives 1 + 3 entries, so intCount is 5 and
                         ' the blanks are 5 to 20.
-                        If intCount < 20 Then
+                        If intCount <= 20 Then
                             For i = intCount To 20
                                 Dim objV40AuthenticationServerInfo As New DataObjectV40.Device.UserAuth.Parameter.CAuthenticationServerInfo
                                 ' Index is stored as text, so the loop counter is converted with
