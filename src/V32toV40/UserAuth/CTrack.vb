@@ -22,9 +22,9 @@ Public Class CTrack
         Dim cppSourceCount As Integer = 0
         Dim cppDestIndex As Integer = 0
         With destList
-            ' Runs only when intStartIndex is below the last index. With Count 5, a start of 4 or
+            ' Runs only when intStartIndex is at or below the last index. With Count 5, a start of 5 or
             ' more fills nothing and returns 0.
-            If intStartIndex < destList.Count - 1 Then
+            If intStartIndex <= destList.Count - 1 Then
                 For i = intStartIndex To destList.Count - 1
                     Select Case destList(i).EditFlag
                         Case DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common.CEnumDefine.EEditFlag.Update
@@ -50,9 +50,9 @@ Public Class CTrack
                                     DRADEVIO.bt.psa.v3.DataObjectV32.Device.Common.CEnumDefine.EEditFlag.Delete, _
                                     DRADEVIO.bt.psa.v3.DataObjectV32.Device.Common.CEnumDefine.EEditFlag.Update
                                 ' The nth source entry flagged Add, Delete or Update is written
-                                ' into the nth collected destination entry. There must be no more
-                                ' such source entries than collected positions, or the index runs
-                                ' past the array.
+                                ' into the nth collected destination entry. Such source entries
+                                ' beyond the collected positions are not written.
+                                If cppDestIndex >= cppSourceCount Then Exit For
                                 ConvertItem(source, .Item(cppSourceIndex(cppDestIndex)))
                                 cppDestIndex += 1
                         End Select
