@@ -59,7 +59,7 @@ Namespace V32toV401.Address
                         For Each m_myObject As v3.DataObjectV32.Device.Address.CAbbr In sourceList
                             Select Case m_myObject.EditFlag
                                 Case v3.DataObjectV32.Device.Common.CEnumDefine.EEditFlag.INSERT, v3.DataObjectV32.Device.Common.CEnumDefine.EEditFlag.UPDATE, v3.DataObjectV32.Device.Common.CEnumDefine.EEditFlag.DELETE
-                                    If IsEnableSendMode(m_myObject) Then
+                                    If IsEnableSendMode(m_myObject) AndAlso m_intArgCount < m_intargIndex Then
                                         ' The destination item is not Nothing here, so ConvertItem
                                         ' fills it in place rather than replacing it.
                                         ConvertItem(m_myObject, .Item(m_AryIndex(m_intArgCount)))
