@@ -118,7 +118,7 @@ Namespace V32toV401.UserAuth
                         ' carries only its Index. For example, Active Directory with 3 domain
                         ' entries leaves intAuthInfoIndex at 5, so indices 5 to 20 are added. Nds
                         ' and Ntlm pad 2 to 20, and the no-server case pads 1 to 20.
-                        If intAuthInfoIndex < 20 Then
+                        If intAuthInfoIndex <= 20 Then
                             For intCount = intAuthInfoIndex To 20
                                 ' Padding entries do not go through SetEditFlag, so their EditFlag
                                 ' stays at whatever a new object starts with.
