@@ -35,9 +35,8 @@ Namespace V32toV401.UserAuth
             Dim intEditFlagCount As Integer = 0
             Dim i As Integer
             With destList
-                ' A start index at or past the last entry leaves the list untouched and returns 0,
-                ' so a start index on the final entry is never considered.
-                If intStartIndex < .Count - 1 Then
+                ' A start index past the last entry leaves the list untouched and returns 0.
+                If intStartIndex < .Count Then
                     For i = intStartIndex To .Count - 1
                         ' Only Edited or Appended entries from the start index onward can be
                         ' overwritten, and their indexes are kept in list order.
