@@ -23,10 +23,10 @@ Namespace V32toV401.UserAuth
             Dim indexListCount As Integer = 0
             Dim index As Integer = 0
             With destList
-                ' Nothing is copied unless intStartIndex is below the last index. With 5 target
-                ' entries, start index 3 scans indices 3 and 4, while start index 4 copies
-                ' nothing. An empty target also copies nothing.
-                If intStartIndex < (.Count - 1) Then
+                ' Nothing is copied unless intStartIndex is at or below the last index. With 5 target
+                ' entries, start index 3 scans indices 3 and 4, while start index 4 scans
+                ' index 4 only. An empty target also copies nothing.
+                If intStartIndex <= (.Count - 1) Then
                     For i As Integer = intStartIndex To (.Count - 1)
                         Select Case .Item(i).EditFlag
                             Case DRADEVIO.bt.psa.v4.DataObjectV401.Device.Common.CEnumDefine.EEditFlag.Change, DRADEVIO.bt.psa.v4.DataObjectV401.Device.Common.CEnumDefine.EEditFlag.Notice
