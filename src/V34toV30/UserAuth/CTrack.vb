@@ -72,8 +72,7 @@ Public Class CTrack
 
             ' Pairing is by position: the nth source entry flagged Invalid, Valid or Added goes
             ' into the nth mapped entry. Other flags are skipped without using a slot. If there
-            ' are more such source entries than mapped slots, the index runs past the end of the
-            ' map.
+            ' are more such source entries than mapped slots, the ones left over are not written.
             For Each sourceInfo As V34.Device.UserAuth.CTrackInfo In sourceList
                 Select Case sourceInfo.EditFlag
                     Case V34.Device.Common.CEnumDefine.EEditFlag.Invalid
@@ -82,6 +81,8 @@ Public Class CTrack
                     Case Else
                         Continue For
                 End Select
+
+                If intItemCount >= intMaxRowCount Then Exit For
 
                 ' The return value is not needed, since the mapped entry is filled in place.
                 ConvertItem(sourceInfo, _
