@@ -32,7 +32,7 @@ Namespace V34toV30.UserAuth
             Dim objDataSetting As DataObjectV34.Device.UserAuth.CUserInfo
             With destList
                 ' When this condition fails, nothing is written and the result is 0.
-                If (intStartIndex < (.Count - 1)) Then
+                If (intStartIndex <= (.Count - 1)) Then
                     ' Only entries flagged Update or Delete from intStartIndex onward can receive
                     ' data. Their positions are collected in ascending order.
                     For index = intStartIndex To (.Count - 1)
@@ -50,6 +50,9 @@ Namespace V34toV30.UserAuth
                         For Each objDataSetting In sourceList
                             Select Case objDataSetting.EditFlag
                                 Case DataObjectV34.Device.Common.CEnumDefine.EEditFlag.None, DataObjectV34.Device.Common.CEnumDefine.EEditFlag.Add, DataObjectV34.Device.Common.CEnumDefine.EEditFlag.Update
+                                    If (changeIndex >= valueIndex) Then
+                                        Exit For
+                                    End If
                                     CUser.ConvertItem(objDataSetting, .Item(indexBuffer(changeIndex)))
                                     changeIndex += 1
                             End Select
