@@ -39,9 +39,9 @@ Namespace V34toV31.Address
             Dim lngPoint As Integer = 0
 
             With destList
-                ' Nothing is moved unless intStartIndex is below the last index of destList;
+                ' Nothing is moved unless intStartIndex is at or below the last index of destList;
                 ' otherwise 0 is returned.
-                If intStartIndex < destList.Count - 1 Then
+                If intStartIndex <= destList.Count - 1 Then
                     For intLoop = intStartIndex To destList.Count - 1
 
                         Select Case destList(intLoop).EditFlag
