@@ -73,6 +73,7 @@ Public Class CTrack
                              V34M34D.Common.CEnumDefine.EEditFlag.UPD
                             ' The existing destination item is passed in, so its fields are
                             ' rewritten rather than the item being replaced in the list.
+                            If ii >= i Then Exit For
                             ConvertItem(sourceItem, convertedList(changeArray(ii)))
                             ii += 1
                     End Select
