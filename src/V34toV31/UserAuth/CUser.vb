@@ -31,9 +31,9 @@ Namespace V34toV31.UserAuth
             Dim intArrCount As Integer = 0
 
             With destList
-                ' The loop only runs when the start index is below the last index. With Count 5
-                ' and start 4 nothing is touched and 0 is returned.
-                If intStartIndex < .Count - 1 Then
+                ' The loop only runs when the start index is a valid index. With Count 5
+                ' and start 4 only the last entry is considered.
+                If intStartIndex <= .Count - 1 Then
                     For i As Integer = intStartIndex To .Count - 1
                         ' Only entries flagged Add or Update, from the start index on, become
                         ' target slots. For example, flags Add, NoChange, Update, Delete at
@@ -55,6 +55,7 @@ Namespace V34toV31.UserAuth
                                 ' next collected slot, so the n-th such item lands in the n-th
                                 ' slot.
                                 Case DRADEVIO.bt.psa.v4.DataObjectV34.Device.Common.CEnumDefine.EEditFlag.UNSET, DRADEVIO.bt.psa.v4.DataObjectV34.Device.Common.CEnumDefine.EEditFlag.NoChange, DRADEVIO.bt.psa.v4.DataObjectV34.Device.Common.CEnumDefine.EEditFlag.Delete
+                                    If intAddCount >= intArrCount Then Exit For
                                     ConvertItem(sourceItem, .Item(arrIndex(intAddCount)))
                                     intAddCount += 1
                             End Select
