@@ -34,9 +34,9 @@ Namespace V34toV32.Address
 			Dim iRes As Integer = 0
 
 			With destList
-				' With intStartIndex at the last index or beyond, nothing is scanned and 0 is
-				' returned, so a single remaining entry is never overwritten.
-				If intStartIndex < (.Count - 1) Then
+				' With intStartIndex beyond the last index, nothing is scanned and 0 is
+				' returned.
+				If intStartIndex <= (.Count - 1) Then
 					For iSourceIndex = intStartIndex To .Count - 1
 						Select Case .Item(iSourceIndex).EditFlag
 							Case DRADEVIO.bt.psa.v3.DataObjectV32.Device.Common.CEnumDefine.EEditFlag.Add_ _
@@ -54,6 +54,7 @@ Namespace V34toV32.Address
 					' read at all.
 					If iDestIndex > 0 Then
 						For Each source In sourceList
+							If iRes >= iDestIndex Then Exit For
 							' Source entries with any other flag, and those failing the send-mode
 							' check, use up no destination slot.
 							Select Case source.EditFlag
