@@ -32,7 +32,7 @@ Namespace V34toV32.UserAuth
             Dim intTmpCount As Integer = 0
             With destList
 
-                If intStartIndex < .Count - 1 Then
+                If intStartIndex <= .Count - 1 Then
 
                     ' Search in new list
                     For index As Integer = intStartIndex To .Count - 1
@@ -59,6 +59,10 @@ Namespace V34toV32.UserAuth
                             ' no slot.
                             Select Case srcItem.EditFlag
                                 Case V4.DataObjectV34.Device.Common.CEnumDefine.EEditFlag.eAddition, V4.DataObjectV34.Device.Common.CEnumDefine.EEditFlag.eUpdate, V4.DataObjectV34.Device.Common.CEnumDefine.EEditFlag.eNone
+                                    If intTmpCount >= intAddCount Then
+                                        Exit For
+                                    End If
+
                                     ' Convert to source to dest
                                     ConvertItem(srcItem, .Item(intArr(intTmpCount)))
 
