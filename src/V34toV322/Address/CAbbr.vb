@@ -67,9 +67,9 @@ Namespace V34toV322.Address
             Dim intContentNo As Integer = 0
 
             With destList
-                ' The test is strictly below Count - 1. When intStartIndex is the last index or
-                ' beyond, nothing is written and 0 is returned.
-                If intStartIndex < .Count - 1 Then
+                ' The test is Count - 1 or below. When intStartIndex is beyond the last index,
+                ' nothing is written and 0 is returned.
+                If intStartIndex <= .Count - 1 Then
                     ' Example: with intStartIndex 2 and items 2 to 5 flagged Insert, NoSet,
                     ' Update, Insert, IFlag becomes {2, 4, 5}.
                     For i = intStartIndex To .Count - 1
@@ -96,6 +96,7 @@ Namespace V34toV322.Address
                                         ' so in the example above the first one overwrites item 2
                                         ' and the second item 4. The slot object is passed in, so
                                         ' ConvertItem fills it instead of creating a new one.
+                                        If intContentNo >= intSetCount Then Exit For
                                         ConvertItem(source, .Item(IFlag(intContentNo)))
                                         intContentNo += 1
                                     End If
