@@ -53,10 +53,10 @@ Namespace V34toV322.UserAuth
             j = 0
             Dim k As Integer = 0
 
-            ' Nothing is scanned or changed, and 0 is returned, unless intStartIndex is at least
-            ' two below destList.Count. With Count 5, start 3 scans indexes 3 and 4, while start 4
-            ' returns 0.
-            If intStartIndex < destList.Count - 1 Then
+            ' Nothing is scanned or changed, and 0 is returned, unless intStartIndex is below
+            ' destList.Count. With Count 5, start 3 scans indexes 3 and 4, while start 4 scans
+            ' index 4.
+            If intStartIndex <= destList.Count - 1 Then
                 For i = intStartIndex To destList.Count - 1
                     Select Case destList.Item(i).EditFlag
                         Case DRADEVIO.bt.psa.v4.DataObjectV322.Device.Common.CEnumDefine.EEditFlag.Add, _
