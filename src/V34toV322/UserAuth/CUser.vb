@@ -80,10 +80,10 @@ Namespace V34toV322.UserAuth
             '移行先IDインデックス取得
             '----------------------
             With destList
-                ' This block only runs when at least two entries lie at or after intStartIndex;
-                ' with 5 entries, a start of 3 proceeds, but a start of 4 returns 0 without
+                ' This block only runs when at least one entry lies at or after intStartIndex;
+                ' with 5 entries, a start of 4 proceeds, but a start of 5 returns 0 without
                 ' changing anything.
-                If intStartIndex < .Count - 1 Then
+                If intStartIndex < .Count Then
                     For i = intStartIndex To .Count - 1
                         '取り出した項目で分岐
                         Select Case (.Item(i).EditFlag)
