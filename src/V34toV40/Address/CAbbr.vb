@@ -81,6 +81,7 @@ Namespace V34toV40.Address
                                 Case DataObjectV34.Device.Common.CEnumDefine.EEditFlag.Add, DataObjectV34.Device.Common.CEnumDefine.EEditFlag.Update, DataObjectV34.Device.Common.CEnumDefine.EEditFlag.Delete
                                     '◆変換対象データ
                                     If IsEnableSendMode(item) = True Then
+                                        If intSize >= intMaxSize Then Exit For
                                         '◆＋１＝宛先アイテム取得
                                         ConvertItem(item, .Item(intIndexList(intSize)))
                                         intSize += 1
