@@ -38,7 +38,7 @@ Namespace V34toV40.UserAuth
 
             With destList
                 '移送先の開始位置から移送可能なインデックスを求める
-                If intStartIndex < .Count - 1 Then
+                If intStartIndex <= .Count - 1 Then
                     ' Only slots flagged Invalid or Reference are collected. Slots with any other
                     ' flag keep their existing object untouched.
                     For i = intStartIndex To .Count - 1
@@ -85,6 +85,8 @@ Namespace V34toV40.UserAuth
                                     '上記以外（新規追加）のときは処理しない
                                     Continue For
                             End Select
+
+                            If intMoveCounter >= intDestIndexListCount Then Exit For
 
                             '移送先へ移送
                             ConvertItem(sourceItem, .Item(intDestIndexList(intMoveCounter)))
