@@ -61,10 +61,10 @@ Namespace V34toV401.Address
 
             Dim intLoop As Integer = 0
             With destList
-                ' Only runs when at least two positions remain from intStartIndex. With Count = 5,
-                ' a start of 3 scans positions 3 and 4, while a start of 4 does nothing and
-                ' returns 0.
-                If intStartIndex < .Count - 1 Then
+                ' Only runs when at least one position remains from intStartIndex. With Count = 5,
+                ' a start of 3 scans positions 3 and 4, while a start of 4 scans position 4
+                ' only.
+                If intStartIndex <= .Count - 1 Then
                     ' targetList collects, in ascending order, the destination positions that may
                     ' be overwritten.
                     For iloop = intStartIndex To .Count - 1
@@ -100,11 +100,11 @@ Namespace V34toV401.Address
                                     ''***対象外モードの場合登録しない***
 
                                     'ﾌﾟﾛﾊﾟﾃｨの内容をデータオブジェクトに反映（配列のインデックス位置も指定する）
-                                    If IsEnableSendMode(abbr) = True Then
+                                    If IsEnableSendMode(abbr) = True AndAlso intLoop < intTargetCount Then
                                         ' The k-th eligible source entry overwrites the k-th
-                                        ' matched position. The number of eligible source entries
-                                        ' must not exceed intTargetCount, or targetList(intLoop)
-                                        ' is out of range. Matched positions left over keep their
+                                        ' matched position. Eligible source entries beyond
+                                        ' intTargetCount are not written, as no matched position
+                                        ' remains for them. Matched positions left over keep their
                                         ' old contents. ConvertItem also writes the source
                                         ' EditFlag into the overwritten entry.
                                         ConvertItem(abbr, .Item(targetList(intLoop)))
