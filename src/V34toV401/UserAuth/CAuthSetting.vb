@@ -127,7 +127,7 @@ Public Class CAuthSetting
 
                     ' Padding numbers entries from intCnt to 20. Example: Nds gives intCnt 2, so
                     ' blanks 2 to 20 are added and the list holds 20 entries.
-                    If intCnt < 20 Then
+                    If intCnt <= 20 Then
                         For intIndex = intCnt To 20
                             ' A blank entry has only its Index set.
                             Dim objServerInfo As New DataObjectV401.Device.UserAuth.Parameter.CAuthenticationServerInfo()
@@ -263,8 +263,8 @@ Public Class CAuthSetting
 
         With objauthenticationServerInfo
             .Index = source.Index
-            ' Unlike ChengeBoolean, CType has no special case for empty text.
-            .IsEntryInfo = CType(source.Entry, Boolean)
+            ' ChengeBoolean turns empty text into False.
+            .IsEntryInfo = Common.CCommon.ChengeBoolean(source.Entry)
             .ServerType = "ActiveDirectory"
             .ServerName = source.ActiveDirectoryDomain
             .ActiveDirectoryInfo.ActiveDirectoryDomain = source.ActiveDirectoryDomain
