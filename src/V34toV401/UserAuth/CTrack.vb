@@ -75,6 +75,7 @@ Public Class CTrack
                     ' in order: the first such source item fills the first slot, the second fills
                     ' the second, and so on.
                     For Each item In sourceList
+                        If intResult >= intLength Then Exit For
                         Select Case item.EditFlag
                             Case DataObjectV34.Device.Common.CEnumDefine.EEditFlag.eEdited, _
                                 DataObjectV34.Device.Common.CEnumDefine.EEditFlag.eOld, _
