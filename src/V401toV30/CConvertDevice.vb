@@ -56,7 +56,7 @@ Namespace V401toV30
                 End If
                 Return retDeviceData
             Catch ex As Exception
-                Return retDeviceData
+                Throw
             End Try
         End Function
 
