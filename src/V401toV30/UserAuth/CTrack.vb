@@ -71,6 +71,7 @@ Public Class CTrack
 
                                 ' The slot object is overwritten in place, so destList keeps the
                                 ' same item references.
+                                If p >= h Then Exit For
                                 ConvertItem(objTrackInfoV401, .Item(arrDirty(p)))
                                 p += 1
                         End Select
