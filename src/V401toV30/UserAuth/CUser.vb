@@ -52,9 +52,9 @@ Public Class CUser
 
         ' 移送先での該当データのインデックスを抽出する
         With destList
-            ' The test is strict. When intStartIndex is the last index or beyond, nothing is
+            ' When intStartIndex is beyond the last index, nothing is
             ' scanned and 0 is returned.
-            If (intStartIndex < (.Count - 1)) Then
+            If (intStartIndex <= (.Count - 1)) Then
                 For i = intStartIndex To (.Count - 1)
                     Select Case .Item(i).EditFlag
                         Case DRADEVIO.bt.psa.v3.DataObjectV30.Device.Common.CEnumDefine.EEditFlag.NEW _
