@@ -61,8 +61,8 @@ Public Class CAbbr
         intCount = 0
         intIdx = 0
 
-        ' When intStartIndex is not below the last index, nothing is scanned and 0 is returned.
-        If Not (intStartIndex >= (destList.Count - 1)) Then
+        ' When intStartIndex is past the last index, nothing is scanned and 0 is returned.
+        If Not (intStartIndex >= destList.Count) Then
 
             With destList
                 ' get change index
@@ -92,10 +92,10 @@ Public Class CAbbr
                                 DataObjectV401.Device.Common.CEnumDefine.EEditFlag.Modify
                                 ' This is the same send-mode check as CreateCollection, so both
                                 ' paths keep the same entries.
-                                If IsEnableSendMode(source) Then
+                                If IsEnableSendMode(source) AndAlso intIdx < intCount Then
                                     ' Slots are used in order. intChange holds exactly intCount
-                                    ' indexes, so more eligible sources than slots would run past
-                                    ' its end. The slot is not Nothing, so ConvertItem fills that
+                                    ' indexes, so eligible sources beyond the slots are not
+                                    ' written. The slot is not Nothing, so ConvertItem fills that
                                     ' object in place and replaces its edit flag with the source's
                                     ' mapped flag.
                                     ConvertItem(source, .Item(intChange(intIdx)))
