@@ -35,7 +35,7 @@ Namespace V401toV31.UserAuth
             Dim insertCount As Integer = 0
 
             With destList
-                If intStartIndex < .Count - 1 Then
+                If intStartIndex < .Count Then
                     For i As Integer = intStartIndex To .Count - 1
                         ' The empty Update and Delete branches fall through to record the index.
                         ' Every other flag skips the entry.
@@ -61,6 +61,7 @@ Namespace V401toV31.UserAuth
                                                         , v4.DataObjectV401.Device.Common.CEnumDefine.EEditFlag.Add _
                                                         , v4.DataObjectV401.Device.Common.CEnumDefine.EEditFlag.Update
 
+                                    If insertCount >= updateCount Then Exit For
                                     ConvertItem(trackInfo, .Item(updateListIndex(insertCount)))
                                     insertCount = insertCount + 1
                             End Select
