@@ -49,7 +49,7 @@ Namespace V401toV31.UserAuth
             ' Only existing dest entries marked Add or Update are written over. No entries are
             ' appended and none of the other entries are touched.
             With destList
-                If (intStartIndex < .Count - 1) Then
+                If (intStartIndex < .Count) Then
                     ' Record the positions of the pending entries, in list order, so source items
                     ' can be paired with them one by one.
                     For i = intStartIndex To .Count - 1
@@ -76,6 +76,7 @@ Namespace V401toV31.UserAuth
                                      bt.psa.v4.DataObjectV401.Device.Common.CEnumDefine.EEditFlag.Unchanged
                                     ' The dest item is changed in place, so the caller sees the
                                     ' converted data through destList.
+                                    If (intUpdateIndex >= intCount) Then Exit For
                                     ConvertItem(sourceItem, .Item(intDestIndex(intUpdateIndex)))
                                     intUpdateIndex += 1
 
