@@ -43,9 +43,9 @@ Namespace V401toV32.Address
             '****************************************
             '---- Collectionクラスの中の変更された要素のインデックスを取得
             With destList
-                ' This runs only when at least two entries lie from intStartIndex onward.
+                ' This runs only when at least one entry lies from intStartIndex onward.
                 ' Otherwise nothing changes and 0 is returned.
-                If intStartIndex < (.Count - 1) Then
+                If intStartIndex < .Count Then
                     For i = intStartIndex To (.Count - 1)
                         'Harmonyで変更，追加，削除があったもの
                         Select Case .Item(i).EditFlag
