@@ -48,7 +48,7 @@ Public Class CTrack
         ' loop for destList
         With destList
             ' collect index of each destList item to be converted
-            If intStartIndex < ((CType(destList, System.Collections.CollectionBase).Count - 1)) Then
+            If intStartIndex <= ((CType(destList, System.Collections.CollectionBase).Count - 1)) Then
                 For i As Integer = intStartIndex To CType(destList, System.Collections.CollectionBase).Count - 1
                     ' check destList data to convert
                     Select Case destList(i).EditFlag
@@ -74,6 +74,8 @@ Public Class CTrack
                         ' recorded slots. The n-th matching source item overwrites the entry at
                         ' the n-th recorded index. Other source items are skipped and use no slot.
                         Case V4.DataObjectV401.Device.Common.CEnumDefine.EEditFlag.CREATE, V4.DataObjectV401.Device.Common.CEnumDefine.EEditFlag.VOID, V4.DataObjectV401.Device.Common.CEnumDefine.EEditFlag.UPDATE
+                            ' stop once every recorded slot has been filled
+                            If indexOfdestArr >= iLoop Then Exit For
                             ' convert sourceList element
                             ConvertItem(item, destList(indexOfDestList(indexOfdestArr)))
                             indexOfdestArr = indexOfdestArr + 1
