@@ -58,10 +58,11 @@ Public Class CUser
 
             If cntFlug > 0 Then
                 ' Each source user flagged SAME, ADD or UPDATE fills the next collected slot in
-                ' turn; users with any other flag are skipped. Example: with slots {2, 4}, the
+                ' turn until the slots run out; users with any other flag are skipped. Example: with slots {2, 4}, the
                 ' first two qualifying users go into destList(2) and destList(4) and 2 is
                 ' returned.
                 For Each sorceItem As Object In CType(sourceList, System.Collections.CollectionBase)
+                    If cnt >= cntFlug Then Exit For
                     Select Case CType(sorceItem, DRADEVIO.bt.psa.v4.DataObjectV401.Device.UserAuth.CUserInfo).EditFlag
                         Case DRADEVIO.bt.psa.v4.DataObjectV401.Device.Common.CEnumDefine.EEditFlag.SAME, DRADEVIO.bt.psa.v4.DataObjectV401.Device.Common.CEnumDefine.EEditFlag.ADD, DRADEVIO.bt.psa.v4.DataObjectV401.Device.Common.CEnumDefine.EEditFlag.UPDATE
                             ' The slot object is converted in place, so destList keeps its entries
