@@ -52,9 +52,9 @@ Namespace V401toV322.Address
             Dim intArrayIndex As Integer = 0
 
             With destList
-                ' Nothing is written and 0 is returned unless intStartIndex is below Count - 1. A
-                ' start at the last entry or past it does the same.
-                If intStartIndex < (.Count - 1) Then
+                ' Nothing is written and 0 is returned unless intStartIndex is below Count. A
+                ' start past the last entry does the same.
+                If intStartIndex < .Count Then
                     For i = intStartIndex To (.Count - 1)
                         ' Only slots already marked EditOnly or EditAdd are targets. EditDelete
                         ' slots in destList are left alone, even though source EditDelete entries
