@@ -54,12 +54,12 @@ Namespace V401toV322.UserAuth
                 If intArrLen > 0 Then
                     Dim sourceItem As DRADEVIO.bt.psa.v4.DataObjectV401.Device.UserAuth.CTrackInfo
                     ' Source items flagged New, NoTouch or Update are paired with targets by
-                    ' position: the first match fills arrInt(0), the next fills arrInt(1). There
-                    ' must be no more matching source items than targets, or arrInt(intIndex) runs
-                    ' past the array.
+                    ' position: the first match fills arrInt(0), the next fills arrInt(1). Matching
+                    ' source items beyond the last target are not copied.
                     For Each sourceItem In sourceList
                         Select Case sourceItem.EditFlag
                             Case CEnumDefine.EEditFlag.[New], CEnumDefine.EEditFlag.NoTouch, CEnumDefine.EEditFlag.Update
+                                If intIndex >= intArrLen Then Exit For
                                 ' The return value is discarded because ConvertItem writes
                                 ' straight into the existing destination item.
                                 ConvertItem(sourceItem, .Item(arrInt(intIndex)))
