@@ -58,8 +58,8 @@ Namespace V401toV322.UserAuth
             Dim targetIndex() As Integer = Nothing 'destList要素へのポインタ
 
             '対象データの確認･追加(Adサーバあり/なし)
-            If intStartIndex < destList.Count - 1 Then
-                ' Reached only when intStartIndex is below the last index of destList. Otherwise
+            If intStartIndex <= destList.Count - 1 Then
+                ' Reached only when intStartIndex is at or below the last index of destList. Otherwise
                 ' nothing is changed and 0 is returned.
                 For i As Integer = intStartIndex To destList.Count - 1
                     '削除データの確認
@@ -94,6 +94,9 @@ Namespace V401toV322.UserAuth
                                     V401Common.CEnumDefine.EEditFlag.Update, _
                                     V401Common.CEnumDefine.EEditFlag.Move
 
+                                If intDeleteCount >= intArrayPointer Then
+                                    Exit For
+                                End If
                                 ' The entry is changed in place, so the returned reference is not
                                 ' needed.
                                 ConvertItem(item, destList(targetIndex(intDeleteCount)))
