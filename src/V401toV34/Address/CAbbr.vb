@@ -45,7 +45,7 @@ Namespace V401toV34.Address
             With destList
                 ' Only slots at or after intStartIndex can be targets. Earlier entries are never
                 ' changed.
-                If (intStartIndex < .Count - 1) Then
+                If (intStartIndex <= .Count - 1) Then
                     'まず移動元を読み
                     For index = intStartIndex To .Count - 1
                         ' Target slots are gathered in ascending index order. Moved entries fill
