@@ -59,6 +59,7 @@ Namespace V401toV40.UserAuth
 									Updated
 									' The slot's existing object is filled in place, so the return
 									' value is not needed.
+									If intSourceCount >= intTargetCount Then Exit For
 									ConvertItem(objTrackInfo, .Item(intTargetList(intSourceCount)))
 									intSourceCount += 1
 							End Select
