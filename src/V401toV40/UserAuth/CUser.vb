@@ -53,7 +53,7 @@ Public Class CUser
         ' 有効な Index 取得
         '--------------------------------------------------
         With destList
-            If intStartIndex < .Count - 1 Then
+            If intStartIndex < .Count Then
                 ' Only slots flagged Add or Modify are collected. Other slots from intStartIndex
                 ' onward are never overwritten.
                 For i = intStartIndex To .Count - 1
