@@ -57,9 +57,9 @@ Namespace V40toV30.UserAuth
             '--- get collection of V3.0 track objects
             With destList
 
-                ' Nothing is filled unless at least two destination items lie at or after
+                ' Nothing is filled unless at least one destination item lies at or after
                 ' intStartIndex. Otherwise the function returns 0 and leaves destList untouched.
-                If intStartIndex < .Count - 1 Then
+                If intStartIndex <= .Count - 1 Then
 
                     For i = intStartIndex To .Count - 1
                         '--- iterate over all V3.0 objects and get indexes of all
