@@ -49,8 +49,8 @@ Namespace V40toV30.UserAuth
 
             '1.UpdateCollection when necessary number matched count
             Dim oDestCollection As DataObjectV30.Device.UserAuth.CUserInfoCollection = destList
-            ' When intStartIndex is the last index or beyond, nothing is copied and 0 is returned.
-            If intStartIndex < oDestCollection.Count - 1 Then
+            ' When intStartIndex is beyond the last index, nothing is copied and 0 is returned.
+            If intStartIndex <= oDestCollection.Count - 1 Then
                 For i = intStartIndex To oDestCollection.Count - 1
                     ' Only Add and Modify entries take data, and they are written in place through
                     ' their existing objects, so untouched entries keep what they held.
@@ -84,8 +84,9 @@ Namespace V40toV30.UserAuth
                                 ' destination entry, matched by order only. For example, with
                                 ' start 1 and flags Modify, Original, Add, Modify at indices 1 to
                                 ' 4, the list is {1,3,4}, and the first three such source items
-                                ' fill those entries in turn. There must be no more such source
-                                ' items than changed entries, or the index runs past the list.
+                                ' fill those entries in turn. Such source items beyond the
+                                ' changed entries are not written.
+                                If intDestCollectionIndex >= intFindedCount Then Exit For
                                 ConvertItem(sourceItem, oDestCollection(intFindedIndexList(intDestCollectionIndex)))
                                 intDestCollectionIndex += 1
                         End Select
