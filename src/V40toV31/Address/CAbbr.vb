@@ -47,7 +47,7 @@ Namespace V40toV31.Address
 
             Dim ret As Integer
             Dim intListIdxForSrcList As Integer = 0
-            If intStartIndex < destList.Count - 1 Then
+            If intStartIndex <= destList.Count - 1 Then
                 Dim loopi As Integer
                 ' Example: destList flags INS, NONE, UPD, INS with intStartIndex 0 give slots 0, 2
                 ' and 3. Sources flagged NONE, DEL, UPD with an LDAP send mode, and INS write into
@@ -95,6 +95,9 @@ Namespace V40toV31.Address
                                 Continue For
                         End Select
                         If IsEnableSendMode(sourceAbbr) = True Then
+                            If intListIdxForSrcList >= c Then
+                                Exit For
+                            End If
                             ' Because the existing entry is passed in, ConvertItem overwrites its
                             ' fields instead of creating an object. Any field ConvertItem does not
                             ' set keeps its previous value in that entry.
