@@ -44,9 +44,9 @@ Namespace V40toV31.UserAuth
             Dim i As Integer
             Dim returnCount As Integer
             With destList
-                ' Nothing is converted unless intStartIndex is below the last index of destList,
-                ' so a start at the last index or beyond returns 0.
-                If intStartIndex < (.Count - 1) Then
+                ' Nothing is converted unless intStartIndex is within destList,
+                ' so a start beyond the last index returns 0.
+                If intStartIndex < .Count Then
                     For i = intStartIndex To (.Count - 1)
                         ' Only Added or Changed entries from intStartIndex onward are collected as
                         ' targets. Unchanged entries in destList are never overwritten.
@@ -69,6 +69,7 @@ Namespace V40toV31.UserAuth
                                 ' destination side. Entries with any other flag are skipped and
                                 ' use no slot.
                                 Case V40Common.CEnumDefine.EEditFlag.Added, V40Common.CEnumDefine.EEditFlag.Changed, V40Common.CEnumDefine.EEditFlag.Unchanged
+                                    If intTrackInfoIndex >= intCnvListCount Then Exit For
                                     Call ConvertItem(objV40TrackInfo, .Item(cnvIndex(intTrackInfoIndex)))
                                     intTrackInfoIndex += 1
                             End Select
