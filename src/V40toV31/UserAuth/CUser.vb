@@ -47,9 +47,9 @@ Namespace V40toV31.UserAuth
             Dim intIndex As Integer = 0
 
             With destList
-                ' Runs only when intStartIndex is below Count - 1. With Count 5 that means a start
-                ' of 0 to 3; any other start moves nothing and returns 0.
-                If (intStartIndex < .Count - 1) Then
+                ' Runs only when intStartIndex is at most Count - 1. With Count 5 that means a start
+                ' of 0 to 4; any other start moves nothing and returns 0.
+                If (intStartIndex <= .Count - 1) Then
                     '項目が存在しない場合は処理しない
                     For intIndex = intStartIndex To .Count - 1
                         '既存のデータが編集済み(追加、削除)の場合、コピー先とする
@@ -78,6 +78,7 @@ Namespace V40toV31.UserAuth
                                     ' each. Entries with any other flag are skipped and use no
                                     ' slot. For example, the third matching source entry
                                     ' overwrites the destination item at aryMoveIndex(2).
+                                    If intDestCount >= intMoveIndex Then Exit For
                                     ConvertItem(v4Param, .Item(aryMoveIndex(intDestCount)))
                                     intDestCount += 1
                             End Select
