@@ -31,9 +31,9 @@ Namespace V40toV32.UserAuth
             Dim intCount As Integer = 0
             Dim intIndex As Integer = 0
             With destList
-                ' Returns 0 without converting anything when intStartIndex is at or past the last
-                ' index of destList. A start on the final entry therefore also converts nothing.
-                If intStartIndex >= .Count - 1 Then
+                ' Returns 0 without converting anything when intStartIndex is past the last
+                ' index of destList. A start on the final entry still examines that entry.
+                If intStartIndex > .Count - 1 Then
                     Return 0
                 End If
 
@@ -61,7 +61,8 @@ Namespace V40toV32.UserAuth
                                 ' Source entries flagged Add, None or Modify are paired by order
                                 ' with the collected indices: the nth such entry overwrites
                                 ' destList(arrKey(n)). Source entries with other flags are skipped
-                                ' and take no slot.
+                                ' and take no slot. Pairing stops when the collected indices run out.
+                                If intIndex >= intCount Then Exit For
                                 ConvertItem(objV40Data, .Item(arrKey(intIndex)))
                                 intIndex += 1
                         End Select
