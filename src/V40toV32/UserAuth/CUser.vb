@@ -32,9 +32,8 @@ Public Class CUser
 		Dim intRegist As Integer = 0
 
 		With destList
-			' A start index at or past the last index returns 0 and fills nothing, so the last
-			' entry alone is never used.
-			If intStartIndex >= .Count - 1 Then
+			' A start index past the last index returns 0 and fills nothing.
+			If intStartIndex >= .Count Then
 				Return intRegist
 			End If
 
@@ -62,6 +61,7 @@ Public Class CUser
 						Case V40EnumDefine.EEditFlag.none, V40EnumDefine.EEditFlag.delete, V40EnumDefine.EEditFlag.post_delete
 							' ConvertItem writes into the existing destination object, so the
 							' entry itself is updated in place.
+							If intRegist >= intCount Then Exit For
 							ConvertItem(objSource, .Item(intSourceIndexes(intRegist)))
 							intRegist += 1
 					End Select
