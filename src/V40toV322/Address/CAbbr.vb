@@ -49,9 +49,9 @@ Public Class CAbbr
         Dim hitIndex() As Integer = Nothing
         Dim i As Integer = 0
 
-        ' Returns 0 without scanning when intStartIndex is the last index of destList or beyond.
-        ' For example, with 5 entries, a start of 4 or more does nothing.
-        If intStartIndex >= destList.Count - 1 Then
+        ' Returns 0 without scanning when intStartIndex is beyond the last index of destList.
+        ' For example, with 5 entries, a start of 5 or more does nothing.
+        If intStartIndex >= destList.Count Then
             Return i
         End If
         With destList
@@ -75,14 +75,14 @@ Public Class CAbbr
         End With
 
         ' Qualifying source entries are paired with target slots in order: the i-th entry goes to
-        ' the i-th hit. If there are more qualifying entries than hits, hitIndex(i) throws after
-        ' the earlier slots have already been overwritten.
+        ' the i-th hit. Qualifying entries beyond the last hit are not written.
         For Each abbrData As V40Address.CAbbr In sourceList
             Select Case abbrData.EditFlag
                 ' Entries with any other EditFlag are skipped here, even when their send mode is
                 ' allowed.
                 Case DataObjectV40.Device.Common.CEnumDefine.EEditFlag.NONE, DataObjectV40.Device.Common.CEnumDefine.EEditFlag.Add, DataObjectV40.Device.Common.CEnumDefine.EEditFlag.Update
                     If IsEnableSendMode(abbrData) Then
+                        If i >= hitCount Then Exit For
                         ' ConvertItem fills the existing object at that slot in place, so the
                         ' return value is not needed.
                         ConvertItem(abbrData, destList.Item(hitIndex(i)))
