@@ -43,7 +43,7 @@ Namespace V40toV322.UserAuth
     nCounter = 0
 
     With destList
-      If intStartIndex < .Count - 1 Then
+      If intStartIndex < .Count Then
         ' For example, dest flags {Add, Update, NoChange} with start 0 give arrIndex {1, 2}. The
         ' first two qualifying source records then fill dest(1) and dest(2), and the result is 2.
         For i = intStartIndex To .Count - 1
@@ -66,6 +66,7 @@ Namespace V40toV322.UserAuth
                    DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common.CEnumDefine.EEditFlag.Delete, _
                    DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common.CEnumDefine.EEditFlag.Execute
                 ' Source records with other flags are skipped and consume no slot.
+                If nCounter >= count Then Exit For
                 CTrack.ConvertItem(item, destList.Item(arrIndex(nCounter)))
                 nCounter += 1
             End Select
