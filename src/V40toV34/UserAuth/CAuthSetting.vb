@@ -136,7 +136,7 @@ Public Class CAuthSetting
                     ' The remaining slots are filled with blank entries numbered from j to 20. For
                     ' Nds, j is 2, so 19 blanks follow the primary entry and the list has 20
                     ' entries.
-                    If j < 20 Then
+                    If j <= 20 Then
 
                         For i As Integer = j To 20
                             Dim objAuthenticationServerInfo As New dat34.Device.UserAuth.Parameter.CAuthenticationServerInfo
