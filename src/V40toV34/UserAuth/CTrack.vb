@@ -33,9 +33,9 @@ Namespace V40toV34.UserAuth
             Dim intAddCount As Integer = 0
             Dim intCopyCount As Integer = 0
             With destList
-                ' When intStartIndex is at or past the last index, nothing is scanned and 0 is
+                ' When intStartIndex is past the last index, nothing is scanned and 0 is
                 ' returned.
-                If intStartIndex < (.Count - 1) Then
+                If intStartIndex <= (.Count - 1) Then
                     For i = intStartIndex To .Count - 1
                         Select Case .Item(i).EditFlag
                             Case DataObjectV34.Device.Common.CEnumDefine.EEditFlag.eAdd, DataObjectV34.Device.Common.CEnumDefine.EEditFlag.eEdit
