@@ -42,9 +42,9 @@ Namespace V40toV401.Address
             Dim ix As Integer, iy As Integer = 0, iz As Integer = 0
             Dim intIndex() As Integer = Nothing
             With destList
-                ' The scan runs only when intStartIndex is below .Count - 1. Otherwise dest is
+                ' The scan runs only when intStartIndex is below .Count. Otherwise dest is
                 ' left untouched and 0 is returned.
-                If (intStartIndex < .Count - 1) Then
+                If (intStartIndex < .Count) Then
                     For ix = intStartIndex To .Count - 1
                         Select Case .Item(ix).EditFlag
                             Case DRADEVIO.bt.psa.v4.DataObjectV401.Device.Common.CEnumDefine.EEditFlag.Update, DRADEVIO.bt.psa.v4.DataObjectV401.Device.Common.CEnumDefine.EEditFlag.Delete
