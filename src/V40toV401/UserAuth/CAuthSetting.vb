@@ -131,9 +131,9 @@ Public Class CAuthSetting
                     Dim noDomainInfo As DataObjectV401.Device.UserAuth.Parameter. _
                                            CAuthenticationServerInfo
                     ' Pads with empty entries from EntryIndex through 20. For example, EntryIndex
-                    ' 2 (Nds) adds slots 2 to 20, which makes 20 in all. When EntryIndex is 20 or
-                    ' more, nothing is added.
-                    If EntryIndex < 20 Then
+                    ' 2 (Nds) adds slots 2 to 20, which makes 20 in all. When EntryIndex is more
+                    ' than 20, nothing is added.
+                    If EntryIndex <= 20 Then
                         For i = EntryIndex To 20
                             noDomainInfo = New DataObjectV401.Device.UserAuth.Parameter. _
                                                CAuthenticationServerInfo
