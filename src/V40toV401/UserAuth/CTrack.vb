@@ -40,9 +40,9 @@ Namespace V40toV401.UserAuth
             Dim intDestIndex As Integer = 0
 
             With destList
-                ' Returns 0 without filling anything when intStartIndex is at or past the last
-                ' index of destList, so a lone final entry is never reached.
-                If intStartIndex >= .Count - 1 Then
+                ' Returns 0 without filling anything when intStartIndex is past the last
+                ' index of destList.
+                If intStartIndex >= .Count Then
                     Return intDestIndex
                 End If
 
