@@ -661,7 +661,7 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v4.DataObjectV322.Device.UserAuth.Parameter
     Public Class CActiveDirectoryDomainInfo
         Public Property Index As String
-        Public Property Entry As Boolean
+        Public Property Entry As String
         Public Property ActiveDirectoryDomain As String
     End Class
 

@@ -729,7 +729,7 @@ End Namespace
 Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.UserAuth.Parameter
     Public Class CActiveDirectoryDomainInfo
         Public Property Index As String
-        Public Property Entry As Boolean
+        Public Property Entry As String
         Public Property ActiveDirectoryDomain As String
     End Class
 
