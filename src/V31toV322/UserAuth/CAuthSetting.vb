@@ -100,7 +100,7 @@ Namespace V31toV322.UserAuth
                             End Select
                         End If
                         '最大数まで空のリストを追加（XSDの定義上必須（商品仕様上は不要））
-                        If nextIndex < 20 Then
+                        If nextIndex <= 20 Then
                             ' The upper bound is inclusive, so index 20 itself is added.
                             For i = nextIndex To 20
                                 Dim srv As New DataObjectV322.Device.UserAuth.Parameter.CAuthenticationServerInfo

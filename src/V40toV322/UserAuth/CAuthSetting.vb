@@ -158,7 +158,7 @@ Namespace V40toV322.UserAuth
 
                         End If
                         'AuthenticationServerInfoListに該当数に満たない部分をコピー
-                        If index2 < 20 Then
+                        If index2 <= 20 Then
                             ' Pads positions index2 through 20 inclusive with empty entries
                             ' numbered by position. After Nds, index2 is 2, so entries "2" to "20"
                             ' are added, 19 in all, making 20 with slot 1.
