@@ -301,9 +301,8 @@ Public Class CAuthSetting
             'サーバー設定がカンマ区切りのActvieドメイン情報の場合のデータ変換
             .Index = objV30ActiveDirectoryDomainInfo.Index
             ' The source Index is kept, so these entries are numbered as in the source rather than
-            ' by slot; CBool throws InvalidCastException on empty or non-boolean Entry text,
-            ' unlike ChengeBoolean, which maps empty to False.
-            .IsEntryInfo = CBool(objV30ActiveDirectoryDomainInfo.Entry)
+            ' by slot; ChengeBoolean maps empty Entry text to False.
+            .IsEntryInfo = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V30toV32.Common.CCommon.ChengeBoolean(objV30ActiveDirectoryDomainInfo.Entry)
             .ServerType = "ActiveDirectory"
             .ServerName = objV30ActiveDirectoryDomainInfo.ActiveDirectoryDomain
             .ActiveDirectoryInfo.ActiveDirectoryDomain = objV30ActiveDirectoryDomainInfo.ActiveDirectoryDomain

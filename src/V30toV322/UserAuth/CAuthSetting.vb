@@ -317,8 +317,8 @@ Public Class CAuthSetting
         With dest
 
             .Index = source.Index
-            ' Entry is assigned directly rather than through ChengeBoolean.
-            .IsEntryInfo = source.Entry
+            ' ChengeBoolean maps empty Entry text to False.
+            .IsEntryInfo = DataConvertV401.UnityToUnity.V30toV322.Common.CCommon.ChengeBoolean(source.Entry)
             .ServerType = "ActiveDirectory"
             .ServerName = source.ActiveDirectoryDomain
             .ActiveDirectoryInfo.ActiveDirectoryDomain = source.ActiveDirectoryDomain

@@ -249,7 +249,7 @@ Namespace V30toV34.UserAuth
             Dim objV34AuthenticationServerInfo As New V34Param.CAuthenticationServerInfo()
             With objV34AuthenticationServerInfo
                 .Index = objV30ActiveDirectoryDomainInfo.Index
-                .IsEntryInfo = objV30ActiveDirectoryDomainInfo.Entry
+                .IsEntryInfo = CCommon.ChengeBoolean(objV30ActiveDirectoryDomainInfo.Entry)
                 .ServerType = "ActiveDirectory"
                 .ServerName = objV30ActiveDirectoryDomainInfo.ActiveDirectoryDomain
                 .ActiveDirectoryInfo.ActiveDirectoryDomain = objV30ActiveDirectoryDomainInfo.ActiveDirectoryDomain

@@ -330,7 +330,7 @@ Namespace V30toV40.UserAuth
 
 			With objAuthenticationServerInfo
 				.Index = objV30ActiveDirectoryDomainInfo.Index
-				.IsEntryInfo = objV30ActiveDirectoryDomainInfo.Entry
+				.IsEntryInfo = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V30toV40.Common.CCommon.ChengeBoolean(objV30ActiveDirectoryDomainInfo.Entry)
 				.ServerType = "ActiveDirectory"
 				.ServerName = objV30ActiveDirectoryDomainInfo.ActiveDirectoryDomain
 				.ActiveDirectoryInfo.ActiveDirectoryDomain = objV30ActiveDirectoryDomainInfo.ActiveDirectoryDomain

@@ -301,7 +301,7 @@ Namespace V31toV32.UserAuth
             Dim objV31Authen As New V32Parameter.CAuthenticationServerInfo
             With objV31Authen
                 .Index = objV30ActiveDirectoryDomainInfo.Index
-                .IsEntryInfo = CBool(objV30ActiveDirectoryDomainInfo.Entry)
+                .IsEntryInfo = CCommon.ChengeBoolean(objV30ActiveDirectoryDomainInfo.Entry)
                 .ServerType = "ActiveDirectory"
 
                 .ServerName = objV30ActiveDirectoryDomainInfo.ActiveDirectoryDomain

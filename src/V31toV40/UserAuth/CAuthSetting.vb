@@ -320,9 +320,8 @@ Namespace V31toV40.UserAuth
                 ' Index is taken from the source entry, not from the slot position the entry lands
                 ' in.
                 .Index = objV30ActiveDirectoryDomainInfo.Index
-                ' CBool is applied to Entry directly, not through ChengeBoolean. An empty or
-                ' non-Boolean Entry throws InvalidCastException out of this method.
-                .IsEntryInfo = CBool(objV30ActiveDirectoryDomainInfo.Entry)
+                ' ChengeBoolean maps empty Entry text to False.
+                .IsEntryInfo = ChengeBoolean(objV30ActiveDirectoryDomainInfo.Entry)
                 .ServerType = "ActiveDirectory"
                 .ServerName = objV30ActiveDirectoryDomainInfo.ActiveDirectoryDomain
 

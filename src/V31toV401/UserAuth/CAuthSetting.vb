@@ -276,7 +276,7 @@ Public Class CAuthSetting
         With objV40AuthInfo
             '[11]
             .Index = objV30ActiveDirectoryDomainInfo.Index
-            .IsEntryInfo = CType(objV30ActiveDirectoryDomainInfo.Entry, Boolean)
+            .IsEntryInfo = Common.CCommon.ChengeBoolean(objV30ActiveDirectoryDomainInfo.Entry)
             .ServerType = "ActiveDirectory"
             .ServerName = objV30ActiveDirectoryDomainInfo.ActiveDirectoryDomain
             .ActiveDirectoryInfo.ActiveDirectoryDomain = objV30ActiveDirectoryDomainInfo.ActiveDirectoryDomain

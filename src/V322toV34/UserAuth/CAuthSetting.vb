@@ -284,8 +284,8 @@ Public Class CAuthSetting
         With objAuthenticationServerInfo
             ' Keeps the source Index, so these entries are not renumbered after entry 1.
             .Index = source.Index                                               ' INDEXを設定
-            ' Entry goes through CBool directly, not through ChengeBoolean.
-            .IsEntryInfo = CBool(source.Entry)                                                 '登録情報1件目に対する設定
+            ' ChengeBoolean maps empty Entry text to False.
+            .IsEntryInfo = ChengeBoolean(source.Entry)                                                 '登録情報1件目に対する設定
             .ServerType = "ActiveDirectory"
             .ServerName = source.ActiveDirectoryDomain
             .ActiveDirectoryInfo.ActiveDirectoryDomain = source.ActiveDirectoryDomain

@@ -286,7 +286,7 @@ Namespace V322toV401.UserAuth
             With source
                 With dct
                     .Index = source.Index
-                    .IsEntryInfo = source.Entry
+                    .IsEntryInfo = CCommon.ChengeBoolean(source.Entry)
                     .ServerType = "ActiveDirectory"
                     .ServerName = source.ActiveDirectoryDomain
                     .ActiveDirectoryInfo.ActiveDirectoryDomain = source.ActiveDirectoryDomain

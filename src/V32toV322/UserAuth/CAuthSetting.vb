@@ -253,9 +253,8 @@ Namespace V32toV322.UserAuth
             Dim objDestination As New DataObjectV322.Device.UserAuth.Parameter.CAuthenticationServerInfo
             With objDestination
                 .Index = source.Index
-                ' Unlike ChengeBoolean, this does not map an empty Entry to False. CBool throws on
-                ' an empty string or on text that is not a Boolean or a number.
-                .IsEntryInfo = CBool(source.Entry)
+                ' ChengeBoolean maps empty Entry text to False.
+                .IsEntryInfo = v4.DataConvertV401.UnityToUnity.V32toV322.Common.CCommon.ChengeBoolean(source.Entry)
                 .ServerType = "ActiveDirectory"
                 .ServerName = source.ActiveDirectoryDomain
                 .ActiveDirectoryInfo.ActiveDirectoryDomain = source.ActiveDirectoryDomain

@@ -279,7 +279,7 @@ Namespace V32toV34.UserAuth
 
             With objAuthenticationServerInfo
                 .Index = objV30ActiveDirectoryDomainInfo.Index
-                .IsEntryInfo = CBool(objV30ActiveDirectoryDomainInfo.Entry)
+                .IsEntryInfo = v4.DataConvertV401.UnityToUnity.V32toV34.Common.CCommon.ChengeBoolean(objV30ActiveDirectoryDomainInfo.Entry)
                 .ServerType = "ActiveDirectory"
                 .ServerName = objV30ActiveDirectoryDomainInfo.ActiveDirectoryDomain
                 .ActiveDirectoryInfo.ActiveDirectoryDomain = objV30ActiveDirectoryDomainInfo.ActiveDirectoryDomain

@@ -321,7 +321,7 @@ Namespace V40toV322.UserAuth
                 ' Keeps the source's Index string, so the numbering can differ from the entry's
                 ' position in the list.
                 .Index = source.Index
-                .IsEntryInfo = source.Entry
+                .IsEntryInfo = Common32.CCommon.ChengeBoolean(source.Entry)
                 .ServerType = "ActiveDirectory"
                 .ServerName = source.ActiveDirectoryDomain
                 .ActiveDirectoryInfo.ActiveDirectoryDomain = source.ActiveDirectoryDomain

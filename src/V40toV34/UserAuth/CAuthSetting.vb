@@ -312,7 +312,7 @@ Public Class CAuthSetting
             ' The source index is kept as is, so the slot number comes from the source entry, not
             ' from its position in the list.
             .Index = source.Index
-            .IsEntryInfo = source.Entry
+            .IsEntryInfo = CCommon.ChengeBoolean(source.Entry)
             .ServerType = "ActiveDirectory"
             .ServerName = source.ActiveDirectoryDomain
 

@@ -288,9 +288,8 @@ Public Class CAuthSetting
                                              CAuthenticationServerInfo
         With authenticationServerInfo
             .Index = source.Index
-            ' Entry goes straight through CBool rather than ChengeBoolean, so it has no empty-text
-            ' shortcut.
-            .IsEntryInfo = CBool(source.Entry)
+            ' ChengeBoolean maps empty Entry text to False.
+            .IsEntryInfo = Common.CCommon.ChengeBoolean(source.Entry)
             .ServerType = "ActiveDirectory"
             .ServerName = source.ActiveDirectoryDomain
             .ActiveDirectoryInfo.ActiveDirectoryDomain = source.ActiveDirectoryDomain
