@@ -55,9 +55,9 @@ Public Class CUser
 
         ' start  index
         With destList
-            ' This runs only when intStartIndex is below the last index. For example, with 5
-            ' destination items a start of 4 or more fills nothing and returns 0.
-            If (intStartIndex < (.Count - 1)) Then
+            ' This runs only when intStartIndex is at or below the last index. For example, with 5
+            ' destination items a start of 5 or more fills nothing and returns 0.
+            If (intStartIndex <= (.Count - 1)) Then
                 For i = intStartIndex To (.Count - 1)
                     ' collect the destination items flagged as add or no item
 
@@ -89,6 +89,7 @@ Public Class CUser
 
                                 ' The destination item is filled in place, so the return value of
                                 ' ConvertItem is not needed here.
+                                If intDestCount >= intArrayCount Then Exit For
                                 ConvertItem(sourceItem, .Item(arrSkipItem(intDestCount)))
                                 intDestCount = intDestCount + 1
                         End Select
@@ -206,24 +207,26 @@ Public Class CUser
 
             '-----refer license setting
 
-            With .AuthUserSetting.ReferLicence.ReferLevelSetting
-                ' The refer level is read from source.AuthUserSetting and written to the settings
-                ' object assigned above.
-                .IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
-                .ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
-            End With
+            If Not source.AuthUserSetting Is Nothing Then
+                With .AuthUserSetting.ReferLicence.ReferLevelSetting
+                    ' The refer level is read from source.AuthUserSetting and written to the settings
+                    ' object assigned above.
+                    .IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
+                    .ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
+                End With
 
-            With .AuthUserSetting.ReferLicence.ReferGroupSetting
-                Dim referGroupItem As DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.Parameter.CUserReferLicenceGroup
-                ' Groups "1" through "20" are appended with default values, and nothing is copied
-                ' from the source. Add does not clear the list first.
-                For index As Integer = 1 To 20
-                    referGroupItem = New DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.Parameter.CUserReferLicenceGroup
-                    referGroupItem.ReferGroupNo = index.ToString
+                With .AuthUserSetting.ReferLicence.ReferGroupSetting
+                    Dim referGroupItem As DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.Parameter.CUserReferLicenceGroup
+                    ' Groups "1" through "20" are appended with default values, and nothing is copied
+                    ' from the source. Add does not clear the list first.
+                    For index As Integer = 1 To 20
+                        referGroupItem = New DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.Parameter.CUserReferLicenceGroup
+                        referGroupItem.ReferGroupNo = index.ToString
 
-                    .ReferGroupList.Add(referGroupItem)
-                Next
-            End With
+                        .ReferGroupList.Add(referGroupItem)
+                    Next
+                End With
+            End If
 
             ' The V30 and V32 edit flags are different enum types, so the value is mapped through
             ' GetEditFlag instead of being assigned directly.

@@ -39,7 +39,7 @@ Namespace V30toV322.UserAuth
 
         ''' <summary>
         ''' Writes source rows into existing rows of destList and returns how many source rows were
-        ''' written. Copying happens only when intStartIndex is below the last index of destList.
+        ''' written. Copying happens only when intStartIndex is at or below the last index of destList.
         ''' </summary>
         Public Shared Function MoveCollection(ByVal sourceList As v3.DataObjectV30.Device.UserAuth.CUserInfoCollection, _
                                               ByRef destList As CUserInfoCollection, _
@@ -52,7 +52,7 @@ Namespace V30toV322.UserAuth
 
             With destList
                 '開始位置がコレクションの終端(v4側で必要となる最大インデックス値) を超えていない場合、コピー処理
-                If intStartIndex < ((.Count) - 1) Then
+                If intStartIndex <= ((.Count) - 1) Then
                     '開始位置から終端までの、更新すべき要素のインデックス値を抽出し、配列 intDestIndex() に格納
                     For intIndex = intStartIndex To ((.Count) - 1)
                         ' Only rows from intStartIndex onward flagged Add or Modify become
@@ -80,6 +80,7 @@ Namespace V30toV322.UserAuth
                                 ' the function returns 2.
                                 Case v3.DataObjectV30.Device.Common.CEnumDefine.EEditFlag.None, v3.DataObjectV30.Device.Common.CEnumDefine.EEditFlag.Add, v3.DataObjectV30.Device.Common.CEnumDefine.EEditFlag.Delete
                                     'V4側コレクションの、配列intDestIndex()の intSourceCount 番目に格納されているインデックス地点にItemolSource の内容を移行
+                                    If intSourceCount >= intDestCount Then Exit For
                                     ConvertItem(ItemolSource, .Item(intDestIndex(intSourceCount)))
                                     intSourceCount = intSourceCount + 1
                             End Select
@@ -161,17 +162,19 @@ Namespace V30toV322.UserAuth
                     End With
                 End If
 
-                ' The refer level is copied here, but group membership is not read from source.
-                .AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
-                .AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
-                With .AuthUserSetting.ReferLicence.ReferGroupSetting
-                    ' Adds 20 groups whose numbers are the strings "1" to "20".
-                    For intCnt = 1 To 20
-                        groupObj = New CUserReferLicenceGroup
-                        groupObj.ReferGroupNo = intCnt.ToString()
-                        .ReferGroupList.Add(groupObj)
-                    Next
-                End With
+                If source.AuthUserSetting IsNot Nothing Then
+                    ' The refer level is copied here, but group membership is not read from source.
+                    .AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
+                    .AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
+                    With .AuthUserSetting.ReferLicence.ReferGroupSetting
+                        ' Adds 20 groups whose numbers are the strings "1" to "20".
+                        For intCnt = 1 To 20
+                            groupObj = New CUserReferLicenceGroup
+                            groupObj.ReferGroupNo = intCnt.ToString()
+                            .ReferGroupList.Add(groupObj)
+                        Next
+                    End With
+                End If
 
 
                 ' The edit flag is mapped through CCommon.GetEditFlag rather than assigned

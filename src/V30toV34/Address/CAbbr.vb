@@ -43,7 +43,7 @@ Public Class CAbbr
     End Function
     ''' <summary>
     ''' Overwrites existing destination entries in place instead of appending. Returns how many
-    ''' entries were overwritten; 0 when the start index is too near the end or no slot qualifies.
+    ''' entries were overwritten; 0 when the start index is past the end or no slot qualifies.
     ''' </summary>
     Public Shared Function MoveCollection(ByVal sourceList As v3.DataObjectV30.Device.Address.CAbbrCollection, _
                                           ByRef destList As v4.DataObjectV34.Device.Address.CAbbrCollection, _
@@ -55,9 +55,9 @@ Public Class CAbbr
         Dim intSoruceIndex As Integer = 0
 
         With destList
-            ' Runs only when at least two entries remain from intStartIndex onward. At Count - 1
+            ' Runs only when at least one entry remains from intStartIndex onward. At Count
             ' or beyond nothing is changed and 0 is returned.
-            If intStartIndex < .Count - 1 Then
+            If intStartIndex <= .Count - 1 Then
                 ' Collects, in ascending order, the positions of destination entries flagged ADD
                 ' or MODIFY; entries with any other flag are left alone. Example: start 2 with
                 ' flags ADD, other, MODIFY, ADD at positions 2 to 5 gives intIndexList {2, 4, 5}.

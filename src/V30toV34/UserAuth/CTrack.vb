@@ -54,12 +54,12 @@ Namespace V30toV34.UserAuth
                     If (intCount > 0) Then
                         For Each item As DRADEVIO.bt.psa.v3.DataObjectV30.Device.UserAuth.CTrackInfo In sourceList
                             Select Case item.EditFlag
-                                ' Only READY, ADD and UPDATE source items take a slot. There must
-                                ' be at least as many collected slots as such items, or ary is
-                                ' indexed past its end.
+                                ' Only READY, ADD and UPDATE source items take a slot. Such items
+                                ' beyond the collected slots are not written.
                                 Case DRADEVIO.bt.psa.v3.DataObjectV30.Device.Common.CEnumDefine.EEditFlag.READY, DRADEVIO.bt.psa.v3.DataObjectV30.Device.Common.CEnumDefine.EEditFlag.ADD, DRADEVIO.bt.psa.v3.DataObjectV30.Device.Common.CEnumDefine.EEditFlag.UPDATE
                                     ' The existing destination object is changed in place, so the
                                     ' caller's collection sees the new values.
+                                    If intDestCount >= intCount Then Exit For
                                     CTrack.ConvertItem(item, .Item(ary(intDestCount)))
                                     intDestCount = intDestCount + 1
                             End Select

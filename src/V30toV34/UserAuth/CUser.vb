@@ -49,9 +49,9 @@ Namespace V30toV34.UserAuth
             ' Rewrites pending entries of destList in place and returns how many were overwritten.
             ' Entries before intStartIndex are never touched.
             With destList
-                ' The scan runs only when intStartIndex is below the last index. With 5 entries, a
-                ' start of 3 scans entries 3 and 4, and a start of 4 scans nothing and returns 0.
-                If intStartIndex < (.Count - 1) Then
+                ' The scan runs only when intStartIndex is at or below the last index. With 5 entries, a
+                ' start of 3 scans entries 3 and 4, and a start of 4 scans entry 4 only.
+                If intStartIndex <= (.Count - 1) Then
                     For j = intStartIndex To (.Count - 1)
                         Select Case destList(j).EditFlag
                             Case DRADEVIO.bt.psa.v4.DataObjectV34.Device.Common.CEnumDefine.EEditFlag.Add, DRADEVIO.bt.psa.v4.DataObjectV34.Device.Common.CEnumDefine.EEditFlag.Edit
@@ -79,6 +79,7 @@ Namespace V30toV34.UserAuth
                                     ' destData refers to the entry inside destList, so ConvertItem
                                     ' changes that entry directly and its return value is not
                                     ' needed.
+                                    If intHitCount >= intCount Then Exit For
                                     destData = destList(findIndex(intHitCount))
                                     ConvertItem(sourceData, destData)
                                     intHitCount += 1
@@ -156,24 +157,26 @@ Namespace V30toV34.UserAuth
                     End With
                 End If
 
-                ' IsEnableReferLevel設定の追加
-                With .AuthUserSetting.ReferLicence.ReferLevelSetting
-                    ' ConvertAuthUserSetting does not copy ReferLicence, so the reference level
-                    ' and its on/off switch are carried over here.
-                    .IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
-                    .ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
-                End With
+                If Not source.AuthUserSetting Is Nothing Then
+                    ' IsEnableReferLevel設定の追加
+                    With .AuthUserSetting.ReferLicence.ReferLevelSetting
+                        ' ConvertAuthUserSetting does not copy ReferLicence, so the reference level
+                        ' and its on/off switch are carried over here.
+                        .IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
+                        .ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
+                    End With
 
-                ' グループ番号1～20の初期値
-                With .AuthUserSetting.ReferLicence.ReferGroupSetting
-                    ' Appends 20 groups with ReferGroupNo set from "1" to "20". Only the number is
-                    ' set on each group.
-                    For intNo As Integer = 1 To 20
-                        Dim objReferGroup As New DataObjectV34.Device.UserAuth.Parameter.CUserReferLicenceGroup
-                        objReferGroup.ReferGroupNo = intNo.ToString
-                        .ReferGroupList.Add(objReferGroup)
-                    Next
-                End With
+                    ' グループ番号1～20の初期値
+                    With .AuthUserSetting.ReferLicence.ReferGroupSetting
+                        ' Appends 20 groups with ReferGroupNo set from "1" to "20". Only the number is
+                        ' set on each group.
+                        For intNo As Integer = 1 To 20
+                            Dim objReferGroup As New DataObjectV34.Device.UserAuth.Parameter.CUserReferLicenceGroup
+                            objReferGroup.ReferGroupNo = intNo.ToString
+                            .ReferGroupList.Add(objReferGroup)
+                        Next
+                    End With
+                End If
 
                 ' The V30 flag is translated by GetEditFlag rather than assigned directly, because
                 ' the two versions use separate enum types.

@@ -69,9 +69,9 @@ Namespace V30toV40.Address
                                     If IsEnableSendMode(obj) Then
                                         ' The slot is not Nothing, so ConvertItem overwrites that
                                         ' existing V4.0 entry, including its EditFlag, instead of
-                                        ' adding one. The source must not yield more qualifying
-                                        ' entries than slots were collected, or intIDX is read
-                                        ' past its end.
+                                        ' adding one. Qualifying entries beyond the collected slots
+                                        ' are not written.
+                                        If intIDXIX >= intIDXCount Then Exit For
                                         ConvertItem(obj, .Item(intIDX(intIDXIX)))
                                         intIDXIX += 1
                                     End If

@@ -71,9 +71,9 @@ Namespace V30toV40.UserAuth
 
                                     ' Source entries flagged Create, CreateSecret or ChangeSecret
                                     ' are paired in order with the slots in arr: the n-th such
-                                    ' entry overwrites the n-th flagged destination entry. There
-                                    ' must be no more of them than cnt, or arr(iSrc) is out of
-                                    ' range.
+                                    ' entry overwrites the n-th flagged destination entry. Such
+                                    ' entries beyond the cnt slots are not written.
+                                    If iSrc >= cnt Then Exit For
                                     ConvertItem(val, .Item(arr(iSrc)))
                                     iSrc += 1 'カウントアップ
                             End Select

@@ -49,9 +49,9 @@ Namespace V30toV40.UserAuth
             Dim intCopyFromIndex As Integer = 0
 
 
-            ' This only runs when intStartIndex is below the last index of destList. A start at
-            ' the last index or beyond leaves destList untouched and returns 0.
-            If intStartIndex < (destList.Count - 1) Then
+            ' This only runs when intStartIndex is at or below the last index of destList. A start
+            ' beyond the last index leaves destList untouched and returns 0.
+            If intStartIndex <= (destList.Count - 1) Then
                 ' Collects, from intStartIndex onward, the indexes of dest entries flagged Add or
                 ' Update; only these slots are overwritten. Example: dest flags Add, other,
                 ' Update, Add with start 0 give slots 0, 2, 3.
@@ -68,8 +68,7 @@ Namespace V30toV40.UserAuth
                 Next
                 If intValidEndIndex > 0 Then
                     ' Source entries flagged Add, Update or Delete fill the slots in order, and
-                    ' other entries use no slot. Their number must not exceed the slot count, or
-                    ' intValidStartIndex(intCopyFromIndex) throws IndexOutOfRangeException.
+                    ' other entries use no slot. Such entries beyond the slot count are not written.
                     For Each objV30Cnt As DataObjectV30.Device.UserAuth.CUserInfo In sourceList
                         Select Case objV30Cnt.EditFlag
                             Case DataObjectV30.Device.Common.CEnumDefine.EEditFlag.Add, _
@@ -79,6 +78,7 @@ Namespace V30toV40.UserAuth
                                 ' existing destList entry in place and its return value is not
                                 ' needed. Continuing the example, source flags Delete, other, Add
                                 ' write into slots 0 and 2 and return 2.
+                                If intCopyFromIndex >= intValidEndIndex Then Exit For
                                 ConvertItem(objV30Cnt, destList(intValidStartIndex(intCopyFromIndex)))
                                 intCopyFromIndex += 1
                             Case Else
@@ -171,25 +171,27 @@ Namespace V30toV40.UserAuth
                 '< $V.2ÇÁ :O[vR[h Ú >
                 '^Cv1`0 ÆVéOØèÌCúÚ[å :""
 
-                With .AuthUserSetting.ReferLicence.ReferLevelSetting
-                    ' Refer level is copied here because ConvertAuthUserSetting does not touch
-                    ' ReferLicence.
-                    .IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
-                    .ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
-                End With
+                If Not source.AuthUserSetting Is Nothing Then
+                    With .AuthUserSetting.ReferLicence.ReferLevelSetting
+                        ' Refer level is copied here because ConvertAuthUserSetting does not touch
+                        ' ReferLicence.
+                        .IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
+                        .ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
+                    End With
 
-                'ÝèÆé½ÜÅ®ÙÔ·O[vR[hÅ ñ1©ç20Ü'
-                With .AuthUserSetting.ReferLicence.ReferGroupSetting
-                    ' This always appends exactly 20 group entries, numbered "1" to "20" as
-                    ' unpadded strings. Only ReferGroupNo is set, source group permissions are not
-                    ' copied, and nothing clears ReferGroupList first.
-                    For idxGroup = 1 To 20 'v20æÛ¶(V4.2.20071119)
-                        Dim GroupLicence As New DataObjectV40.Device.UserAuth.Parameter.CUserReferLicenceGroup
-                        GroupLicence.ReferGroupNo = idxGroup.ToString()
+                    'ÝèÆé½ÜÅ®ÙÔ·O[vR[hÅ ñ1©ç20Ü'
+                    With .AuthUserSetting.ReferLicence.ReferGroupSetting
+                        ' This always appends exactly 20 group entries, numbered "1" to "20" as
+                        ' unpadded strings. Only ReferGroupNo is set, source group permissions are not
+                        ' copied, and nothing clears ReferGroupList first.
+                        For idxGroup = 1 To 20 'v20æÛ¶(V4.2.20071119)
+                            Dim GroupLicence As New DataObjectV40.Device.UserAuth.Parameter.CUserReferLicenceGroup
+                            GroupLicence.ReferGroupNo = idxGroup.ToString()
 
-                        .ReferGroupList.Add(GroupLicence)
-                    Next
-                End With
+                            .ReferGroupList.Add(GroupLicence)
+                        Next
+                    End With
+                End If
 
                 ' V3.0 and V4.0 EEditFlag are distinct enum types, hence the mapping through
                 ' GetEditFlag.

@@ -79,11 +79,11 @@ Namespace V30toV401.UserAuth
                                     DRADEVIO.bt.psa.v3.DataObjectV30.Device.Common.CEnumDefine.EEditFlag.Duplication
 
                                     ' The nth eligible source fills the nth marked slot, in list
-                                    ' order. There must be no more eligible sources than marked
-                                    ' slots, or the index into arrConvertFromIndex runs past its
-                                    ' end and throws. The existing slot object is updated in
+                                    ' order. Eligible sources beyond the marked slots are not
+                                    ' written. The existing slot object is updated in
                                     ' place, so the return value of ConvertItem is not needed
                                     ' here.
+                                    If intConvertedCount >= intConvertCount Then Exit For
                                     ConvertItem(sourceItem, .Item(arrConvertFromIndex(intConvertedCount)))
                                     intConvertedCount += 1
 

@@ -88,6 +88,7 @@ Namespace V31toV32.UserAuth
 
                                     'デフォルト、新規追加、更新の場合
                                     'データレコードコピー
+                                    If intSourceCounter >= intUpdateCnt Then Exit For
                                     ConvertItem(item, destList(intUpdateList(intSourceCounter)))
                                     ' This counter is both the index into the saved slot list and
                                     ' the return value, so it must advance only after a record has

@@ -42,10 +42,9 @@ Public Class CUser
 
 
         With destList
-            ' This runs only when at least two entries lie from intStartIndex to the end. With
-            ' Count 5, a start of 3 scans indices 3 and 4, while a start of 4 leaves destList
-            ' untouched and 0 is returned.
-            If intStartIndex < .Count - 1 Then
+            ' This runs only when at least one entry lies from intStartIndex to the end. With
+            ' Count 5, a start of 3 scans indices 3 and 4, while a start of 4 scans index 4 only.
+            If intStartIndex <= .Count - 1 Then
                 For i = intStartIndex To .Count - 1
                     ' The empty NEW_ and DELETE cases drop out of the Select so that the index is
                     ' recorded. Every other flag skips the entry.
@@ -71,10 +70,11 @@ Public Class CUser
                                  v3.DataObjectV31.Device.Common.CEnumDefine.EEditFlag.EDIT_DOWN, _
                                  v3.DataObjectV31.Device.Common.CEnumDefine.EEditFlag.ORG_EDIT_UP
                                 ' Slots are filled in ascending order, one per source entry
-                                ' flagged EDIT_UP, EDIT_DOWN or ORG_EDIT_UP, so the number of such
-                                ' entries must not exceed the slots found. The result of
+                                ' flagged EDIT_UP, EDIT_DOWN or ORG_EDIT_UP. Such entries beyond
+                                ' the slots found are not written. The result of
                                 ' ConvertItem is not kept because the existing entry is changed in
                                 ' place.
+                                If sourceListIndex >= indexCount Then Exit For
                                 ConvertItem(source, .Item(indexOnV32Collection(sourceListIndex)))
                                 sourceListIndex += 1
 
@@ -166,22 +166,23 @@ Public Class CUser
                 End With
             End If
 
-            ' source.AuthUserSetting is read here without a check, so every source passed in must
-            ' carry one.
-            With .AuthUserSetting.ReferLicence.ReferLevelSetting
-                .IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
-                .ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
-            End With
+            ' source.AuthUserSetting is read here only when the source carries one.
+            If source.AuthUserSetting Is Nothing = False Then
+                With .AuthUserSetting.ReferLicence.ReferLevelSetting
+                    .IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
+                    .ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
+                End With
 
-            With .AuthUserSetting.ReferLicence.ReferGroupSetting
-                ' Twenty reference groups numbered "1" to "20", stored as strings, are appended to
-                ' the list of the setting built above. No group data is taken from the source.
-                For j = 1 To 20
-                    userReferLevelGroup = New v3.DataObjectV32.Device.UserAuth.Parameter.CUserReferLicenceGroup()
-                    userReferLevelGroup.ReferGroupNo = j.ToString()
-                    .ReferGroupList.Add(userReferLevelGroup)
-                Next
-            End With
+                With .AuthUserSetting.ReferLicence.ReferGroupSetting
+                    ' Twenty reference groups numbered "1" to "20", stored as strings, are appended to
+                    ' the list of the setting built above. No group data is taken from the source.
+                    For j = 1 To 20
+                        userReferLevelGroup = New v3.DataObjectV32.Device.UserAuth.Parameter.CUserReferLicenceGroup()
+                        userReferLevelGroup.ReferGroupNo = j.ToString()
+                        .ReferGroupList.Add(userReferLevelGroup)
+                    Next
+                End With
+            End If
 
             ' The flag is mapped between the two format versions by CCommon.GetEditFlag rather
             ' than copied directly.

@@ -79,8 +79,7 @@ Namespace V31toV322.Address
                     '--------------------------------------------------------------------------------
                     If intCounter > 0 Then
                         ' Eligible source items fill the recorded slots in source order. Each one
-                        ' needs a slot, so having more eligible items than slots raises
-                        ' IndexOutOfRangeException.
+                        ' needs a slot, so eligible items beyond the recorded slots are not written.
                         For Each Item As VIN31.Device.Address.CAbbr In sourceList
                             ' Source items with any other edit flag are skipped and use up no
                             ' slot.
@@ -94,6 +93,7 @@ Namespace V31toV322.Address
                                         ' The existing destination object is overwritten in place.
                                         ' Fields that ConvertItem does not set keep the slot's old
                                         ' values.
+                                        If intIndex >= intCounter Then Exit For
                                         ConvertItem(Item, .Item(intIndexList(intIndex)))
                                         intIndex = intIndex + 1
                                     End If

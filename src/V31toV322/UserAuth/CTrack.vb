@@ -63,8 +63,8 @@ Namespace V31toV322.UserAuth
                         Case v3.DataObjectV31.Device.Common.CEnumDefine.EEditFlag.NON _
                             , v3.DataObjectV31.Device.Common.CEnumDefine.EEditFlag.ADD _
                             , v3.DataObjectV31.Device.Common.CEnumDefine.EEditFlag.MOD  'EditFlag判断
-                            ' The source must not hold more such records than were collected into
-                            ' arrList, or this index lookup fails.
+                            ' Such records beyond the indexes collected into arrList are not written.
+                            If destCount >= count Then Exit For
                             ConvertItem(item, .Item(arrList(destCount)))
                             destCount = destCount + 1
                     End Select

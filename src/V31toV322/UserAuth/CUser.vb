@@ -50,10 +50,10 @@ Namespace V31toV322.UserAuth
             Dim i As Integer
 
             With destList
-                ' Nothing is filled when the start index is the last element or beyond, and 0 is
+                ' Nothing is filled when the start index is beyond the last element, and 0 is
                 ' returned. For example, with Count 5 a start of 3 scans slots 3 and 4, while a
-                ' start of 4 scans none.
-                If intStartIndex < .Count - 1 Then
+                ' start of 4 scans slot 4 only.
+                If intStartIndex <= .Count - 1 Then
 
                     '空いてる要素を探す
                     For i = intStartIndex To .Count - 1
@@ -79,6 +79,7 @@ Namespace V31toV322.UserAuth
                                 Case CEnumDefine.EEditFlag.Add, CEnumDefine.EEditFlag.Modify, CEnumDefine.EEditFlag.None
                                     ' The existing destination item is filled in place, so the
                                     ' returned reference is not needed.
+                                    If count >= aryCount Then Exit For
                                     ConvertItem(srcItem, .Item(ary(count)))
                                     count += 1
                             End Select
@@ -155,20 +156,22 @@ Namespace V31toV322.UserAuth
                     End With
                 End If
 
-                .AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
-                .AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
+                If source.AuthUserSetting IsNot Nothing Then
+                    .AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
+                    .AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
 
 
-                '参照許可グループ設定
-                Dim intIndex As Integer
-                Dim destReferLicence As CUserReferLicenceGroup
-                ' Reference-permission groups are not read from the source. Twenty entries
-                ' numbered "1" to "20", as strings, are appended to the setting's group list.
-                For intIndex = 1 To 20
-                    destReferLicence = New CUserReferLicenceGroup
-                    destReferLicence.ReferGroupNo = intIndex.ToString()
-                    .AuthUserSetting.ReferLicence.ReferGroupSetting.ReferGroupList.Add(destReferLicence)
-                Next
+                    '参照許可グループ設定
+                    Dim intIndex As Integer
+                    Dim destReferLicence As CUserReferLicenceGroup
+                    ' Reference-permission groups are not read from the source. Twenty entries
+                    ' numbered "1" to "20", as strings, are appended to the setting's group list.
+                    For intIndex = 1 To 20
+                        destReferLicence = New CUserReferLicenceGroup
+                        destReferLicence.ReferGroupNo = intIndex.ToString()
+                        .AuthUserSetting.ReferLicence.ReferGroupSetting.ReferGroupList.Add(destReferLicence)
+                    Next
+                End If
 
                 ' The edit flag is mapped after all content is copied, using the shared
                 ' V31-to-V322 mapping.

@@ -54,9 +54,8 @@ Namespace V31toV34.Address
                     Next
 
                     If intWkIndexCount > 0 Then
-                        ' Each qualifying source entry takes the next collected slot. There must
-                        ' be no more qualifying entries than slots, because one extra would index
-                        ' past the end of intDestIndexList.
+                        ' Each qualifying source entry takes the next collected slot. Qualifying
+                        ' entries beyond the collected slots are not written.
                         For Each objSource As DRADEVIO.bt.psa.v3.DataObjectV31.Device.Address.CAbbr In sourceList
                             Select Case objSource.EditFlag()
                                 Case DRADEVIO.bt.psa.v3.DataObjectV31.Device.Common.CEnumDefine.EEditFlag.EDIT_EDIT, _
@@ -69,6 +68,7 @@ Namespace V31toV34.Address
                                     End If
                                     ' Writes the converted fields into the entry already held at
                                     ' that slot.
+                                    If intTargetIndex >= intWkIndexCount Then Exit For
                                     ConvertItem(objSource, .Item(intDestIndexList(intTargetIndex)))
                                     intTargetIndex += 1
                                 Case Else

@@ -51,9 +51,9 @@ Public Class CTrack
         ' データ補正(Templateへの追加)
         '--------------------
         With destList
-            ' Nothing is merged, and 0 is returned, unless intStartIndex is below the last index
-            ' of destList. With five items, for example, the start index must be 3 or less.
-            If intStartIndex < (.Count - 1) Then
+            ' Nothing is merged, and 0 is returned, unless intStartIndex is at or below the last index
+            ' of destList. With five items, for example, the start index must be 4 or less.
+            If intStartIndex <= (.Count - 1) Then
                 '必要空数をリスト化
                 For i = intStartIndex To (.Count - 1)
                     Select Case .Item(i).EditFlag
@@ -77,11 +77,11 @@ Public Class CTrack
                                     , DRADEVIO.bt.psa.v3.DataObjectV31.Device.Common.CEnumDefine.EEditFlag.Regist
                                 ' Each Reset, Edit or Regist source record overwrites the next Add
                                 ' or ReUseAdd slot, in list order. Other source records are
-                                ' skipped and use no slot. This assumes there are at least as many
-                                ' slots as changed records, because intRef(counter) is not
-                                ' bounds-checked. Example: slots {2, 4} and source flags Edit,
+                                ' skipped and use no slot. Changed records beyond the slots are
+                                ' not written. Example: slots {2, 4} and source flags Edit,
                                 ' other, Regist write source 0 into item 2 and source 2 into item
                                 ' 4, and 2 is returned.
+                                If counter >= intLen Then Exit For
                                 CTrack.ConvertItem(track, .Item(intRef(counter)))
                                 ' counter is both the cursor into intRef and the count returned to
                                 ' the caller.

@@ -104,6 +104,7 @@ Namespace V31toV34.UserAuth
                                    , v3.DataObjectV31.Device.Common.CEnumDefine.EEditFlag.DeleteCauseMeNotice
 
                                     'データ変換処理
+                                    If intDestIndex >= intArrSize Then Exit For
                                     ConvertItem(objV31UserInfo, .Item(arrDestIndex(intDestIndex)))
 
                                     ' The number of source entries converted so far also selects
@@ -197,28 +198,30 @@ Namespace V31toV34.UserAuth
                     End With
                 End If
 
-                '参照レベル
-                With .AuthUserSetting.ReferLicence.ReferLevelSetting
-                    ' The refer level is copied here, not in ConvertAuthUserSetting, and it reads
-                    ' the source setting without a null check.
-                    .IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
-                    .ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
-                End With
+                If Not source.AuthUserSetting Is Nothing Then
+                    '参照レベル
+                    With .AuthUserSetting.ReferLicence.ReferLevelSetting
+                        ' The refer level is copied here, not in ConvertAuthUserSetting, and it reads
+                        ' the source setting only when one is present.
+                        .IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
+                        .ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
+                    End With
 
-                '参照グループの全初期化
-                With .AuthUserSetting.ReferLicence.ReferGroupSetting
-                    Dim intCnt As Integer
-                    Dim objUserReferGroup As v4.DataObjectV34.Device.UserAuth.Parameter.CUserReferLicenceGroup
-                    '1～20番までのグループを初期化する
-                    For intCnt = 1 To 20
-                        ' Twenty groups numbered "1" to "20" are added as strings. Only the group
-                        ' number is set on each entry, and they are appended to whatever
-                        ' ReferGroupList the setting already holds.
-                        objUserReferGroup = New v4.DataObjectV34.Device.UserAuth.Parameter.CUserReferLicenceGroup()
-                        objUserReferGroup.ReferGroupNo = intCnt.ToString()
-                        .ReferGroupList.Add(objUserReferGroup)
-                    Next
-                End With
+                    '参照グループの全初期化
+                    With .AuthUserSetting.ReferLicence.ReferGroupSetting
+                        Dim intCnt As Integer
+                        Dim objUserReferGroup As v4.DataObjectV34.Device.UserAuth.Parameter.CUserReferLicenceGroup
+                        '1～20番までのグループを初期化する
+                        For intCnt = 1 To 20
+                            ' Twenty groups numbered "1" to "20" are added as strings. Only the group
+                            ' number is set on each entry, and they are appended to whatever
+                            ' ReferGroupList the setting already holds.
+                            objUserReferGroup = New v4.DataObjectV34.Device.UserAuth.Parameter.CUserReferLicenceGroup()
+                            objUserReferGroup.ReferGroupNo = intCnt.ToString()
+                            .ReferGroupList.Add(objUserReferGroup)
+                        Next
+                    End With
+                End If
 
                 ' Each version has its own EEditFlag type, so the flag is mapped through
                 ' GetEditFlag instead of being assigned directly.

@@ -91,10 +91,9 @@ Namespace V31toV40.Address
                                 '有効な送信機能のみ返す
                                 If IsEnableSendMode(objV20Abbr) Then
 
-                                    ' The k-th qualifying source entry fills slot pos(k). The
-                                    ' source must not hold more qualifying entries than there are
-                                    ' slots, or pos(insertAt) indexes past the end of pos and
-                                    ' throws.
+                                    ' The k-th qualifying source entry fills slot pos(k). Qualifying
+                                    ' entries beyond the slots are not written.
+                                    If insertAt >= posCount Then Exit For
                                     ConvertItem(objV20Abbr, destList(pos(insertAt)))
                                     insertAt = insertAt + 1
 

@@ -51,9 +51,9 @@ Namespace V31toV40.UserAuth
             intIndexSource = 0
 
             With destList
-                ' Nothing is moved and 0 is returned unless intStartIndex is below Count - 1. This
+                ' Nothing is moved and 0 is returned unless intStartIndex is at most Count - 1. This
                 ' also covers an empty destList.
-                If intStartIndex < .Count - 1 Then
+                If intStartIndex <= .Count - 1 Then
 
                     '------------------------------------------------------
                     ' 移送可能領域のインデックス取得

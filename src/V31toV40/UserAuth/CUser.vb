@@ -55,7 +55,7 @@ Public Class CUser
 
         Dim intCount As Integer = 0
         With destList
-            If intStartIndex < .Count - 1 Then
+            If intStartIndex <= .Count - 1 Then
                 For intFromIndex = intStartIndex To .Count - 1
                     ' The two empty Case branches fall through to recording the index. Every other
                     ' flag skips the slot.
@@ -73,13 +73,14 @@ Public Class CUser
                 Next
                 If intMoveCount > 0 Then
                     ' Only users flagged None, Insert or Update are written, and users with any
-                    ' other flag take no slot. Each written user takes the next recorded slot, so
-                    ' there must be at least as many free slots as such users.
+                    ' other flag take no slot. Each written user takes the next recorded slot, and
+                    ' such users beyond the free slots are not written.
                     For Each objItem As DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.CUserInfo In sourceList
                         Select Case objItem.EditFlag
                             Case DRADEVIO.bt.psa.v3.DataObjectV31.Device.Common.CEnumDefine.EEditFlag.None, DRADEVIO.bt.psa.v3.DataObjectV31.Device.Common.CEnumDefine.EEditFlag.Insert, DRADEVIO.bt.psa.v3.DataObjectV31.Device.Common.CEnumDefine.EEditFlag.Update
                                 ' The existing 4.0 item is overwritten in place and keeps its
                                 ' position in destList.
+                                If intCount >= intMoveCount Then Exit For
                                 ConvertItem(objItem, .Item(intIndexList(intCount)))
                                 intCount += 1
                         End Select
@@ -155,29 +156,31 @@ Public Class CUser
                 End With
             End If
 
-            ' The refer level is copied here because ConvertAuthUserSetting does not touch
-            ' ReferLicence.
-            With .AuthUserSetting.ReferLicence.ReferLevelSetting
-                .IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
-                .ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
-            End With
+            If source.AuthUserSetting IsNot Nothing Then
+                ' The refer level is copied here because ConvertAuthUserSetting does not touch
+                ' ReferLicence.
+                With .AuthUserSetting.ReferLicence.ReferLevelSetting
+                    .IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
+                    .ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
+                End With
 
-            With .AuthUserSetting.ReferLicence.ReferGroupSetting
+                With .AuthUserSetting.ReferLicence.ReferGroupSetting
 
-                Dim objV40ReferGroup As DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CUserReferLicenceGroup
+                    Dim objV40ReferGroup As DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CUserReferLicenceGroup
 
-                ' Appends twenty groups numbered "1" to "20" as strings. Only the number is set;
-                ' nothing comes from the source. The test is at the end of the loop, so starting
-                ' from 1 it runs exactly twenty times.
-                Dim intLoop As Integer = 1
-                Do
-                    objV40ReferGroup = New DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CUserReferLicenceGroup
-                    objV40ReferGroup.ReferGroupNo = intLoop.ToString()
-                    .ReferGroupList.Add(objV40ReferGroup)
-                    intLoop += 1
-                Loop While intLoop <= 20
+                    ' Appends twenty groups numbered "1" to "20" as strings. Only the number is set;
+                    ' nothing comes from the source. The test is at the end of the loop, so starting
+                    ' from 1 it runs exactly twenty times.
+                    Dim intLoop As Integer = 1
+                    Do
+                        objV40ReferGroup = New DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.Parameter.CUserReferLicenceGroup
+                        objV40ReferGroup.ReferGroupNo = intLoop.ToString()
+                        .ReferGroupList.Add(objV40ReferGroup)
+                        intLoop += 1
+                    Loop While intLoop <= 20
 
-            End With
+                End With
+            End If
 
             ' The 3.1 edit flag is translated rather than assigned, because the 3.1 and 4.0 flags
             ' are different enum types.

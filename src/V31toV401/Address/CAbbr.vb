@@ -100,8 +100,7 @@ Namespace V31toV401.Address
 
                         ' Source entries are paired with the slots strictly in order. The first
                         ' qualifying source entry fills aryRef(0), the next fills aryRef(1), and
-                        ' so on. There must be at least as many slots as qualifying source
-                        ' entries.
+                        ' so on. Qualifying source entries beyond the slots are not written.
                         For Each obj As DRADEVIO.bt.psa.v3.DataObjectV31.Device.Address.CAbbr In sourceList
                             Select Case obj.EditFlag
                                 ' A source entry qualifies when its flag lies between Clean and
@@ -115,6 +114,7 @@ Namespace V31toV401.Address
                                         '------------------------------------------------------------------------
                                         'データを変換します
 
+                                        If intEvalIdx >= intCount Then Exit For
                                         ConvertItem(obj, .Item(aryRef(intEvalIdx)))
 
                                         '移送時の参照インデックスをインクリメントします

@@ -40,7 +40,7 @@ Namespace V31toV401.UserAuth
             Dim intCopyCount As Integer = 0
 
             '컬렉션의 하단에서부터 Edit, New항목을 찾아 버퍼에 등록
-            If intStartIndex < destList.Count - 1 Then
+            If intStartIndex <= destList.Count - 1 Then
                 For i = intStartIndex To destList.Count - 1
                     Select Case destList.Item(i).EditFlag
                         Case v4.DataObjectV401.Device.Common.CEnumDefine.EEditFlag.Edit, _

@@ -40,9 +40,9 @@ Public Class CUser
         Dim P_ConvertCnt As Integer = 0
 
         With destList
-            ' Scanning starts only when intStartIndex is below the last index, so a start at the
-            ' last item or past the end converts nothing and returns 0.
-            If intStartIndex < .Count - 1 Then
+            ' Scanning starts only when intStartIndex is at or below the last index, so a start
+            ' past the end converts nothing and returns 0.
+            If intStartIndex <= .Count - 1 Then
                 ' Records the positions of existing ADDDATA or UPDDATA entries from intStartIndex
                 ' on. They are the only slots that get overwritten.
                 For i = intStartIndex To .Count - 1
@@ -62,6 +62,7 @@ Public Class CUser
                             Case V31Common.CEnumDefine.EEditFlag.NODATA, V31Common.CEnumDefine.EEditFlag.ADDDATA, V31Common.CEnumDefine.EEditFlag.UPDDATA
                                 ' ConvertItem is given an existing entry, so that entry is changed
                                 ' in place and the return value is not needed.
+                                If P_ConvertCnt >= P_EditFlagCnt Then Exit For
                                 ConvertItem(P_Dev, .Item(P_EditFlagList(P_ConvertCnt)))
                                 P_ConvertCnt += 1
                         End Select
@@ -107,7 +108,7 @@ Public Class CUser
                             .CardType = source.UserAuthData.CardType
                             ' This depends on dest.AuthUserSetting having been set above, so the
                             ' setting conversion must stay before this block.
-                            dest.AuthUserSetting.CardAuthData = source.AuthUserSetting.CardAuthData
+                            If source.AuthUserSetting IsNot Nothing Then dest.AuthUserSetting.CardAuthData = source.AuthUserSetting.CardAuthData
                         End If
                     End With
                 End If
@@ -152,34 +153,36 @@ Public Class CUser
                     End With
                 End If
 
-                '2012/08/03 ı͉ޑΉ Start ->
-                'ֈ͕ύXȂ̂őΉǉ
-                With .AuthUserSetting.ReferLicence.ReferLevelSetting
-                    ' The refer level is copied on every call. It reads source.AuthUserSetting
-                    ' without the null check used above.
-                    .IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
-                    .ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
-                End With
+                If source.AuthUserSetting IsNot Nothing Then
+                    '2012/08/03 ı͉ޑΉ Start ->
+                    'ֈ͕ύXȂ̂őΉǉ
+                    With .AuthUserSetting.ReferLicence.ReferLevelSetting
+                        ' The refer level is copied only when source.AuthUserSetting is set, using the
+                        ' same null check as above.
+                        .IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
+                        .ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
+                    End With
 
-                '2012/08/03 ı͉ޑΉ End <-
+                    '2012/08/03 ı͉ޑΉ End <-
 
-                ' ---SLCǉ(H23.09.02)---- >>>>
-                'ز۸װ׸ޗpɏl20Ay
-                '2012/08/03 ı͉ޑΉ Start ->
-                With .AuthUserSetting.ReferLicence.ReferGroupSetting
-                    Dim RtnListItem As V401Param.CUserReferLicenceGroup
-                    ' Twenty refer groups are added, numbered "1" to "20" as strings, with no
-                    ' other group data. They are added to whatever the list already holds.
-                    For i As Int32 = 1 To 20
-                        RtnListItem = New V401Param.CUserReferLicenceGroup
-                        With RtnListItem
-                            .ReferGroupNo = i.ToString
-                        End With
-                        .ReferGroupList.Add(RtnListItem)
-                    Next
-                End With
+                    ' ---SLCǉ(H23.09.02)---- >>>>
+                    'ز۸װ׸ޗpɏl20Ay
+                    '2012/08/03 ı͉ޑΉ Start ->
+                    With .AuthUserSetting.ReferLicence.ReferGroupSetting
+                        Dim RtnListItem As V401Param.CUserReferLicenceGroup
+                        ' Twenty refer groups are added, numbered "1" to "20" as strings, with no
+                        ' other group data. They are added to whatever the list already holds.
+                        For i As Int32 = 1 To 20
+                            RtnListItem = New V401Param.CUserReferLicenceGroup
+                            With RtnListItem
+                                .ReferGroupNo = i.ToString
+                            End With
+                            .ReferGroupList.Add(RtnListItem)
+                        Next
+                    End With
 
-                '2012/08/03 ı͉ޑΉ End <-
+                    '2012/08/03 ı͉ޑΉ End <-
+                End If
 
                 .EditFlag = CCommon.GetEditFlag(source.EditFlag)
                 ' The edit flag is translated between the two enum sets by CCommon.GetEditFlag,

@@ -19,8 +19,8 @@ Namespace V322toV30.UserAuth
         ''' The slots are entries at or after intStartIndex flagged Replace or Change, taken in
         ''' index order. Source entries flagged Add, None or Replace fill them in turn, and other
         ''' source entries are skipped. For example, slots 3 and 5 with source flags Add, another
-        ''' flag, None put source 0 into 3 and source 2 into 5 and return 2. More qualifying source
-        ''' entries than slots would index intIndex past its end.
+        ''' flag, None put source 0 into 3 and source 2 into 5 and return 2. Qualifying source
+        ''' entries beyond the slots are not written.
         ''' </summary>
         Public Shared Function MoveCollection( _
              ByVal sourceList As CBaseV322.Device.UserAuth.CTrackInfoCollection, _
@@ -58,6 +58,7 @@ Namespace V322toV30.UserAuth
 
                                     ' ConvertItem fills the existing item in place, so the
                                     ' collection keeps the same entry object.
+                                    If intMoveCount >= intIndexCtr Then Exit For
                                     ConvertItem(src, .Item(intIndex(intMoveCount)))
                                     intMoveCount += DBL_NUM_INIT
                                 Case Else

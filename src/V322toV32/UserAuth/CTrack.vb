@@ -17,7 +17,7 @@ Public Class CTrack
 
     ''' <summary>
     ''' Overwrites existing destination entries in place instead of appending, and returns how many
-    ''' were overwritten. Returns 0 when intStartIndex is not below the last destination index, or
+    ''' were overwritten. Returns 0 when intStartIndex is past the last destination index, or
     ''' when no entry from there on is flagged updated or deleted.
     ''' </summary>
     Public Shared Function MoveCollection(ByVal sourceList As v4.DataObjectV322.Device.UserAuth.CTrackInfoCollection, ByRef destList As v3.DataObjectV32.Device.UserAuth.CTrackInfoCollection, ByVal intStartIndex As Integer) _
@@ -29,9 +29,9 @@ Public Class CTrack
         Dim intCount As Integer = 0
         With destList
 
-            ' This is a strict comparison, so a start index equal to the last index also skips all
-            ' work.
-            If intStartIndex < .Count - 1 Then
+            ' This is an inclusive comparison, so a start index equal to the last index scans that
+            ' index only.
+            If intStartIndex <= .Count - 1 Then
                 For intStart = intStartIndex To .Count - 1
 
                     Select Case .Item(intStart).EditFlag
@@ -56,9 +56,9 @@ Public Class CTrack
                                 ' destination slot. Example: destination flags [none, updated,
                                 ' deleted, none, updated] with start 1 give slots [1, 2, 4].
                                 ' Source flags [add, deleted, none] send source 0 to slot 1 and
-                                ' source 2 to slot 2, return 2, and leave slot 4 unchanged. The
-                                ' source must not hold more qualifying items than there are slots,
-                                ' or intDestIndex is indexed past its end.
+                                ' source 2 to slot 2, return 2, and leave slot 4 unchanged.
+                                ' Qualifying source items beyond the slots are not written.
+                                If intCount >= intNext Then Exit For
                                 ConvertItem(srcItem, .Item(intDestIndex(intCount)))
                                 intCount += 1
                         End Select

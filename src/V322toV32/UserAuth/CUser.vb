@@ -56,7 +56,7 @@ Namespace V322toV32.UserAuth
 
             With destList
                 ' Get Update time and index in destination
-                If intStartIndex < .Count - 1 Then
+                If intStartIndex <= .Count - 1 Then
                     For intIdx = intStartIndex To .Count - 1
                         Select Case .Item(intIdx).EditFlag
                             Case DestCommon.CEnumDefine.EEditFlag.Add
@@ -79,6 +79,7 @@ Namespace V322toV32.UserAuth
                                 ' Update entries do. Other source entries are skipped and take no
                                 ' position.
                                 Case SourceCommon.CEnumDefine.EEditFlag.Cancel, SourceCommon.CEnumDefine.EEditFlag.Add, SourceCommon.CEnumDefine.EEditFlag.Update
+                                    If intPreIndex >= intCntUpdate Then Exit For
                                     ConvertItem(userInfo, .Item(arrIndex(intPreIndex)))
                                     intPreIndex += 1
                             End Select

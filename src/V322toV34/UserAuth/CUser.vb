@@ -21,7 +21,7 @@ Namespace V322toV34.UserAuth
 
             With destList
                 'destListからの追加対象リストのインデックスを保存
-                If intStartIndex < .Count - 1 Then
+                If intStartIndex <= .Count - 1 Then
                     For i = intStartIndex To .Count - 1
                         If .Item(i).EditFlag = DataObjectV34.Device.Common.CEnumDefine.EEditFlag.eCREATE OrElse _
                                 .Item(i).EditFlag = DataObjectV34.Device.Common.CEnumDefine.EEditFlag.eDELETE Then
@@ -38,9 +38,9 @@ Namespace V322toV34.UserAuth
                                 Case DataObjectV322.Device.Common.CEnumDefine.EEditFlag.eCREATE, DataObjectV322.Device.Common.CEnumDefine.EEditFlag.eMODIFY, DataObjectV322.Device.Common.CEnumDefine.EEditFlag.eDELETE
                                     ' Each flagged source item fills the next saved slot in place,
                                     ' so the return value is not needed. A source item with any
-                                    ' other flag uses no slot. There must be no more flagged
-                                    ' source items than saved slots, or editFlag(j) is out of
-                                    ' range.
+                                    ' other flag uses no slot. Flagged source items beyond the
+                                    ' saved slots are not written.
+                                    If j >= intLoop Then Exit For
                                     ConvertItem(item, .Item(editFlag(j)))
                                     j += 1
                             End Select
@@ -94,23 +94,25 @@ Namespace V322toV34.UserAuth
                         Next
                     End With
                 End If
-                ' Unlike the guarded steps above, these reads need source.AuthUserSetting to be
-                ' set, or they throw NullReferenceException.
-                With .AuthUserSetting.ReferLicence.ReferLevelSetting
-                    .IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
-                    .ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
-                End With
-                With .AuthUserSetting.ReferLicence.ReferGroupSetting
-                    Dim i As Integer
-                    Dim referGroup As DataObjectV34.Device.UserAuth.Parameter.CUserReferLicenceGroup
-                    ' Adds group numbers "1" to "20" as strings. Nothing is read from the source
-                    ' group setting.
-                    For i = 1 To 20
-                        referGroup = New DataObjectV34.Device.UserAuth.Parameter.CUserReferLicenceGroup
-                        referGroup.ReferGroupNo = i.ToString
-                        .ReferGroupList.Add(referGroup)
-                    Next
-                End With
+                If Not source.AuthUserSetting Is Nothing Then
+                    ' Like the guarded steps above, these reads run only when source.AuthUserSetting
+                    ' is set.
+                    With .AuthUserSetting.ReferLicence.ReferLevelSetting
+                        .IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
+                        .ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
+                    End With
+                    With .AuthUserSetting.ReferLicence.ReferGroupSetting
+                        Dim i As Integer
+                        Dim referGroup As DataObjectV34.Device.UserAuth.Parameter.CUserReferLicenceGroup
+                        ' Adds group numbers "1" to "20" as strings. Nothing is read from the source
+                        ' group setting.
+                        For i = 1 To 20
+                            referGroup = New DataObjectV34.Device.UserAuth.Parameter.CUserReferLicenceGroup
+                            referGroup.ReferGroupNo = i.ToString
+                            .ReferGroupList.Add(referGroup)
+                        Next
+                    End With
+                End If
                 .EditFlag = DataConvertV401.UnityToUnity.V322toV34.Common.CCommon.GetEditFlag(source.EditFlag)
                 .IsExecuteCounterClear = source.IsExecuteCounterClear
             End With

@@ -75,8 +75,7 @@ Namespace V322toV40.Address
                 If MaxIndexOfDestList > 0 Then
                     ' Qualifying source items fill the collected dest slots one after another, in
                     ' source order. Source items with another flag, or with a disabled send mode,
-                    ' use up no slot. The qualifying items must not outnumber the slots, or the
-                    ' next lookup indexes past the array and throws IndexOutOfRangeException.
+                    ' use up no slot. Qualifying items beyond the slots are not written.
                     For Each item As DataObjectV322.Device.Address.CAbbr In sourceList
                         Select Case item.EditFlag
                             Case DataObjectV322.Device.Common.CEnumDefine.EEditFlag.None, _
@@ -85,6 +84,7 @@ Namespace V322toV40.Address
                                 If IsEnableSendMode(item) Then
                                     ' dest is not Nothing here, so ConvertItem overwrites the
                                     ' existing item in place rather than creating one.
+                                    If intCurrentIndexDestList >= MaxIndexOfDestList Then Exit For
                                     ConvertItem(item, destList.Item(arrIndexItemNeedToUpdate(intCurrentIndexDestList)))
                                     intCurrentIndexDestList += 1
                                 End If

@@ -75,9 +75,8 @@ Namespace V322toV40.UserAuth
                         ' Source items flagged New_ are skipped, and each Delete, Modify or None
                         ' item overwrites the next target in order. Example: with targets at 2 and
                         ' 4 and source flags None, New_, Modify, the first goes to item 2, the
-                        ' third goes to item 4, and 2 is returned. The source must not hold more
-                        ' such items than there are targets, since each one reads
-                        ' arrTgtNo(intIndex).
+                        ' third goes to item 4, and 2 is returned. Such items beyond the targets
+                        ' are not written.
                         For Each work As DataObjectV322.Device.UserAuth.CTrackInfo In sourceList
                             Select Case work.EditFlag
                                 Case Is = DataObjectV322.Device.Common.CEnumDefine.EEditFlag.New_
@@ -85,6 +84,7 @@ Namespace V322toV40.UserAuth
                                      DataObjectV322.Device.Common.CEnumDefine.EEditFlag.Modify, _
                                      DataObjectV322.Device.Common.CEnumDefine.EEditFlag.None
                                     'Additionそのままコピー
+                                    If intIndex >= intCnt Then Exit For
                                     ConvertItem(work, .Item(arrTgtNo(intIndex)))
                                     intIndex = intIndex + 1
                             End Select

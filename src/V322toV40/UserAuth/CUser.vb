@@ -76,15 +76,15 @@ Public Class CUser
                     'Destの変更対象分をSourceの追加・無変更・変更の件数分移す
                     For Each sourceItem As V322.Device.UserAuth.CUserInfo In sourceList
                         ' Source items with any other flag are skipped and not counted. The n-th
-                        ' qualifying source item overwrites the n-th collected slot, so qualifying
-                        ' items must not outnumber intTranceCount, or intTranceIndex is read past
-                        ' its end.
+                        ' qualifying source item overwrites the n-th collected slot. Qualifying
+                        ' items beyond intTranceCount are not written.
                         Select Case sourceItem.EditFlag
                             Case V322.Device.Common.CEnumDefine.EEditFlag.None, _
                                  V322.Device.Common.CEnumDefine.EEditFlag.Add, _
                                  V322.Device.Common.CEnumDefine.EEditFlag.Modify
                                 ' The existing destination object is filled in place; destList
                                 ' itself is not replaced.
+                                If intCount >= intTranceCount Then Exit For
                                 CUser.ConvertItem(sourceItem, .Item(intTranceIndex(intCount)))
                                 intCount += 1
                         End Select

@@ -64,13 +64,13 @@ Namespace V322toV401.Address
             ' grows one element at a time, so it stays Nothing when no slot qualifies.
             Dim myEditFlagIndexList() As Integer = Nothing
 
-            ' Nothing is written unless at least two slots lie from intStartIndex to the end. With
-            ' Count 5, a start index of 3 scans slots 3 and 4, while a start index of 4 returns 0
-            ' at once.
+            ' Nothing is written unless at least one slot lies from intStartIndex to the end. With
+            ' Count 5, a start index of 3 scans slots 3 and 4, while a start index of 4 scans slot 4
+            ' only.
             With destList
 
                 '差分がある？
-                If intStartIndex < .Count - 1 Then
+                If intStartIndex <= .Count - 1 Then
 
                     '追加分＆更新されたIndexをしらべる。
                     For i = intStartIndex To .Count - 1

@@ -36,9 +36,9 @@ Namespace V322toV401.UserAuth
 
             Dim intUseCount As Integer = 0
 
-            ' When intStartIndex is not below destList.Count - 1, nothing is written and 0 is
+            ' When intStartIndex is above destList.Count - 1, nothing is written and 0 is
             ' returned.
-            If intStartIndex < destList.Count - 1 Then
+            If intStartIndex <= destList.Count - 1 Then
                 ' Collects, in ascending order, the indexes of slots flagged ADD or Update. For
                 ' example, with start 0 and flags at 2 and 5 set, the slots are {2, 5}.
                 For intIndex = intStartIndex To destList.Count - 1

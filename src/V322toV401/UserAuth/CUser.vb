@@ -55,9 +55,9 @@ Namespace V322toV401.UserAuth
             Dim destItem As DataObjectV322.Device.UserAuth.CUserInfo
 
             With destList
-                ' Nothing is converted unless intStartIndex is below the last index, so a start at
-                ' the last item or past the end returns 0 and leaves destList unchanged.
-                If intStartIndex < .Count - 1 Then
+                ' Nothing is converted unless intStartIndex is at most the last index, so a start
+                ' past the end returns 0 and leaves destList unchanged.
+                If intStartIndex <= .Count - 1 Then
                     For i = intStartIndex To .Count - 1
                         Select Case .Item(i).EditFlag
                             Case DataObjectV401.Device.Common.CEnumDefine.EEditFlag.Add
@@ -86,6 +86,7 @@ Namespace V322toV401.UserAuth
                                     ' destination position. The source list is not searched by
                                     ' key, so both lists must hold their pending items in the same
                                     ' sequence.
+                                    If intDestItemIndex >= intSearchArrayIndex Then Exit For
                                     ConvertItem(destItem, .Item(aryIntSearchArray(intDestItemIndex)))
                                     intDestItemIndex += 1
                             End Select
@@ -149,7 +150,7 @@ Namespace V322toV401.UserAuth
                             ' step above, so that step must run first. It also reads
                             ' source.AuthUserSetting, which therefore has to be set whenever
                             ' UserAuthData is.
-                            dest.AuthUserSetting.CardAuthData = source.AuthUserSetting.CardAuthData
+                            If Not source.AuthUserSetting Is Nothing Then dest.AuthUserSetting.CardAuthData = source.AuthUserSetting.CardAuthData
                         End If
                     End With
                 End If
@@ -213,23 +214,25 @@ Namespace V322toV401.UserAuth
                 End If
 
                 ' *************** ReferLicence Information ***************
-                With .AuthUserSetting.ReferLicence.ReferLevelSetting
-                    ' The source AuthUserSetting is read here without the check used above, so
-                    ' this step needs source.AuthUserSetting to be set.
-                    .IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
-                    .ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
-                End With
+                If Not source.AuthUserSetting Is Nothing Then
+                    With .AuthUserSetting.ReferLicence.ReferLevelSetting
+                        ' The source AuthUserSetting is read here under the same check used above,
+                        ' so this step runs only when source.AuthUserSetting is set.
+                        .IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
+                        .ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
+                    End With
 
-                With .AuthUserSetting.ReferLicence.ReferGroupSetting
-                    Dim ReferGroupData As DataObjectV401.Device.UserAuth.Parameter.CUserReferLicenceGroup
-                    ' Adds reference groups numbered "1" to "20" as strings to the list as it
-                    ' stands. The list is not cleared first.
-                    For intLoopCounter As Integer = 1 To 20
-                        ReferGroupData = New DataObjectV401.Device.UserAuth.Parameter.CUserReferLicenceGroup
-                        ReferGroupData.ReferGroupNo = intLoopCounter.ToString()
-                        .ReferGroupList.Add(ReferGroupData)
-                    Next
-                End With
+                    With .AuthUserSetting.ReferLicence.ReferGroupSetting
+                        Dim ReferGroupData As DataObjectV401.Device.UserAuth.Parameter.CUserReferLicenceGroup
+                        ' Adds reference groups numbered "1" to "20" as strings to the list as it
+                        ' stands. The list is not cleared first.
+                        For intLoopCounter As Integer = 1 To 20
+                            ReferGroupData = New DataObjectV401.Device.UserAuth.Parameter.CUserReferLicenceGroup
+                            ReferGroupData.ReferGroupNo = intLoopCounter.ToString()
+                            .ReferGroupList.Add(ReferGroupData)
+                        Next
+                    End With
+                End If
                 ' *************** ReferLicence Information ***************
 
                 .EditFlag = CCommon.GetEditFlag(source.EditFlag)

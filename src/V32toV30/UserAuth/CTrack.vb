@@ -48,12 +48,13 @@ Public Class CTrack
 
                 If intMaxIndex > 0 Then
                     ' Each source item flagged Add, None or Edit takes the next collected slot in
-                    ' order, so such items must not outnumber the collected slots.
+                    ' order, and such items beyond the collected slots are not written.
                     For Each tInfo As UserAuthV32.CTrackInfo In sourceList
                         Select Case tInfo.EditFlag
                             Case CommonV32.CEnumDefine.EEditFlag.Add, CommonV32.CEnumDefine.EEditFlag.None, CommonV32.CEnumDefine.EEditFlag.Edit
                                 ' The slot's object is updated in place, so the returned reference
                                 ' is not needed.
+                                If editIndex >= intMaxIndex Then Exit For
                                 ConvertItem(tInfo, .Item(indexArray(editIndex)))
                                 editIndex += 1
                         End Select

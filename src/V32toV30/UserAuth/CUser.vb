@@ -25,8 +25,8 @@ Namespace V32toV30.UserAuth
 		End Function
 		''' <summary>
 		''' Writes converted users over existing target items instead of appending, and returns how
-		''' many source users were written. Returns 0 and changes nothing unless at least two target
-		''' items lie from intStartIndex on.
+		''' many source users were written. Returns 0 and changes nothing unless at least one target
+		''' item lies from intStartIndex on.
 		''' </summary>
 		Public Shared Function MoveCollection(ByVal sourceList As V32UserAuth.CUserInfoCollection, ByRef destList As V30UserAuth.CUserInfoCollection, ByVal intStartIndex As Integer) As Integer
 			Dim intIndex As Integer
@@ -40,7 +40,7 @@ Namespace V32toV30.UserAuth
 				' Example: target flags from index 2 are AddNew, None, Modified at indices 2, 3,
 				' 4, so intDestArray is {2, 4}. Sources None, Deleted, AddNew then fill index 2
 				' and index 4, and the function returns 2.
-				If intStartIndex < (.Count - 1) Then
+				If intStartIndex <= (.Count - 1) Then
 					' New items
 					For intIndex = intStartIndex To .Count - 1
 						Select Case .Item(intIndex).EditFlag
@@ -53,12 +53,13 @@ Namespace V32toV30.UserAuth
 					If intCount > 0 Then
 						Dim objSource As V32UserAuth.CUserInfo
 						' Pairs by order: the n-th non-deleted source user goes to the n-th
-						' collected target index. The source list must not hold more non-deleted
-						' users than intCount.
+						' collected target index. Non-deleted users beyond intCount are not
+						' written.
 						For Each objSource In sourceList
 							Select Case objSource.EditFlag
 								Case V32Common.CEnumDefine.EEditFlag.None, V32Common.CEnumDefine.EEditFlag.AddNew, V32Common.CEnumDefine.EEditFlag.Modified
 									' Not Delete data
+									If intSourceIndex >= intCount Then Exit For
 									ConvertItem(objSource, .Item(intDestArray(intSourceIndex)))
 									intSourceIndex += 1
 								Case Else

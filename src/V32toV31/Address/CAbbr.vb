@@ -21,9 +21,9 @@ Namespace V32toV31.Address
 
             Dim intSend As Integer = 0
 
-            ' Nothing is done unless at least two slots remain from intStartIndex to the end of
+            ' Nothing is done unless at least one slot remains from intStartIndex to the end of
             ' destList.
-            If intStartIndex < (destList.Count - 1) Then
+            If intStartIndex <= (destList.Count - 1) Then
 
                 ' Collects, in order, the positions of existing older-format entries marked Update
                 ' or Delete; these are the slots that receive converted entries.

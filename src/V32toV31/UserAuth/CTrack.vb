@@ -22,7 +22,7 @@ Public Class CTrack
 
     ''' <summary>
     ''' Overwrites existing destination entries in place and returns how many were overwritten.
-    ''' Nothing is written, and 0 is returned, unless at least two entries exist from intStartIndex
+    ''' Nothing is written, and 0 is returned, unless at least one entry exists from intStartIndex
     ''' onward.
     ''' </summary>
     Public Shared Function MoveCollection( _
@@ -37,7 +37,7 @@ Public Class CTrack
         Dim cntSourceIndex As Integer = 0
 
         With destList
-            If intStartIndex < (.Count - 1) Then
+            If intStartIndex <= (.Count - 1) Then
                 ' Only entries flagged Change or Delete are targets. Their indices are kept in
                 ' list order, so pairing with the source entries is purely by position.
                 For i = intStartIndex To (.Count - 1)

@@ -65,9 +65,9 @@ Namespace V32toV31.UserAuth
             intIndex = 0
             ix = 0
             With destList
-                ' Work is done only when intStartIndex is below Count - 1; at or past the last
+                ' Work is done only when intStartIndex is at most Count - 1; past the last
                 ' index, nothing is written and 0 is returned.
-                If intStartIndex < .Count - 1 Then
+                If intStartIndex <= .Count - 1 Then
                     ' Collects, in list order, the indexes of entries flagged DELETED or MODIFIED;
                     ' every other entry is skipped and keeps its data.
                     For i As Integer = intStartIndex To .Count - 1
@@ -93,6 +93,7 @@ Namespace V32toV31.UserAuth
                                 Case V32Common.CEnumDefine.EEditFlag.DELETED, V32Common.CEnumDefine.EEditFlag.MODIFIED, V32Common.CEnumDefine.EEditFlag.REPLACED
                                     ' The destination object is updated in place, so callers
                                     ' holding that entry see the new values.
+                                    If ix >= intIndex Then Exit For
                                     ConvertItem(item, .Item(arrIndex(ix)))
                                     ix = ix + 1
                             End Select

@@ -70,9 +70,10 @@ Namespace V32toV322.Address
                                      v3.DataObjectV32.Device.Common.CEnumDefine.EEditFlag.None, _
                                      v3.DataObjectV32.Device.Common.CEnumDefine.EEditFlag.Update
                                     ' Each source that passes this check takes the next collected
-                                    ' slot, in order. The caller must supply at least as many Add
-                                    ' or Update slots as there are such sources.
+                                    ' slot, in order. Such sources beyond the collected slots are
+                                    ' not written.
                                     If IsEnableSendMode(source) Then
+                                        If destListCount >= intCount Then Exit For
                                         ConvertItem(source, destList.Item(destIndex(destListCount)))
 
                                         ' Counts only sources actually written, so the return

@@ -75,10 +75,9 @@ Namespace V32toV322.UserAuth
                                 v3.DataObjectV32.Device.Common.CEnumDefine.EEditFlag.Created, _
                                 v3.DataObjectV32.Device.Common.CEnumDefine.EEditFlag.Modified
 
-                                    ' More qualifying source items than slots makes
-                                    ' intDestIndexList(intMoveCounter) throw
-                                    ' IndexOutOfRangeException. The return value from ConvertItem
-                                    ' is discarded.
+                                    ' Qualifying source items beyond the slots are not written.
+                                    ' The return value from ConvertItem is discarded.
+                                    If intMoveCounter >= intCount Then Exit For
                                     ConvertItem(item, destList(intDestIndexList(intMoveCounter)))
                                     intMoveCounter += 1
 

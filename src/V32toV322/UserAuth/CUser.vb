@@ -43,9 +43,9 @@ Public Class CUser
 
     '<< copy DestListTop
     With destList
-      ' A start index at or past the last item scans nothing and returns 0. With Count 5, start 3
-      ' checks indices 3 and 4, and start 4 checks none.
-      If intStartIndex < .Count - 1 Then
+      ' A start index past the last item scans nothing and returns 0. With Count 5, start 3
+      ' checks indices 3 and 4, and start 4 checks index 4 only.
+      If intStartIndex <= .Count - 1 Then
         For i = intStartIndex To .Count - 1
           Select Case .Item(i).EditFlag
             Case DRADEVIO.bt.psa.v4.DataObjectV322.Device.Common.CEnumDefine.EEditFlag.NULL, DRADEVIO.bt.psa.v4.DataObjectV322.Device.Common.CEnumDefine.EEditFlag.UPDATE
@@ -69,6 +69,7 @@ Public Class CUser
                 ' The k-th changed source entry is converted in place into the k-th saved slot, so
                 ' pairing is by order alone. The return value of ConvertItem is not needed because
                 ' the existing object is filled.
+                If cnt >= u_cnt Then Exit For
                 Call ConvertItem(source, .Item(arrUpdIndex(cnt)))
                 cnt += 1
               Case Else
@@ -155,26 +156,28 @@ Public Class CUser
             End If
             '2011.04.25 ユーザカウンタ	End
 
-            With .AuthUserSetting.ReferLicence.ReferLevelSetting
-                ' Only the level values come from the source; the group list below is built from
-                ' fixed defaults.
-                .IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
-                .ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
-            End With
-            ''	グループ利用設定　デフォルトデータ作成
+            If (Not source.AuthUserSetting Is Nothing) Then
+                With .AuthUserSetting.ReferLicence.ReferLevelSetting
+                    ' Only the level values come from the source; the group list below is built from
+                    ' fixed defaults.
+                    .IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
+                    .ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
+                End With
+                ''	グループ利用設定　デフォルトデータ作成
 
-            With .AuthUserSetting.ReferLicence.ReferGroupSetting
-                ''	グループリストをインスタンス化　20個登録
-                For intIndex As Integer = 1 To 20
-                    ' Twenty groups numbered "1" to "20" as strings are appended on every call,
-                    ' none taken from the source.
-                    Dim ReferLicenceGroup As New DRADEVIO.bt.psa.v4.DataObjectV322.Device.UserAuth.Parameter.CUserReferLicenceGroup
-                    ReferLicenceGroup.ReferGroupNo = intIndex.ToString
+                With .AuthUserSetting.ReferLicence.ReferGroupSetting
+                    ''	グループリストをインスタンス化　20個登録
+                    For intIndex As Integer = 1 To 20
+                        ' Twenty groups numbered "1" to "20" as strings are appended on every call,
+                        ' none taken from the source.
+                        Dim ReferLicenceGroup As New DRADEVIO.bt.psa.v4.DataObjectV322.Device.UserAuth.Parameter.CUserReferLicenceGroup
+                        ReferLicenceGroup.ReferGroupNo = intIndex.ToString
 
-                    .ReferGroupList.Add(ReferLicenceGroup)
-                Next
+                        .ReferGroupList.Add(ReferLicenceGroup)
+                    Next
 
-            End With
+                End With
+            End If
 
 
             ' The v3 edit flag goes through GetEditFlag to get the v4 value, since the two enums

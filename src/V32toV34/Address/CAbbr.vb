@@ -78,11 +78,11 @@ Namespace V32toV34.Address
                                     'solve case of Send 020/022/023/024/027. 
                                     'These items are not sent to Printer then just skip when moving data.
                                     If IsEnableSendMode(item) = True Then
-                                        ' There must be no more qualifying source entries than
-                                        ' collected slots, or intAry is indexed past its end and
-                                        ' an IndexOutOfRangeException is thrown. The slot object
+                                        ' Qualifying source entries beyond the collected slots are
+                                        ' not written. The slot object
                                         ' is overwritten field by field, and its edit flag is
                                         ' replaced by the source's mapped flag.
+                                        If intIdx >= intCount Then Exit For
                                         ConvertItem(item, .Item(intAry(intIdx)))
                                         intIdx += 1
                                     End If

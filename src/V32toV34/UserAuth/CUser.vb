@@ -53,9 +53,9 @@ Namespace V32toV34.UserAuth
             Dim intIdx As Integer = 0
             Dim intDestNo As Integer = 0
             With destList
-                ' When the start index is not below Count - 1, no slots are scanned and the method
+                ' When the start index is above Count - 1, no slots are scanned and the method
                 ' returns 0 without touching destList.
-                If intStartIndex < .Count - 1 Then
+                If intStartIndex <= .Count - 1 Then
                     For i As Integer = intStartIndex To .Count - 1
                         ' Only destination entries flagged Add or Modify count as slots. Entries
                         ' with any other flag are neither overwritten nor counted.
@@ -79,6 +79,7 @@ Namespace V32toV34.UserAuth
                                     ' order with the recorded slots, so the nth such source entry
                                     ' overwrites the nth valid destination entry. Other source
                                     ' entries are skipped and use up no slot.
+                                    If intDestNo >= intIdx Then Exit For
                                     ConvertItem(objSource, .Item(arrIndex(intDestNo)))
                                     intDestNo += 1
                             End Select
@@ -158,27 +159,29 @@ Namespace V32toV34.UserAuth
                         Next
                     End With
                 End If
-                ' ReferLicence
-                ' ReferLevelSetting
-                With .AuthUserSetting.ReferLicence.ReferLevelSetting
-                    ' Only the level flag and level value are carried over from the source refer
-                    ' licence.
-                    .IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
-                    .ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
-                End With
-                ' ReferGroupSetting
-                ' ReferGroupListの項目を追加する
-                With .AuthUserSetting.ReferLicence.ReferGroupSetting
-                    ' Appends twenty refer-group entries numbered "1" to "20" as strings. Only
-                    ' ReferGroupNo is set on each, and nothing from the source group setting is
-                    ' copied here.
-                    For i As Integer = 1 To 20
-                        Dim CUR As New V34.Device.UserAuth.Parameter.CUserReferLicenceGroup
-                        CUR.ReferGroupNo = i.ToString
-                        .ReferGroupList.Add(CUR)
-                    Next
+                If source.AuthUserSetting IsNot Nothing Then
+                    ' ReferLicence
+                    ' ReferLevelSetting
+                    With .AuthUserSetting.ReferLicence.ReferLevelSetting
+                        ' Only the level flag and level value are carried over from the source refer
+                        ' licence.
+                        .IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
+                        .ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
+                    End With
+                    ' ReferGroupSetting
+                    ' ReferGroupListの項目を追加する
+                    With .AuthUserSetting.ReferLicence.ReferGroupSetting
+                        ' Appends twenty refer-group entries numbered "1" to "20" as strings. Only
+                        ' ReferGroupNo is set on each, and nothing from the source group setting is
+                        ' copied here.
+                        For i As Integer = 1 To 20
+                            Dim CUR As New V34.Device.UserAuth.Parameter.CUserReferLicenceGroup
+                            CUR.ReferGroupNo = i.ToString
+                            .ReferGroupList.Add(CUR)
+                        Next
 
-                End With
+                    End With
+                End If
 
 
                 ' Common

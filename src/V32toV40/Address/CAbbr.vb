@@ -59,9 +59,9 @@ Namespace V32toV40.Address
 
             With destList
 
-                ' The search runs only while intStartIndex is below Count - 1. For example, with
-                ' Count = 5, a start index of 4 or more writes nothing and returns 0.
-                If intStartIndex < .Count - 1 Then
+                ' The search runs only while intStartIndex is at most Count - 1. For example, with
+                ' Count = 5, a start index of 5 or more writes nothing and returns 0.
+                If intStartIndex <= .Count - 1 Then
                     '' 'EditFlag'がEDIT又はDELと判断されるインデックを検索する
                     For i = intStartIndex To .Count - 1
                         Select Case .Item(i).EditFlag
@@ -82,9 +82,8 @@ Namespace V32toV40.Address
                         For Each tempSource As DataObject34.Device.Address.CAbbr In sourceList
                             ' Only source entries flagged Add, Edit or None that also pass the
                             ' send mode check use up a target slot. The n-th such entry overwrites
-                            ' the destination entry at intDestArray(n). The number of qualifying
-                            ' source entries must not exceed intEditCount, or intDestArray is
-                            ' indexed past its end.
+                            ' the destination entry at intDestArray(n). Qualifying source entries
+                            ' beyond intEditCount are not written.
                             Select Case tempSource.EditFlag
                                 Case DataObject34.Device.Common.CEnumDefine.EEditFlag.Add, DataObject34.Device.Common.CEnumDefine.EEditFlag.Edit, DataObject34.Device.Common.CEnumDefine.EEditFlag.None
                                     If (IsEnableSendMode(tempSource) = True) Then
@@ -92,6 +91,7 @@ Namespace V32toV40.Address
                                         ' ConvertItem fills that object's fields instead of
                                         ' creating a new entry. The return value is not needed
                                         ' here.
+                                        If intCounter >= intEditCount Then Exit For
                                         ConvertItem(tempSource, .Item(intDestArray(intCounter)))
                                         intCounter += 1
                                     End If

@@ -45,11 +45,11 @@ Namespace V32toV40.UserAuth
             Dim intCount As Integer = 0
             Dim intChangeIndex() As Integer = Nothing
 
-            ' The scan runs only when intStartIndex is below Count - 1. With 5 entries, a start of
-            ' 0 to 3 is scanned; a start of 4 or more moves nothing and returns 0.
+            ' The scan runs only when intStartIndex is at most Count - 1. With 5 entries, a start of
+            ' 0 to 4 is scanned; a start of 5 or more moves nothing and returns 0.
             With destList
-                ' 初期インデックスが変換先の[Count-1]未満であること
-                If intStartIndex < .Count - 1 Then
+                ' 初期インデックスが変換先の[Count-1]以下であること
+                If intStartIndex <= .Count - 1 Then
                     ' 移送対象レコードのインデックスを調査
                     For intIndex = intStartIndex To .Count - 1
                         ' Only destination entries flagged Add or Refer are writable slots. Their
@@ -175,23 +175,25 @@ Namespace V32toV40.UserAuth
                 End With
             End If
 
-            ' The refer level is copied here rather than in ConvertAuthUserSetting. It is written
-            ' onto the setting object assigned above.
-            With dest.AuthUserSetting.ReferLicence.ReferLevelSetting
-                .IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
-                .ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
-            End With
+            If source.AuthUserSetting IsNot Nothing Then
+                ' The refer level is copied here rather than in ConvertAuthUserSetting. It is written
+                ' onto the setting object assigned above.
+                With dest.AuthUserSetting.ReferLicence.ReferLevelSetting
+                    .IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
+                    .ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
+                End With
 
-            ' グループユーザーの参照設定を追加
-            With dest.AuthUserSetting.ReferLicence.ReferGroupSetting
-                ' This appends 20 group entries numbered "1" to "20" as strings. Nothing is
-                ' removed first, so every call on the same object adds another 20.
-                For intTypeIndex = 1 To 20
-                    Dim objV40UserRefer As New DataObjectV40.Device.UserAuth.Parameter.CUserReferLicenceGroup
-                    objV40UserRefer.ReferGroupNo = intTypeIndex.ToString()
-                    .ReferGroupList.Add(objV40UserRefer)
-                Next
-            End With
+                ' グループユーザーの参照設定を追加
+                With dest.AuthUserSetting.ReferLicence.ReferGroupSetting
+                    ' This appends 20 group entries numbered "1" to "20" as strings. Nothing is
+                    ' removed first, so every call on the same object adds another 20.
+                    For intTypeIndex = 1 To 20
+                        Dim objV40UserRefer As New DataObjectV40.Device.UserAuth.Parameter.CUserReferLicenceGroup
+                        objV40UserRefer.ReferGroupNo = intTypeIndex.ToString()
+                        .ReferGroupList.Add(objV40UserRefer)
+                    Next
+                End With
+            End If
 
             'その他項目
             dest.EditFlag = CCommon.GetEditFlag(source.EditFlag)

@@ -33,9 +33,9 @@ Namespace V32toV401.Address
             Dim m_intArgCount As Integer = 0
 
             With destList
-                ' Nothing happens and 0 is returned unless intStartIndex is at most Count - 2,
-                ' that is, unless at least two entries remain from intStartIndex on.
-                If intStartIndex < .Count - 1 Then
+                ' Nothing happens and 0 is returned unless intStartIndex is at most Count - 1,
+                ' that is, unless at least one entry remains from intStartIndex on.
+                If intStartIndex <= .Count - 1 Then
                     ' Collects, in order, the positions of INSERT or UPDATE entries from
                     ' intStartIndex on; these are the slots to overwrite. Example: with
                     ' intStartIndex 3 and flags other, INSERT, UPDATE, other at 3 to 6, m_AryIndex

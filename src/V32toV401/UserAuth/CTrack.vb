@@ -57,10 +57,10 @@ Namespace V32toV401.UserAuth
                                 Case v3.DataObjectV32.Device.Common.CEnumDefine.EEditFlag.Nothing _
                                         , v3.DataObjectV32.Device.Common.CEnumDefine.EEditFlag.Appended _
                                         , v3.DataObjectV32.Device.Common.CEnumDefine.EEditFlag.Edited
-                                    ' The source must not have more Nothing, Appended or Edited
-                                    ' entries than there are collected targets, or the index runs
-                                    ' past the array. The n-th such source entry always goes to
-                                    ' the n-th collected target.
+                                    ' Nothing, Appended or Edited source entries beyond the
+                                    ' collected targets are not written. The n-th such source entry
+                                    ' always goes to the n-th collected target.
+                                    If intEditFlagCount >= intUpdateTargetCount Then Exit For
                                     ConvertItem(item, .Item(arrUpdateTargetIndex(intEditFlagCount)))
                                     intEditFlagCount += 1
                             End Select

@@ -39,16 +39,15 @@ Namespace V32toV401.UserAuth
                     Next
 
                     If indexListCount > 0 Then
-                        ' Source entries are matched to target slots by position, not by key. The
-                        ' caller must ensure the number of flagged source entries does not exceed
-                        ' the collected slots, or indexList(index) throws
-                        ' IndexOutOfRangeException.
+                        ' Source entries are matched to target slots by position, not by key.
+                        ' Flagged source entries beyond the collected slots are not written.
                         For Each source As DRADEVIO.bt.psa.v3.DataObjectV32.Device.UserAuth.CUserInfo In sourceList
                             Select Case source.EditFlag
                                 Case DRADEVIO.bt.psa.v3.DataObjectV32.Device.Common.CEnumDefine.EEditFlag.Add, DRADEVIO.bt.psa.v3.DataObjectV32.Device.Common.CEnumDefine.EEditFlag.Change, _
                                      DRADEVIO.bt.psa.v3.DataObjectV32.Device.Common.CEnumDefine.EEditFlag.Delete
                                     ' The target entry is updated in place through the reference,
                                     ' so the returned object is not needed here.
+                                    If index >= indexListCount Then Exit For
                                     ConvertItem(source, .Item(indexList(index)))
                                     index += 1
                             End Select
@@ -90,7 +89,7 @@ Namespace V32toV401.UserAuth
                             .AuthData = source.UserAuthData.AuthData
                             .CardType = source.UserAuthData.CardType
 
-                            dest.AuthUserSetting.CardAuthData = source.AuthUserSetting.CardAuthData
+                            If source.AuthUserSetting IsNot Nothing Then dest.AuthUserSetting.CardAuthData = source.AuthUserSetting.CardAuthData
                         End If
                     End With
                 End If
@@ -140,23 +139,25 @@ Namespace V32toV401.UserAuth
                     End With
                 End If
 
-                ' Only the level setting is copied from the source. Group settings are not taken
-                ' from it.
-                With .AuthUserSetting.ReferLicence.ReferLevelSetting
-                    .IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
-                    .ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
-                End With
+                If source.AuthUserSetting IsNot Nothing Then
+                    ' Only the level setting is copied from the source. Group settings are not taken
+                    ' from it.
+                    With .AuthUserSetting.ReferLicence.ReferLevelSetting
+                        .IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
+                        .ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
+                    End With
 
-                ' Groups numbered "1" to "20" are appended, each built with default values. They
-                ' are added to whatever the list already holds.
-                With .AuthUserSetting.ReferLicence.ReferGroupSetting
-                    Dim user As DRADEVIO.bt.psa.v4.DataObjectV401.Device.UserAuth.Parameter.CUserReferLicenceGroup
-                    For i As Integer = 1 To 20
-                        user = New DRADEVIO.bt.psa.v4.DataObjectV401.Device.UserAuth.Parameter.CUserReferLicenceGroup
-                        user.ReferGroupNo = i.ToString
-                        .ReferGroupList.Add(user)
-                    Next
-                End With
+                    ' Groups numbered "1" to "20" are appended, each built with default values. They
+                    ' are added to whatever the list already holds.
+                    With .AuthUserSetting.ReferLicence.ReferGroupSetting
+                        Dim user As DRADEVIO.bt.psa.v4.DataObjectV401.Device.UserAuth.Parameter.CUserReferLicenceGroup
+                        For i As Integer = 1 To 20
+                            user = New DRADEVIO.bt.psa.v4.DataObjectV401.Device.UserAuth.Parameter.CUserReferLicenceGroup
+                            user.ReferGroupNo = i.ToString
+                            .ReferGroupList.Add(user)
+                        Next
+                    End With
+                End If
 
                 .EditFlag = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity.V32toV401.Common.CCommon.GetEditFlag(source.EditFlag)
                 ' The counter-clear request is copied as is, so a clear requested in the source is

@@ -74,8 +74,9 @@ Namespace V34toV31.Address
                                     If IsEnableSendMode(itemV34) Then
                                         ' Overwrites the reserved slot in place, so fields
                                         ' ConvertItem does not assign keep the slot's earlier
-                                        ' values. Eligible entries must not outnumber the reserved
-                                        ' slots, or arrResult is indexed past its end.
+                                        ' values. Eligible entries beyond the reserved slots are
+                                        ' not written.
+                                        If lngPoint >= lngCount Then Exit For
                                         ConvertItem(itemV34, .Item(arrResult(lngPoint)))
 
                                         lngPoint += 1

@@ -42,8 +42,8 @@ Public Class CTrack
 
         Dim convertedList As V31M34D.UserAuth.CTrackInfoCollection = destList
 
-        ' When intStartIndex is at or past the last index, nothing is reused and 0 is returned.
-        If intStartIndex < (convertedList.Count - 1) Then
+        ' When intStartIndex is past the last index, nothing is reused and 0 is returned.
+        If intStartIndex <= (convertedList.Count - 1) Then
             '---Collect convertedList positions that can be reused
             For j = intStartIndex To convertedList.Count - 1
                 ' Only DLT and NON entries are free to reuse; every other flag keeps its entry

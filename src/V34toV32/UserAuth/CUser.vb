@@ -53,9 +53,9 @@ Namespace V34toV32.UserAuth
 
             'ユーザーごとに、更新対象かどうか確認する
             With destList
-                ' This block runs only when intStartIndex is below the last index. For example,
-                ' with Count 5, a start of 4 or more returns 0 and leaves destList unchanged.
-                If intStartIndex < (.Count - 1) Then
+                ' This block runs only when intStartIndex is at or below the last index. For example,
+                ' with Count 5, a start of 5 or more returns 0 and leaves destList unchanged.
+                If intStartIndex <= (.Count - 1) Then
                     For i = intStartIndex To .Count - 1
                         ' Only entries flagged Edit or None can be overwritten. Entries with any
                         ' other flag are skipped and keep their data.
@@ -80,7 +80,7 @@ Namespace V34toV32.UserAuth
 
                             ' Source users flagged Add, Edit or None fill the collected slots in
                             ' order: the first goes into arrayNo(0), the next into arrayNo(1), and
-                            ' so on. The number of such users must not exceed cnt, because arrayNo
+                            ' so on. Such users beyond cnt are not written, because arrayNo
                             ' holds exactly cnt positions.
                             Select Case user.EditFlag
                                 Case V34Common.CEnumDefine.EEditFlag.[Add], _
@@ -93,6 +93,7 @@ Namespace V34toV32.UserAuth
 
                             ' The destination entry is changed in place, so the returned object is
                             ' not needed here.
+                            If j >= cnt Then Exit For
                             ConvertItem(user, .Item(arrayNo(j)))
                             j = j + 1
 

@@ -74,8 +74,7 @@ Namespace V34toV322.UserAuth
 
                 If j > 0 Then
                     ' Source entries flagged Add, Normal or Update fill the slots in lst in order.
-                    ' The number of such entries must not exceed j, or lst(k) runs past the end of
-                    ' the array.
+                    ' Such entries beyond the j slots are not written.
                     For Each track As DRADEVIO.bt.psa.v4.DataObjectV34.Device.UserAuth.CTrackInfo In [sourceList]
                         Select Case track.EditFlag
                             Case DRADEVIO.bt.psa.v4.DataObjectV34.Device.Common.CEnumDefine.EEditFlag.Add, _
@@ -84,6 +83,7 @@ Namespace V34toV322.UserAuth
                                 ' The matched destList entry is updated in place, so the caller's
                                 ' collection sees the change without the ByRef list being
                                 ' replaced.
+                                If k >= j Then Exit For
                                 CTrack.ConvertItem(track, destList.Item(lst(k)))
                                 k = k + 1
                         End Select

@@ -114,12 +114,12 @@ Namespace V34toV322.UserAuth
                             Select Case sourceItem.EditFlag
 
                                 ' NONE counts here but not on the destination side. The nth
-                                ' matching source entry is written into the nth collected slot. If
-                                ' more source entries match than slots exist, int_Index is read
-                                ' past its end and throws.
+                                ' matching source entry is written into the nth collected slot.
+                                ' Matching source entries beyond the slots are not written.
                                 Case DataObjectV34.Device.Common.CEnumDefine.EEditFlag.Update, DataObjectV34.Device.Common.CEnumDefine.EEditFlag.Delete, DataObjectV34.Device.Common.CEnumDefine.EEditFlag.NONE
 
                                     '移行元データを、インデックス番号を基に移行先へ移す
+                                    If l_intMoveCount >= l_intCreateCount Then Exit For
                                     Call ConvertItem(sourceItem, destList.Item(int_Index(l_intMoveCount)))
 
                                     l_intMoveCount += 1

@@ -55,9 +55,9 @@ Namespace V34toV40.Address
             '   変換対象インデックスリストを取得
             '------------------------------------------------------------------------------
             With destList
-                ' Work is done only when intStartIndex is below the last index of destList.
+                ' Work is done only when intStartIndex is at or below the last index of destList.
                 ' Otherwise 0 is returned and destList is left unchanged.
-                If intStartIndex < .Count - 1 Then
+                If intStartIndex <= .Count - 1 Then
                     ' Only slots already flagged Add or Update from intStartIndex onward can
                     ' receive data, in list order. Example: start 2, with Add at 2, another flag
                     ' at 3, Update at 4 and Add at 5, collects slots 2, 4 and 5.

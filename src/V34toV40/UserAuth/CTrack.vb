@@ -23,9 +23,9 @@ Namespace V34toV40.UserAuth
             Dim intRecordNumListCount As Integer = 0
             Dim intRecordCount As Integer = 0
 
-            ' Nothing is copied and 0 is returned unless the start index lies before the last
-            ' entry of destList, so a start index on the last entry also does nothing.
-            If intStartIndex < (destList.Count - 1) Then
+            ' Nothing is copied and 0 is returned unless the start index lies at or before the last
+            ' entry of destList, so a start index on the last entry scans that entry only.
+            If intStartIndex <= (destList.Count - 1) Then
                 ' Collect, in order, the indexes of entries from the start index on that are
                 ' flagged MODIFIED or ADDED; these are the only entries that get overwritten.
                 For intDestIndex = intStartIndex To destList.Count - 1
@@ -41,14 +41,14 @@ Namespace V34toV40.UserAuth
 
                 If intRecordNumListCount > 0 Then
                     ' Qualifying source records fill the collected entries one by one in list
-                    ' order. If there are more of them than collected entries, reading past the
-                    ' array throws.
+                    ' order. Those beyond the collected entries are not written.
                     For Each CTrackInfo As DataV34.Device.UserAuth.CTrackInfo In sourceList
                         Select Case CTrackInfo.EditFlag
                             ' Source records flagged MODIFIED are skipped and use no entry.
                             Case DataV34.Device.Common.CEnumDefine.EEditFlag.NOEDIT, DataV34.Device.Common.CEnumDefine.EEditFlag.DELETE, DataV34.Device.Common.CEnumDefine.EEditFlag.ADDED
                                 ' The entry is overwritten in place, including its edit flag, so
                                 ' it no longer keeps its own MODIFIED or ADDED flag.
+                                If intRecordCount >= intRecordNumListCount Then Exit For
                                 ConvertItem(CTrackInfo, destList(intRecordNumList(intRecordCount)))
                                 intRecordCount += 1
                         End Select

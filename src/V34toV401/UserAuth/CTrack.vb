@@ -48,9 +48,9 @@ Public Class CTrack
         Dim intLength As Integer = 0
         Dim intResult As Integer = 0
 
-        ' Nothing is moved unless intStartIndex lies before the last index of destList; with 5
-        ' items, only start indexes 0 to 3 do any work.
-        If intStartIndex < (destList.Count - 1) Then
+        ' Nothing is moved unless intStartIndex lies at or before the last index of destList; with 5
+        ' items, only start indexes 0 to 4 do any work.
+        If intStartIndex <= (destList.Count - 1) Then
 
             With destList
                 ' Collect, in order, the positions of destination items flagged edited or new;

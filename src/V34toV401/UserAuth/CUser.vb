@@ -28,7 +28,7 @@ Namespace V34toV401.UserAuth
         ''' Converts source users into existing destination slots instead of adding records. A slot
         ''' is any item at or after intStartIndex whose EditFlag is EDIT_UPDATE or EDIT_OVERWRITE.
         ''' Slots are filled in ascending index order. Returns how many slots were filled: 0 when
-        ''' none qualify or when intStartIndex is not below destList.Count - 1.
+        ''' none qualify or when intStartIndex is not below destList.Count.
         ''' </summary>
         Public Shared Function MoveCollection(ByVal sourceList As DataObjectV34.Device.UserAuth.CUserInfoCollection, ByRef destList As v4.DataObjectV401.Device.UserAuth.CUserInfoCollection, ByVal intStartIndex As Integer) As Integer
             Dim i As Integer
@@ -42,7 +42,7 @@ Namespace V34toV401.UserAuth
             Target = destList
             With Target
                 ' AE情報に有効な項目を求める
-                If intStartIndex < destList.Count - 1 Then
+                If intStartIndex <= destList.Count - 1 Then
                     ' Example: intStartIndex 2 with flags UPDATE, NONE, OVERWRITE, UPDATE at
                     ' indexes 2 to 5 gives slot indexes {2, 4, 5}.
                     For i = intStartIndex To .Count - 1
@@ -68,6 +68,7 @@ Namespace V34toV401.UserAuth
                                 Case v4.DataObjectV34.Device.Common.CEnumDefine.EEditFlag.EDIT_NONE, v4.DataObjectV34.Device.Common.CEnumDefine.EEditFlag.EDIT_INSERT, v4.DataObjectV34.Device.Common.CEnumDefine.EEditFlag.EDIT_UPDATE
                                     ' ConvertItem fills the existing slot object in place, so its
                                     ' return value is not needed here.
+                                    If intTargetPosition >= intCount Then Exit For
                                     ConvertItem(SourceItem, Target.Item(intTemp(intTargetPosition)))
                                     intTargetPosition += 1
                             End Select
@@ -121,7 +122,7 @@ Namespace V34toV401.UserAuth
                             .CardType = source.UserAuthData.CardType
 
                             'CardAuthData
-                            dest.AuthUserSetting.CardAuthData = source.AuthUserSetting.CardAuthData
+                            If source.AuthUserSetting IsNot Nothing Then dest.AuthUserSetting.CardAuthData = source.AuthUserSetting.CardAuthData
 
                         End If
                     End With
@@ -169,29 +170,31 @@ Namespace V34toV401.UserAuth
                 End If
 
 
-                '参照可能機能レベル：ReferLevelSetting
-                With .AuthUserSetting.ReferLicence.ReferLevelSetting
-                    ' Level settings are copied onto whichever AuthUserSetting dest holds at this
-                    ' point, which is the fresh one when it was converted above.
-                    .IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
-                    .ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
-                End With
+                If source.AuthUserSetting IsNot Nothing Then
+                    '参照可能機能レベル：ReferLevelSetting
+                    With .AuthUserSetting.ReferLicence.ReferLevelSetting
+                        ' Level settings are copied onto whichever AuthUserSetting dest holds at this
+                        ' point, which is the fresh one when it was converted above.
+                        .IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
+                        .ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
+                    End With
 
 
-                '参照可能機能グループ設定：ReferGroupSetting
-                With .AuthUserSetting.ReferLicence.ReferGroupSetting
+                    '参照可能機能グループ設定：ReferGroupSetting
+                    With .AuthUserSetting.ReferLicence.ReferGroupSetting
 
-                    Dim idx As Integer
-                    Dim referGroup As DataObjectV401.Device.UserAuth.Parameter.CUserReferLicenceGroup
-                    ' Appends twenty groups numbered "1" to "20" as strings on every call, after
-                    ' any groups already in the list. Only the group numbers are set; nothing is
-                    ' read from the source groups.
-                    For idx = 1 To 20
-                        referGroup = New DataObjectV401.Device.UserAuth.Parameter.CUserReferLicenceGroup
-                        referGroup.ReferGroupNo = idx.ToString
-                        .ReferGroupList.Add(referGroup)
-                    Next idx
-                End With
+                        Dim idx As Integer
+                        Dim referGroup As DataObjectV401.Device.UserAuth.Parameter.CUserReferLicenceGroup
+                        ' Appends twenty groups numbered "1" to "20" as strings on every call, after
+                        ' any groups already in the list. Only the group numbers are set; nothing is
+                        ' read from the source groups.
+                        For idx = 1 To 20
+                            referGroup = New DataObjectV401.Device.UserAuth.Parameter.CUserReferLicenceGroup
+                            referGroup.ReferGroupNo = idx.ToString
+                            .ReferGroupList.Add(referGroup)
+                        Next idx
+                    End With
+                End If
 
                 ' EditFlag
                 .EditFlag = CCommon.GetEditFlag(source.EditFlag)

@@ -40,9 +40,9 @@ Public Class CTrack
         p = 0
 
         With destList
-            ' Nothing is scanned or filled unless intStartIndex lies before the last item;
+            ' Nothing is scanned or filled unless intStartIndex lies at or before the last item;
             ' otherwise the result is 0.
-            If intStartIndex < .Count - 1 Then
+            If intStartIndex <= .Count - 1 Then
                 For i = intStartIndex To .Count - 1
                     ' ÏXt@Oª¢Á½ê
                     Select Case .Item(i).EditFlag

@@ -75,9 +75,8 @@ Public Class CUser
                     Dim objParam As DRADEVIO.bt.psa.v4.DataObjectV401.Device.UserAuth.CUserInfo
 
                     ' Pairing is by position. The nth source item flagged NEW, UPDATE or NOENTRY
-                    ' is written into the nth flagged destination entry. There must be no more
-                    ' such source items than flagged entries, or arrExecuteIndex is indexed past
-                    ' its end.
+                    ' is written into the nth flagged destination entry. Such source items
+                    ' beyond the flagged entries are not written.
                     For Each objParam In sourceList
                         Select Case objParam.EditFlag
                             Case DRADEVIO.bt.psa.v4.DataObjectV401.Device.Common.CEnumDefine.EEditFlag.NEW _
@@ -85,6 +84,7 @@ Public Class CUser
                                , DRADEVIO.bt.psa.v4.DataObjectV401.Device.Common.CEnumDefine.EEditFlag.NOENTRY
 
                                 ' 登録、更新は取り込みを行う
+                                If intExecCnt >= intArrayCnt Then Exit For
                                 Call CUser.ConvertItem(objParam, .Item(arrExecuteIndex(intExecCnt)))
 
                                 ' Only counts items that were written. The returned count is

@@ -82,13 +82,13 @@ Namespace V401toV32.Address
                                     '---- 送信モードが[FaxTx]，[IFaxTx]，[Memory]の場合は対象外
                                     If IsEnableSendMode(source) Then
                                         ' Pairing is by position: the n-th eligible source
-                                        ' overwrites the n-th changed slot. The number of eligible
-                                        ' sources must not exceed changeCount, since arrIndexList
-                                        ' has only that many entries. Example: slots 6 and 8
+                                        ' overwrites the n-th changed slot. Eligible sources beyond
+                                        ' changeCount are not written. Example: slots 6 and 8
                                         ' changed, sources A, B (FaxTx) and C. A fills slot 6, C
                                         ' fills slot 8, and 2 is returned. The slot already holds
                                         ' an object, so ConvertItem fills it rather than creating
                                         ' one.
+                                        If intCount >= changeCount Then Exit For
                                         ConvertItem(source, destList(arrIndexList(intCount)))
                                         intCount = intCount + 1
                                     End If

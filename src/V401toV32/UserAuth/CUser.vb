@@ -41,9 +41,9 @@ Public Class CUser
         Dim cntFlug As Integer = 0
         Dim cnt As Integer = 0
 
-        ' Nothing is done and 0 is returned unless intStartIndex is below the last index of
-        ' destList, so starting at the last entry copies nothing.
-        If intStartIndex < stLoop.Count - 1 Then
+        ' Nothing is done and 0 is returned unless intStartIndex is at or below the last index of
+        ' destList, so starting past the last entry copies nothing.
+        If intStartIndex <= stLoop.Count - 1 Then
             ' Collects, in order, the destination slots flagged ADD or UPDATE from intStartIndex
             ' on; only these slots are overwritten.
             For i = intStartIndex To stLoop.Count - 1

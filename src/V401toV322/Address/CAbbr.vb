@@ -76,10 +76,9 @@ Namespace V401toV322.Address
 
                         For Each item As V401.CAbbr In sourceList
 
-                            ' Source entries are matched to target slots by order alone. There
-                            ' must be no more qualifying source entries than collected slots,
-                            ' because indexes is read at intEditCount without a bound check and
-                            ' would throw.
+                            ' Source entries are matched to target slots by order alone.
+                            ' Qualifying source entries beyond the collected slots are not
+                            ' written.
                             Select Case item.EditFlag
                                 Case CEnumDefineV401.EEditFlag.EditOnly, CEnumDefineV401.EEditFlag.EditAdd, CEnumDefineV401.EEditFlag.EditDelete
                                     ' An entry with a rejected send mode uses up no slot, so the
@@ -87,6 +86,7 @@ Namespace V401toV322.Address
                                     If IsEnableSendMode(item) = True Then
                                         ' dest is not Nothing here, so ConvertItem fills the
                                         ' existing entry instead of creating one.
+                                        If intEditCount >= intArrayIndex Then Exit For
                                         ConvertItem(item, .Item(indexes(intEditCount)))
                                         intEditCount += 1
                                     End If

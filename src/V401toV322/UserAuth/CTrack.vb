@@ -28,9 +28,9 @@ Namespace V401toV322.UserAuth
             Dim intIndex As Integer = 0
 
             With destList
-                ' A start index at or past the last slot returns 0 and leaves destList untouched.
-                ' A start on the final element also returns 0.
-                If intStartIndex >= .Count - 1 Then
+                ' A start index past the last slot returns 0 and leaves destList untouched.
+                ' A start on the final element scans that element only.
+                If intStartIndex > .Count - 1 Then
                     k = 0
                     Return k
                 End If

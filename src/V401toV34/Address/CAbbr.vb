@@ -76,11 +76,12 @@ Namespace V401toV34.Address
                                     ' actually written.
                                     If (IsEnableSendMode(source)) Then
 
-                                        ' Each accepted entry takes the next collected slot. The
-                                        ' caller must not pass more accepted moved entries than
-                                        ' there are INS/UPD slots, or idx(i) is read past its end.
+                                        ' Each accepted entry takes the next collected slot.
+                                        ' Accepted moved entries beyond the INS/UPD slots are not
+                                        ' written.
                                         ' The existing item is passed, so no new object is created
                                         ' and the return value is not needed.
+                                        If i >= idxCount Then Exit For
                                         ConvertItem(source, .Item(idx(i)))
                                         i += 1
                                     End If

@@ -30,9 +30,9 @@ Namespace V401toV34.UserAuth
 	        Dim classical As Integer = 0
 
 	        With destList
-                ' Only runs when intStartIndex is before the last index. Otherwise nothing is
+                ' Only runs when intStartIndex is at or before the last index. Otherwise nothing is
                 ' changed and 0 is returned.
-                If intStartIndex < (destList.Count - 1) Then
+                If intStartIndex <= (destList.Count - 1) Then
                     For i = intStartIndex To destList.Count - 1
                         ' Empty and SystemEmpty both count as free. Indexes are collected in
                         ' ascending order, so source items fill the lowest free slots first.
@@ -48,21 +48,23 @@ Namespace V401toV34.UserAuth
                         End Select
                     Next
                     ' Only Add, Modified and NoModified items are written. Items with any other
-                    ' flag are skipped and use no slot. There must be at least as many free slots
-                    ' as such items, or reading intEmptyIndex past its end throws
-                    ' IndexOutOfRangeException.
+                    ' flag are skipped and use no slot. Such items beyond the free slots are not
+                    ' written.
                     If intCounter > 0 Then
 						For Each activeObject As DataObjectV401.Device.UserAuth.CTrackInfo In sourceList
 							Select Case activeObject.EditFlag
 								Case DataObjectV401.Device.Common.CEnumDefine.EEditFlag.Add
 									' Converts straight into the object that Item returns for the
 									' slot, so nothing is assigned back to the list.
+									If classical >= intCounter Then Exit For
 									ConvertItem(activeObject, .Item(intEmptyIndex(classical)))
 									classical += 1
 								Case DataObjectV401.Device.Common.CEnumDefine.EEditFlag.Modified
+									If classical >= intCounter Then Exit For
 									ConvertItem(activeObject, .Item(intEmptyIndex(classical)))
 									classical += 1
 								Case DataObjectV401.Device.Common.CEnumDefine.EEditFlag.NoModified
+									If classical >= intCounter Then Exit For
 									ConvertItem(activeObject, .Item(intEmptyIndex(classical)))
 									classical += 1
 							End Select

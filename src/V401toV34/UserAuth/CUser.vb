@@ -29,8 +29,8 @@ Namespace V401toV34.UserAuth
 			Dim intCount As Integer = 0
 			Dim intSourceIndex As Integer = 0
 			With destList
-				' Nothing is written unless at least two slots exist at or after intStartIndex.
-				If intStartIndex < .Count - 1 Then
+				' Nothing is written unless at least one slot exists at or after intStartIndex.
+				If intStartIndex <= .Count - 1 Then
 					' Only destination slots whose flag is Add or Valid can receive data; their
 					' indexes are collected in order.
 					For i = intStartIndex To .Count - 1
@@ -52,6 +52,7 @@ Namespace V401toV34.UserAuth
 						For Each source As CUserInfo In sourceList
 							Select Case source.EditFlag
 								Case CEnumDefine.EEditFlag.Add, CEnumDefine.EEditFlag.Update, CEnumDefine.EEditFlag.Valid
+									If intSourceIndex >= intCount Then Exit For
 									ConvertItem(source, .Item(index(intSourceIndex)))
 									intSourceIndex += 1
 							End Select

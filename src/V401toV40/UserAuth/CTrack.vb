@@ -17,7 +17,7 @@ Namespace V401toV40.UserAuth
 		End Function
 		''' <summary>
 		''' Overwrites existing slots of destList instead of appending, and returns how many source
-		''' items were written. Nothing is written unless intStartIndex is below Count - 1.
+		''' items were written. Nothing is written unless intStartIndex is at most Count - 1.
 		''' </summary>
 		Public Shared Function MoveCollection(ByVal sourceList As DRADEVIO.bt.psa.v4.DataObjectV401.Device.UserAuth.CTrackInfoCollection, _
 											ByRef destList As DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.CTrackInfoCollection, _
@@ -30,7 +30,7 @@ Namespace V401toV40.UserAuth
 			' Example: dest flags [None, Deleted, None, Added] with start 0 give slots 1 and 3.
 			' Two qualifying source items fill slot 1 and then slot 3, and the call returns 2.
 			With destList
-				If intStartIndex < .Count - 1 Then
+				If intStartIndex <= .Count - 1 Then
 					For intIndex = intStartIndex To .Count - 1
 						' Only slots flagged Deleted or Added from intStartIndex onward can be
 						' reused. They are collected in ascending index order.

@@ -72,7 +72,7 @@ Public Class CUser
                 '----------------------------------------------
                 If cnt > 0 Then
                     ' Each source item flagged NON, Add or Modify takes the next collected slot,
-                    ' so the number of such items must not exceed cnt. Items with other flags are
+                    ' and such items beyond cnt are not written. Items with other flags are
                     ' skipped and use no slot.
                     For Each itemSource As v4.DataObjectV401.Device.UserAuth.CUserInfo In sourceList
                         'EditFlag = 0:Non, 1:Add, 3:Modify
@@ -80,6 +80,7 @@ Public Class CUser
                             Case v4.DataObjectV401.Device.Common.CEnumDefine.EEditFlag.NON, v4.DataObjectV401.Device.Common.CEnumDefine.EEditFlag.Add, v4.DataObjectV401.Device.Common.CEnumDefine.EEditFlag.Modify
                                 ' The returned object is not stored back into destList. The slot
                                 ' is updated only through the object passed in.
+                                If destCount >= cnt Then Exit For
                                 ConvertItem(itemSource, destList(indexList(destCount)))
                                 destCount = destCount + 1
                         End Select

@@ -97,9 +97,8 @@ Namespace V40toV30.UserAuth
                             '--- take only new, updated or source data
                             Select Case sourceItem.EditFlag
                                 ' Source items flagged Add count as eligible too, although no
-                                ' destination slot is matched by that flag. The number of eligible
-                                ' source items must not exceed numOfItems, or the index lookup
-                                ' below runs past the array and throws.
+                                ' destination slot is matched by that flag. Eligible source items
+                                ' beyond numOfItems are not written.
                                 Case V4.DataObjectV40.Device.Common.CEnumDefine.EEditFlag.Add, _
                                      V4.DataObjectV40.Device.Common.CEnumDefine.EEditFlag.SourceData, _
                                      V4.DataObjectV40.Device.Common.CEnumDefine.EEditFlag.Updated
@@ -107,6 +106,7 @@ Namespace V40toV30.UserAuth
                                     ' ConvertItem writes into the existing destination object in
                                     ' place and returns that same object, so the return value is
                                     ' not needed here.
+                                    If currentIndex >= numOfItems Then Exit For
                                     convertedInfo = ConvertItem(sourceItem, .Item(indexesOfItemsToAdd(currentIndex)))
                                     ' Only filled slots are counted. Skipped source items do not
                                     ' advance the slot index, so the result is the number of slots

@@ -36,7 +36,7 @@ Namespace V40toV32.Address
 
             ' Slots are the Add and Update entries of destList from intStartIndex on; the n-th
             ' source that passes the flag and send-mode filters overwrites the n-th slot.
-            If intStartIndex < (destList.Count - 1) Then
+            If intStartIndex <= (destList.Count - 1) Then
                 For i As Integer = intStartIndex To (destList.Count - 1)
                     Select Case destList(i).EditFlag
                         Case V3.DataObjectV32.Device.Common.CEnumDefine.EEditFlag.Add _
@@ -54,6 +54,7 @@ Namespace V40toV32.Address
                                     , V4.DataObjectV40.Device.Common.CEnumDefine.EEditFlag.INS_DATA _
                                     , V4.DataObjectV40.Device.Common.CEnumDefine.EEditFlag.UPD_DATA
                                 If IsEnableSendMode(source) Then
+                                    If intCount >= changeCount Then Exit For
                                     ConvertItem(source, destList(arrIndexList(intCount)))
                                     intCount += 1
                                 End If

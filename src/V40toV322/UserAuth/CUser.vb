@@ -32,9 +32,9 @@ Public Class CUser
         Dim changeItemCnt As Integer = 0
 
         With destList
-            ' Nothing is scanned or converted unless intStartIndex is less than Count - 1; in that
+            ' Nothing is scanned or converted unless intStartIndex is at most Count - 1; in that
             ' case the method returns 0.
-            If intStartIndex < .Count - 1 Then
+            If intStartIndex <= .Count - 1 Then
                 For i = intStartIndex To .Count - 1
                     ' The empty Update and Insert cases fall through to the recording below, so
                     ' only those entries are recorded and every other flag skips to the next
@@ -62,6 +62,7 @@ Public Class CUser
                                 ' Source entries flagged Undefined, None or Sent are converted in
                                 ' order into the recorded destination entries. The nth such source
                                 ' entry overwrites the entry at the nth recorded index, in place.
+                                If cnt >= changeItemCnt Then Exit For
                                 ConvertItem(info, .Item(changeItemIndexList(cnt)))
                                 cnt += 1
                         End Select
@@ -135,23 +136,25 @@ Public Class CUser
             End If
 
 
-            ''限定機能情報
-            '' 数値のコピー(閲覧レベル設定)
-            With .AuthUserSetting.ReferLicence.ReferLevelSetting
-                .IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
-                .ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
-            End With
+            If source.AuthUserSetting IsNot Nothing Then
+                ''限定機能情報
+                '' 数値のコピー(閲覧レベル設定)
+                With .AuthUserSetting.ReferLicence.ReferLevelSetting
+                    .IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
+                    .ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
+                End With
 
-            '' ﾃﾞﾌｫﾙﾄ情報の設定（閲覧ｸﾞﾙｰﾌﾟ設定)
-            With .AuthUserSetting.ReferLicence.ReferGroupSetting
-                Dim group As CUserReferLicenceGroup
-                ' Appends twenty groups whose ReferGroupNo is the text "1" through "20".
-                For j = 1 To 20
-                    group = New CUserReferLicenceGroup()
-                    group.ReferGroupNo = j.ToString()
-                    .ReferGroupList.Add(group)
-                Next
-            End With
+                '' ﾃﾞﾌｫﾙﾄ情報の設定（閲覧ｸﾞﾙｰﾌﾟ設定)
+                With .AuthUserSetting.ReferLicence.ReferGroupSetting
+                    Dim group As CUserReferLicenceGroup
+                    ' Appends twenty groups whose ReferGroupNo is the text "1" through "20".
+                    For j = 1 To 20
+                        group = New CUserReferLicenceGroup()
+                        group.ReferGroupNo = j.ToString()
+                        .ReferGroupList.Add(group)
+                    Next
+                End With
+            End If
             ' The edit flag is mapped between the two formats' enumerations, not copied as a raw
             ' value.
             .EditFlag = GetEditFlag(source.EditFlag)

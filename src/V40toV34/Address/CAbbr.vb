@@ -38,9 +38,9 @@ Namespace V40toV34.Address
             Dim iCountArray As Integer = 0
             Dim iCount As Integer = 0
             With destList
-                ' When intStartIndex is at or past the last index, no slot is collected and 0 is
+                ' When intStartIndex is past the last index, no slot is collected and 0 is
                 ' returned.
-                If intStartIndex < .Count - 1 Then
+                If intStartIndex <= .Count - 1 Then
                     For iIdx = intStartIndex To .Count - 1
                         ' The empty CHANGED and DELETED cases fall out of the Select to record the
                         ' slot. Every other flag skips the entry.
@@ -68,11 +68,11 @@ Namespace V40toV34.Address
                                      DataObjectV40.Device.Common.CEnumDefine.EEditFlag.FORCE_CHANGED
 
                                     If IsEnableSendMode(tmp) = True Then
-                                        ' Eligible source entries must not outnumber the collected
-                                        ' slots, because iIdxArray(iCount) is read without a bound
-                                        ' check. The slot object is filled in place and takes the
+                                        ' Eligible source entries beyond the collected slots are
+                                        ' not written. The slot object is filled in place and takes the
                                         ' source EditFlag, which replaces its CHANGED or DELETED
                                         ' mark.
+                                        If iCount >= iCountArray Then Exit For
                                         ConvertItem(tmp, .Item(iIdxArray(iCount)))
                                         iCount += 1
                                     End If

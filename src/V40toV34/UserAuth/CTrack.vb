@@ -56,6 +56,7 @@ Namespace V40toV34.UserAuth
                                     ' slots at indexes 2 and 5, the first such source item goes to
                                     ' 2 and the second to 5. The item is updated in place, so the
                                     ' return value is not needed.
+                                    If intCopyCount >= intAddCount Then Exit For
                                     ConvertItem(sourceItem, .Item(intAddIndexArray(intCopyCount)))
                                     intCopyCount += 1
                             End Select

@@ -33,9 +33,9 @@ Namespace V40toV34.UserAuth
             Dim j2 As Integer = 0
 
             With destList
-                ' Returns 0 when intStartIndex is at or past the last index, so a start on the
-                ' final entry converts nothing.
-                If intStartIndex >= .Count - 1 Then
+                ' Returns 0 when intStartIndex is past the last index, so a start on the
+                ' final entry scans that entry only.
+                If intStartIndex > .Count - 1 Then
                     Return 0
                 End If
 
@@ -56,8 +56,7 @@ Namespace V40toV34.UserAuth
 
                 If lngMapCount > 0 Then
                     ' Each source entry flagged none, new or update takes the next recorded slot.
-                    ' There must be no more such entries than recorded slots, or lngArrayIndex(j2)
-                    ' goes out of range.
+                    ' Such entries beyond the recorded slots are not written.
                     For Each _V40 As V40.Device.UserAuth.CUserInfo In sourceList
                         Select Case _V40.EditFlag
                             Case V40.Device.Common.CEnumDefine.EEditFlag.NONE _
@@ -66,6 +65,7 @@ Namespace V40toV34.UserAuth
 
                                 ' The slot's existing object is updated in place, so the list
                                 ' keeps the same instance.
+                                If j2 >= lngMapCount Then Exit For
                                 ConvertItem(_V40, .Item(lngArrayIndex(j2)))
                                 j2 = j2 + 1
                             Case Else
@@ -141,22 +141,24 @@ Namespace V40toV34.UserAuth
                     End With
                 End If
 
-                ' This runs even when source.AuthUserSetting is Nothing, so that case fails here.
-                ' The setting must be present.
-                With .AuthUserSetting.ReferLicence.ReferLevelSetting
-                    .IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
-                    .ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
-                End With
+                ' This runs only when source.AuthUserSetting is present, so a Nothing setting
+                ' is skipped here.
+                If Not source.AuthUserSetting Is Nothing Then
+                    With .AuthUserSetting.ReferLicence.ReferLevelSetting
+                        .IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
+                        .ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
+                    End With
 
-                With .AuthUserSetting.ReferLicence.ReferGroupSetting
-                    ' Groups are not taken from source. Twenty groups numbered "1" to "20" are
-                    ' always added.
-                    For intLoopCnt = 1 To 20
-                        Dim _V34 As New V34.Device.UserAuth.Parameter.CUserReferLicenceGroup()
-                        _V34.ReferGroupNo = intLoopCnt.ToString()
-                        .ReferGroupList.Add(_V34)
-                    Next
-                End With
+                    With .AuthUserSetting.ReferLicence.ReferGroupSetting
+                        ' Groups are not taken from source. Twenty groups numbered "1" to "20" are
+                        ' added.
+                        For intLoopCnt = 1 To 20
+                            Dim _V34 As New V34.Device.UserAuth.Parameter.CUserReferLicenceGroup()
+                            _V34.ReferGroupNo = intLoopCnt.ToString()
+                            .ReferGroupList.Add(_V34)
+                        Next
+                    End With
+                End If
 
                 ' The flag is translated between the two formats' enumerations rather than copied.
                 .EditFlag = Common.CCommon.GetEditFlag(source.EditFlag)

@@ -67,9 +67,10 @@ Namespace V40toV401.Address
                                         DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common.CEnumDefine.EEditFlag.Update
                                     If (IsEnableSendMode(abbr) = True) Then
                                         ' Each qualifying source entry takes the next recorded
-                                        ' slot, so there must be at least as many slots as
-                                        ' qualifying entries. The slot's Update or Delete flag is
+                                        ' slot; qualifying entries beyond the slots are not
+                                        ' written. The slot's Update or Delete flag is
                                         ' replaced by the source's mapped EditFlag.
+                                        If iz >= iy Then Exit For
                                         ConvertItem(abbr, .Item(intIndex(iz)))
                                         iz += 1
                                     End If

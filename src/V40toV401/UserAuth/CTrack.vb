@@ -76,8 +76,9 @@ Namespace V40toV401.UserAuth
                              DataObjectV40.Device.Common.CEnumDefine.EEditFlag.Append
 
                             ' Each None, Origin or Append source entry overwrites the next changed
-                            ' slot in order. If there are more such source entries than changed
-                            ' slots, index(intDestIndex) goes out of range and throws.
+                            ' slot in order. Such source entries beyond the changed slots are not
+                            ' written.
+                            If intDestIndex >= indexCount Then Exit For
                             ConvertItem(source, destList.Item(index(intDestIndex)))
                             intDestIndex += 1
 

@@ -44,9 +44,9 @@ Public Class CUser
         intCount = 0
         Dim intRetryIndex As Integer = 0
 
-        ' Runs only when the start index is at least two below the count. For example, with 5
-        ' entries a start of 0 to 3 proceeds, and a start of 4 or more returns 0.
-        If intStartIndex < destList.Count - 1 Then
+        ' Runs only when the start index is at least one below the count. For example, with 5
+        ' entries a start of 0 to 4 proceeds, and a start of 5 or more returns 0.
+        If intStartIndex <= destList.Count - 1 Then
 
             For intIndex = intStartIndex To destList.Count - 1
                 ' Only destination entries flagged Modify or Add become targets. Their indexes are
@@ -74,6 +74,7 @@ Public Class CUser
                         Case DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common.CEnumDefine.EEditFlag.Original, DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common.CEnumDefine.EEditFlag.Add, DRADEVIO.bt.psa.v4.DataObjectV40.Device.Common.CEnumDefine.EEditFlag.Delete
                             ' ConvertItem fills the existing destination object in place, so its
                             ' return value is not needed here.
+                            If intRetryIndex >= intCount Then Exit For
                             ConvertItem(sourceItem, destList(arrdebugIndex(intRetryIndex)))
                             intRetryIndex = intRetryIndex + 1
                     End Select
@@ -125,7 +126,7 @@ Public Class CUser
                         .CardType = source.UserAuthData.CardType
                         ' Card auth data is carried over only together with non-biometric auth
                         ' data. It writes into the AuthUserSetting assigned above.
-                        dest.AuthUserSetting.CardAuthData = source.AuthUserSetting.CardAuthData
+                        If Not source.AuthUserSetting Is Nothing Then dest.AuthUserSetting.CardAuthData = source.AuthUserSetting.CardAuthData
                     End If
 
                 End With
@@ -171,21 +172,23 @@ Public Class CUser
             End If
             '[Add.e]
 
-            With .AuthUserSetting.ReferLicence.ReferLevelSetting
-                ' The refer level and its enable flag are copied as they are.
-                .IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
-                .ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
-            End With
-            With .AuthUserSetting.ReferLicence.ReferGroupSetting
-                Dim intCount As Integer
-                ' Appends groups numbered "1" to "20" as strings to whatever the list already
-                ' holds. No group data is read from the source.
-                For intCount = 1 To 20
-                    Dim objNewReferGroupNo = New DRADEVIO.bt.psa.v4.DataObjectV401.Device.UserAuth.Parameter.CUserReferLicenceGroup
-                    objNewReferGroupNo.ReferGroupNo = intCount.ToString()
-                    .ReferGroupList.Add(objNewReferGroupNo)
-                Next
-            End With
+            If Not source.AuthUserSetting Is Nothing Then
+                With .AuthUserSetting.ReferLicence.ReferLevelSetting
+                    ' The refer level and its enable flag are copied as they are.
+                    .IsEnableReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.IsEnableReferLevel
+                    .ReferLevel = source.AuthUserSetting.ReferLicence.ReferLevelSetting.ReferLevel
+                End With
+                With .AuthUserSetting.ReferLicence.ReferGroupSetting
+                    Dim intCount As Integer
+                    ' Appends groups numbered "1" to "20" as strings to whatever the list already
+                    ' holds. No group data is read from the source.
+                    For intCount = 1 To 20
+                        Dim objNewReferGroupNo = New DRADEVIO.bt.psa.v4.DataObjectV401.Device.UserAuth.Parameter.CUserReferLicenceGroup
+                        objNewReferGroupNo.ReferGroupNo = intCount.ToString()
+                        .ReferGroupList.Add(objNewReferGroupNo)
+                    Next
+                End With
+            End If
 
             ' The two formats use separate EEditFlag types, so the flag is mapped through
             ' GetEditFlag instead of being assigned directly.
