@@ -132,6 +132,20 @@ Public Class V3toV4Tests
         ' without Authentication the new object keeps its default
         data.Authentication = Nothing
         Assert.Equal(0, L.V30toV401.CConvertDevice.DataDataToV401(data).Authentication.UserCollection.Count)
+        ' a user without AuthUserSetting converts
+        Assert.NotNull(L.V30toV401.UserAuth.CUser.ConvertItem(New D30.UserAuth.CUserInfo With {.AuthUserSetting = Nothing}, Nothing))
+        ' Active Directory with 18 domains fills the server list up to slot 20; empty Entry text is False
+        Dim auth As New D30.UserAuth.CAuthSetting
+        auth.AuthMode.AuthType = "Server"
+        auth.AuthMode.ServerSetting.ServerType = "ActiveDirectory"
+        For i As Integer = 1 To 18
+            auth.AuthMode.ServerSetting.ActiveDirectoryDomainInfoList.Add(New D30.UserAuth.Parameter.CActiveDirectoryDomainInfo With {.Index = CStr(i), .Entry = If(i = 1, "", "1")})
+        Next
+        Dim servers = L.V30toV401.UserAuth.CAuthSetting.ConvertItem(auth, Nothing).AuthMode.ServerSetting.AuthenticationServerInfoList
+        Assert.Equal(20, servers.Count)
+        Assert.Equal("20", servers(19).Index)
+        Assert.False(servers(1).IsEntryInfo)
+        Assert.True(servers(2).IsEntryInfo)
     End Sub
 
     <Fact>

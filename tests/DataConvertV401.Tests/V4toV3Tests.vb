@@ -68,6 +68,10 @@ Public Class V4toV3Tests
         T.AssertConverted(L.V401toV30.Address.CAbbr.CreateCollection(T.Abbrs401()), L.V401toV30.UserAuth.CUser.CreateCollection(T.Users401()), L.V401toV30.UserAuth.CTrack.CreateCollection(T.Tracks401()))
         Dim data = L.V401toV30.CConvertDevice.DataDataToV30(Data401())
         T.AssertConverted(data.Address.AbbrCollection, data.Authentication.UserCollection, data.Authentication.TrackCollection)
+        ' a part that fails to convert is reported, not dropped
+        Dim broken As DV401.Device.CDeviceData = Data401()
+        broken.Authentication.AuthSetting = Nothing
+        Assert.ThrowsAny(Of Exception)(Function() L.V401toV30.CConvertDevice.DataDataToV30(broken))
     End Sub
 
     <Fact>

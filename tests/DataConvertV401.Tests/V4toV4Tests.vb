@@ -139,6 +139,16 @@ Public Class V4toV4Tests
     <Fact>
     Public Sub V322toV34_ConvertsAddressBookUsersAndTracks()
         AssertConverted(L.V322toV34.Address.CAbbr.CreateCollection(Abbrs322()), L.V322toV34.UserAuth.CUser.CreateCollection(Users322()), L.V322toV34.UserAuth.CTrack.CreateCollection(Tracks322()))
+        ' an NDS server over TCP/IP becomes the Nds entry of slot 1
+        Dim auth As New D322.UserAuth.CAuthSetting
+        auth.AuthMode.AuthType = "Server"
+        auth.AuthMode.ServerSetting.ServerType = "NdsOverTcpIp"
+        auth.AuthMode.ServerSetting.NdsTree = "tree"
+        Dim setting34 = L.V322toV34.UserAuth.CAuthSetting.ConvertItem(auth, Nothing).AuthMode.ServerSetting
+        Assert.Equal("1", setting34.DefaultServer)
+        Assert.Equal("Nds", setting34.AuthenticationServerInfoList(0).ServerType)
+        Assert.Equal("tree", setting34.AuthenticationServerInfoList(0).ServerName)
+        Assert.Equal(20, setting34.AuthenticationServerInfoList.Count)
     End Sub
 
     <Fact>
