@@ -47,8 +47,8 @@ Namespace V23toV322.Address
             Dim Source322 As DataObjectV40.Device.Address.CAbbr
             ' Nothing is passed as the V40 destination, and this variable is not read afterwards.
             ' Only the returned V40 object goes on to the second step.
-            Dim Dest4queory As DataObjectV40.Device.Address.CAbbr = Nothing
-            Source322 = V23toV40.Address.CAbbr.ConvertItem(Source, Dest4queory)
+            Dim Dest40 As DataObjectV40.Device.Address.CAbbr = Nothing
+            Source322 = V23toV40.Address.CAbbr.ConvertItem(Source, Dest40)
             ConvertItem = V40toV322.Address.CAbbr.ConvertItem(Source322, Dest)
 
         End Function

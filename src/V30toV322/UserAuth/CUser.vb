@@ -48,7 +48,7 @@ Namespace V30toV322.UserAuth
             Dim intIndex As Integer
             Dim intDestCount As Integer = 0
             Dim intSourceCount As Integer = 0
-            Dim ItemolSource As v3.DataObjectV30.Device.UserAuth.CUserInfo
+            Dim ItemSource As v3.DataObjectV30.Device.UserAuth.CUserInfo
 
             With destList
                 '開始位置がコレクションの終端(v4側で必要となる最大インデックス値) を超えていない場合、コピー処理
@@ -71,9 +71,9 @@ Namespace V30toV322.UserAuth
                     If intDestCount > 0 Then
                         '更新すべき行が1つ以上ある場合
                         '引数sourceList(v3データ) を1行ずつ取り出し...
-                        For Each ItemolSource In sourceList
+                        For Each ItemSource In sourceList
                             'EditFlagでデータをコピーするかどうか決める
-                            Select Case ItemolSource.EditFlag
+                            Select Case ItemSource.EditFlag
                                 ' Source rows flagged None, Add or Delete fill the target rows in
                                 ' order. Other flags are skipped and use up no target. With {5,
                                 ' 7}, the first such row goes to row 5, the second to row 7, and
@@ -81,7 +81,7 @@ Namespace V30toV322.UserAuth
                                 Case v3.DataObjectV30.Device.Common.CEnumDefine.EEditFlag.None, v3.DataObjectV30.Device.Common.CEnumDefine.EEditFlag.Add, v3.DataObjectV30.Device.Common.CEnumDefine.EEditFlag.Delete
                                     'V4側コレクションの、配列intDestIndex()の intSourceCount 番目に格納されているインデックス地点にItemolSource の内容を移行
                                     If intSourceCount >= intDestCount Then Exit For
-                                    ConvertItem(ItemolSource, .Item(intDestIndex(intSourceCount)))
+                                    ConvertItem(ItemSource, .Item(intDestIndex(intSourceCount)))
                                     intSourceCount = intSourceCount + 1
                             End Select
                         Next

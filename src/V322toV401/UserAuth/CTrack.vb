@@ -13,9 +13,9 @@ Namespace V322toV401.UserAuth
 
             ' Source order is kept. A Nothing item produces a Nothing entry in dest.
             For Each item As V322.Device.UserAuth.CTrackInfo In sourceList
-                Dim T03destItem As V401.Device.UserAuth.CTrackInfo = CTrack.ConvertItem(item, Nothing)
+                Dim destItem As V401.Device.UserAuth.CTrackInfo = CTrack.ConvertItem(item, Nothing)
 
-                dest.Add(T03destItem)
+                dest.Add(destItem)
             Next
 
             Return dest

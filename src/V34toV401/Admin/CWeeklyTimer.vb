@@ -68,9 +68,9 @@ Namespace V34toV401.Admin
             ' result matches index i in the source. An empty source gives an empty collection.
             For intCnt = 0 To source.Count - 1
 
-                Dim wistmp As New DataObjectV401.Device.AdminSetting.Permanent.Parameter.CWeeklyTimerSetting
+                Dim weeklyTimerSetting As New DataObjectV401.Device.AdminSetting.Permanent.Parameter.CWeeklyTimerSetting
 
-                With wistmp
+                With weeklyTimerSetting
 
                     .IsEnable = source.Item(intCnt).IsEnable
                     .Week = source.Item(intCnt).Week
@@ -94,7 +94,7 @@ Namespace V34toV401.Admin
 
                 End With
 
-                collect.Add(wistmp)
+                collect.Add(weeklyTimerSetting)
             Next
             Return collect
         End Function

@@ -114,7 +114,7 @@ Namespace V401toV31.UserAuth
                 dest = New bt.psa.v3.DataObjectV31.Device.UserAuth.CUserInfo()
             End If
 
-            Dim option1 As bt.psa.v3.DataObjectV31.Device.UserAuth.Parameter.CUserReferLicenceGroup
+            Dim referGroup As bt.psa.v3.DataObjectV31.Device.UserAuth.Parameter.CUserReferLicenceGroup
 
             With dest
 
@@ -200,9 +200,9 @@ Namespace V401toV31.UserAuth
                         ' numbered "1" to "20", and each call appends another twenty to the
                         ' existing list.
                         For intCounter = 1 To 20
-                            option1 = New bt.psa.v3.DataObjectV31.Device.UserAuth.Parameter.CUserReferLicenceGroup()
-                            option1.ReferGroupNo = intCounter.ToString
-                            .ReferGroupList.Add(option1)
+                            referGroup = New bt.psa.v3.DataObjectV31.Device.UserAuth.Parameter.CUserReferLicenceGroup()
+                            referGroup.ReferGroupNo = intCounter.ToString
+                            .ReferGroupList.Add(referGroup)
                         Next
                     End With
 

@@ -27,7 +27,7 @@ Namespace V401toV34.UserAuth
 	        Dim i As Integer
 	        Dim intCounter As Integer = 0
 	        Dim intEmptyIndex() As Integer = Nothing
-	        Dim classical As Integer = 0
+	        Dim intSourceIndex As Integer = 0
 
 	        With destList
                 ' Only runs when intStartIndex is at or before the last index. Otherwise nothing is
@@ -56,23 +56,23 @@ Namespace V401toV34.UserAuth
 								Case DataObjectV401.Device.Common.CEnumDefine.EEditFlag.Add
 									' Converts straight into the object that Item returns for the
 									' slot, so nothing is assigned back to the list.
-									If classical >= intCounter Then Exit For
-									ConvertItem(activeObject, .Item(intEmptyIndex(classical)))
-									classical += 1
+									If intSourceIndex >= intCounter Then Exit For
+									ConvertItem(activeObject, .Item(intEmptyIndex(intSourceIndex)))
+									intSourceIndex += 1
 								Case DataObjectV401.Device.Common.CEnumDefine.EEditFlag.Modified
-									If classical >= intCounter Then Exit For
-									ConvertItem(activeObject, .Item(intEmptyIndex(classical)))
-									classical += 1
+									If intSourceIndex >= intCounter Then Exit For
+									ConvertItem(activeObject, .Item(intEmptyIndex(intSourceIndex)))
+									intSourceIndex += 1
 								Case DataObjectV401.Device.Common.CEnumDefine.EEditFlag.NoModified
-									If classical >= intCounter Then Exit For
-									ConvertItem(activeObject, .Item(intEmptyIndex(classical)))
-									classical += 1
+									If intSourceIndex >= intCounter Then Exit For
+									ConvertItem(activeObject, .Item(intEmptyIndex(intSourceIndex)))
+									intSourceIndex += 1
 							End Select
 						Next
                     End If
                 End If
             End With
-            Return classical
+            Return intSourceIndex
         End Function
 	    
 	    ''' <summary>

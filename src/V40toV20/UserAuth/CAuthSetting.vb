@@ -19,21 +19,21 @@ Namespace V40toV20.UserAuth
             'Discript :translate CMD_UserAuth_AuthSetting/CMD_UserAuth_Sync class 
             '============================================
             Dim result As DRADEVIO.bt.psa.v2.DataObject.Device.UserAuth.CAuthSetting = Nothing
-            Dim _66toV23 As DRADEVIO.bt.psa.v2.DataObjectV23.Device.UserAuth.CAuthSetting = Nothing
-            Dim _63Dest As DRADEVIO.bt.psa.v3.DataObjectV30.Device.UserAuth.CAuthSetting = Nothing
-            Dim _63 As DRADEVIO.bt.psa.v3.DataObjectV30.Device.UserAuth.CAuthSetting = Nothing
-            Dim _66toV23Dest As DRADEVIO.bt.psa.v2.DataObjectV23.Device.UserAuth.CAuthSetting = Nothing
+            Dim _V23 As DRADEVIO.bt.psa.v2.DataObjectV23.Device.UserAuth.CAuthSetting = Nothing
+            Dim _V30Dest As DRADEVIO.bt.psa.v3.DataObjectV30.Device.UserAuth.CAuthSetting = Nothing
+            Dim _V30 As DRADEVIO.bt.psa.v3.DataObjectV30.Device.UserAuth.CAuthSetting = Nothing
+            Dim _V23Dest As DRADEVIO.bt.psa.v2.DataObjectV23.Device.UserAuth.CAuthSetting = Nothing
 
-            ' Each step takes the previous step's output, so the order cannot change. _63Dest and
-            ' _66toV23Dest stay Nothing, so the middle steps create their own objects. Only the
+            ' Each step takes the previous step's output, so the order cannot change. _V30Dest and
+            ' _V23Dest stay Nothing, so the middle steps create their own objects. Only the
             ' caller's dest reaches the V23 to V20 step.
-            _63 = V40toV30.UserAuth.CAuthSetting.ConvertItem(source, _63Dest)
+            _V30 = V40toV30.UserAuth.CAuthSetting.ConvertItem(source, _V30Dest)
 
-            _66toV23 = V30toV23.UserAuth.CAuthSetting.ConvertItem(_63, _66toV23Dest)
+            _V23 = V30toV23.UserAuth.CAuthSetting.ConvertItem(_V30, _V23Dest)
 
             ' dest is ByRef, so whatever the V23toV20 step assigns to it is also seen by the
             ' caller.
-            result = DRADEVIO.bt.psa.v2.DataConvertV23.UnityToUnity.V23toV20.UserAuth.CAuthSetting.ConvertItem(_66toV23, dest)
+            result = DRADEVIO.bt.psa.v2.DataConvertV23.UnityToUnity.V23toV20.UserAuth.CAuthSetting.ConvertItem(_V23, dest)
 
             Return result
         End Function

@@ -22,8 +22,8 @@ Namespace V40toV23.UserAuth
         Public Shared Function CreateCollection(ByVal sourceList As V40UserAuth.CTrackInfoCollection) As V23UserAuth.CTrackInfoCollection
             ' There is no direct V4.0 to V2.3 mapping. Records pass through V3.0, so anything V3.0
             ' cannot hold is lost.
-            Dim v1v2 As V30UserAuth.CTrackInfoCollection = V40toV30.UserAuth.CTrack.CreateCollection(sourceList)
-            Return V30toV23.UserAuth.CTrack.CreateCollection(v1v2)
+            Dim v4v3 As V30UserAuth.CTrackInfoCollection = V40toV30.UserAuth.CTrack.CreateCollection(sourceList)
+            Return V30toV23.UserAuth.CTrack.CreateCollection(v4v3)
         End Function
 
         ''' <summary>
@@ -38,9 +38,9 @@ Namespace V40toV23.UserAuth
             ' The full source list is converted to V3.0 on every call before intStartIndex is
             ' applied, so the index refers to positions in that V3.0 list. A caller that pages
             ' through a long list reconverts all of it on each call.
-            Dim v1v3 As V30UserAuth.CTrackInfoCollection = V40toV30.UserAuth.CTrack.CreateCollection(sourceList)
+            Dim v4v3 As V30UserAuth.CTrackInfoCollection = V40toV30.UserAuth.CTrack.CreateCollection(sourceList)
             ' The returned count comes from the V3.0 to V2.3 step.
-            Return V30toV23.UserAuth.CTrack.MoveCollection(v1v3, destList, intStartIndex)
+            Return V30toV23.UserAuth.CTrack.MoveCollection(v4v3, destList, intStartIndex)
         End Function
 
         ''' <summary>
@@ -51,10 +51,10 @@ Namespace V40toV23.UserAuth
         ''' <returns>変換を行ったデータオブジェクト ※Outgoingになります。</returns>
         Public Overloads Shared Function ConvertItem(ByVal source As V40UserAuth.CTrackInfo, ByVal dest As V23UserAuth.CTrackInfo) As V23UserAuth.CTrackInfo
             ' Nothing is given as the V3.0 target, and only the returned object is used.
-            Dim v1v2 As V30UserAuth.CTrackInfo = V40toV30.UserAuth.CTrack.ConvertItem(source, Nothing)
+            Dim v4v3 As V30UserAuth.CTrackInfo = V40toV30.UserAuth.CTrack.ConvertItem(source, Nothing)
             ' dest is ByVal here, unlike the other converters. Any new object made in this step
             ' reaches the caller only through the return value, so callers must use the result.
-            Dim v2v3 As V23UserAuth.CTrackInfo = V30toV23.UserAuth.CTrack.ConvertItem(v1v2, dest)
+            Dim v2v3 As V23UserAuth.CTrackInfo = V30toV23.UserAuth.CTrack.ConvertItem(v4v3, dest)
             Return v2v3
         End Function
 

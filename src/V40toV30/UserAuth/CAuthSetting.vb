@@ -16,7 +16,7 @@ Namespace V40toV30.UserAuth
             ByVal source As DataObjectV40.Device.UserAuth.CAuthSetting, ByRef dest As DataObjectV30.Device.UserAuth.CAuthSetting _
         ) As DataObjectV30.Device.UserAuth.CAuthSetting
             ' Loop index for copying the Active Directory domain list.
-            Dim DadComanstInit As Integer = 0
+            Dim intIndex As Integer = 0
             If dest Is Nothing Then
                 dest = New DataObjectV30.Device.UserAuth.CAuthSetting
             End If
@@ -49,8 +49,8 @@ Namespace V40toV30.UserAuth
                         ' a separate V30 object.
                         .ActiveDirectoryDomainInfoList = New DataObjectV30.Device.UserAuth.Parameter.CActiveDirectoryDomainInfoList
                         ' Source order is kept. An empty source list leaves the new list empty.
-                        For DadComanstInit = 0 To source.AuthMode.ServerSetting.ActiveDirectoryDomainInfoList.Count - 1 Step 1
-                            .ActiveDirectoryDomainInfoList.Add(ConvertList(source.AuthMode.ServerSetting.ActiveDirectoryDomainInfoList.Item(DadComanstInit)))
+                        For intIndex = 0 To source.AuthMode.ServerSetting.ActiveDirectoryDomainInfoList.Count - 1 Step 1
+                            .ActiveDirectoryDomainInfoList.Add(ConvertList(source.AuthMode.ServerSetting.ActiveDirectoryDomainInfoList.Item(intIndex)))
                         Next
                         With .FunctionLimit
                             .IsEnablePrint = source.AuthMode.ServerSetting.FunctionLimit.IsEnablePrint
