@@ -7,7 +7,7 @@ Namespace V31toV40.UserAuth
 ''' </summary>
 ''' <remarks></remarks>
 ''' <history>
-''' 2008.04.12 CUserInfoCollection作成・追加　#1143
+''' 2008.04.12 CUserInfoCollection作成・追加
 ''' </history>
 Public Class CUser
 
@@ -18,7 +18,7 @@ Public Class CUser
     ''' <returns></returns>
     ''' <remarks></remarks>
     ''' <history>
-    ''' 2008.04.12 新規作成　#1143
+    ''' 2008.04.12 新規作成
     ''' </history>
     Public Shared Function CreateCollection(ByVal sourceList As DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.CUserInfoCollection) As DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.CUserInfoCollection
 
@@ -42,7 +42,7 @@ Public Class CUser
     ''' <returns></returns>
     ''' <remarks></remarks>
     ''' <history>
-    ''' 2008.04.12 新規作成　#1143
+    ''' 2008.04.12 新規作成
     ''' </history>
     Public Shared Function MoveCollection(ByVal sourceList As DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.CUserInfoCollection, ByRef destList As DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.CUserInfoCollection, ByVal intStartIndex As Integer) As Integer
         ' Writes 3.1 users into free slots of an existing 4.0 list instead of appending. A slot is
@@ -99,7 +99,7 @@ Public Class CUser
     ''' <returns></returns>
     ''' <remarks></remarks>
     ''' <history>
-    ''' 2008.04.12 新規作成　#1143
+    ''' 2008.04.12 新規作成
     ''' </history>
     Public Shared Function ConvertItem(ByVal source As DRADEVIO.bt.psa.v3.DataObjectV31.Device.UserAuth.CUserInfo, ByVal dest As DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.CUserInfo) As DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.CUserInfo
 

@@ -35,7 +35,6 @@ Namespace V31toV401.Admin
 
                 ' The overall enable flag is copied separately from the per-day entries.
                 .IsEnable = source.IsEnable
-                ' RFC in #465134
                 If source.WeeklyTimerSettingList.Count = 0 Then
                     ' An empty source gives a new empty collection. In both branches the whole
                     ' dest list is replaced, unlike IP filtering, which appends.

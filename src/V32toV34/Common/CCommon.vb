@@ -25,7 +25,7 @@ Namespace V32toV34.Common
             End Select
             Return objEnumEditFlag
         End Function
-        '2013/08/26 ADD START (v.4.0.5.4) BMTS#009-058 No.5
+        '2013/08/26 ADD START (v.4.0.5.4)
         ''' <summary>
         ''' BackupV32のBoolean型をV34に置き換える
         ''' </summary>
@@ -40,6 +40,6 @@ Namespace V32toV34.Common
                 ChengeBoolean = CBool(strParam)
             End If
         End Function
-        '2013/08/26 ADD END (v.4.0.5.4) BMTS#009-058 No.5
+        '2013/08/26 ADD END (v.4.0.5.4)
     End Class
 End Namespace

@@ -21,10 +21,10 @@ Namespace V32toV34.UserAuth
                 'ユーザー認証　共通モードID
                 With .CommonMode
                     .LimitAction = source.CommonMode.LimitAction
-                    '2013/08/26 MOD START (v.4.0.5.4) BMTS#009-058 No.5
+                    '2013/08/26 MOD START (v.4.0.5.4)
                     .IsNoAuthPrintOn = v4.DataConvertV401.UnityToUnity.V32toV34.Common.CCommon.ChengeBoolean(source.CommonMode.NoAuthPrintOn)
                     .IsNoAuthPullScanOn = v4.DataConvertV401.UnityToUnity.V32toV34.Common.CCommon.ChengeBoolean(source.CommonMode.NoAuthPullScanOn)
-                    '2013/08/26 MOD END (v.4.0.5.4) BMTS#009-058 No.5
+                    '2013/08/26 MOD END (v.4.0.5.4)
                 End With
 
                 '認証モード
@@ -33,26 +33,26 @@ Namespace V32toV34.UserAuth
                     ' it.
                     strAuthType = source.AuthMode.AuthType
                     .AuthType = source.AuthMode.AuthType
-                    '2013/08/26 MOD START (v.4.0.5.4) BMTS#009-058 No.5
+                    '2013/08/26 MOD START (v.4.0.5.4)
                     .IsListOn = v4.DataConvertV401.UnityToUnity.V32toV34.Common.CCommon.ChengeBoolean(source.AuthMode.ListOn)
-                    '2013/08/26 MOD END (v.4.0.5.4) BMTS#009-058 No.5
+                    '2013/08/26 MOD END (v.4.0.5.4)
                     .AssignedAuthUser = source.AuthMode.AssignedAuthUser
-                    '2013/08/26 MOD START (v.4.0.5.4) BMTS#009-058 No.5
+                    '2013/08/26 MOD START (v.4.0.5.4)
                     .IsPublicUser = v4.DataConvertV401.UnityToUnity.V32toV34.Common.CCommon.ChengeBoolean(source.AuthMode.PublicUser)
                     .IsBoxAdmin = v4.DataConvertV401.UnityToUnity.V32toV34.Common.CCommon.ChengeBoolean(source.AuthMode.BoxAdmin)
-                    '2013/08/26 MOD END (v.4.0.5.4) BMTS#009-058 No.5
+                    '2013/08/26 MOD END (v.4.0.5.4)
 
                     With .ServerSetting
                         With .FunctionLimit
                             '1.0.0.2 ADD START
-                            '2013/08/26 MOD START (v.4.0.5.4) BMTS#009-058 No.5
+                            '2013/08/26 MOD START (v.4.0.5.4)
                             .IsEnablePrint = v4.DataConvertV401.UnityToUnity.V32toV34.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnablePrint)
                             .IsEnableScan = v4.DataConvertV401.UnityToUnity.V32toV34.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnableScan)
                             .IsEnableFaxSend = v4.DataConvertV401.UnityToUnity.V32toV34.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnableFaxSend)
                             .IsEnableCopy = v4.DataConvertV401.UnityToUnity.V32toV34.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnableCopy)
                             .IsEnablePrintSend = v4.DataConvertV401.UnityToUnity.V32toV34.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnablePrintSend)
                             .IsEnableBox = v4.DataConvertV401.UnityToUnity.V32toV34.Common.CCommon.ChengeBoolean(source.AuthMode.ServerSetting.FunctionLimit.EnableBox)
-                            '2013/08/26 MOD END (v.4.0.5.4) BMTS#009-058 No.5
+                            '2013/08/26 MOD END (v.4.0.5.4)
                             '1.0.0.2 ADD END
                             .IsEnableScanToUsb = source.AuthMode.ServerSetting.FunctionLimit.IsEnableScanToUsb
                         End With
@@ -164,45 +164,45 @@ Namespace V32toV34.UserAuth
 
                     'ファンクション制限
                     With .FunctionLimit
-                        '2013/08/26 MOD START (v.4.0.5.4) BMTS#009-058 No.5
+                        '2013/08/26 MOD START (v.4.0.5.4)
                         .IsEnablePrint = v4.DataConvertV401.UnityToUnity.V32toV34.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnablePrint)
                         .IsEnableScan = v4.DataConvertV401.UnityToUnity.V32toV34.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnableScan)
                         .IsEnablePrintSend = v4.DataConvertV401.UnityToUnity.V32toV34.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnablePrintSend)
                         .IsEnableCopy = v4.DataConvertV401.UnityToUnity.V32toV34.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnableCopy)
                         .IsEnableFaxSend = v4.DataConvertV401.UnityToUnity.V32toV34.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnableFaxSend)
                         .IsEnableBox = v4.DataConvertV401.UnityToUnity.V32toV34.Common.CCommon.ChengeBoolean(source.PublicUserSetting.FunctionLimit.EnableBox)
-                        '2013/08/26 MOD END (v.4.0.5.4) BMTS#009-058 No.5
+                        '2013/08/26 MOD END (v.4.0.5.4)
                         .IsEnableScanToUsb = source.PublicUserSetting.FunctionLimit.IsEnableScanToUsb
                     End With
                     'ページ制限
                     'トータルプリント
                     With .TotalPrint
                         .Limit = source.PublicUserSetting.TotalPrint.Limit
-                        '2013/08/26 MOD START (v.4.0.5.4) BMTS#009-058 No.5
+                        '2013/08/26 MOD START (v.4.0.5.4)
                         .IsLimitOn = v4.DataConvertV401.UnityToUnity.V32toV34.Common.CCommon.ChengeBoolean(source.PublicUserSetting.TotalPrint.LimitOn)
-                        '2013/08/26 MOD END (v.4.0.5.4) BMTS#009-058 No.5
+                        '2013/08/26 MOD END (v.4.0.5.4)
                     End With
                     '白黒プリント制限
                     With .BwPrint
-                        '2013/08/26 MOD START (v.4.0.5.4) BMTS#009-058 No.5
+                        '2013/08/26 MOD START (v.4.0.5.4)
                         .IsLimitOn = v4.DataConvertV401.UnityToUnity.V32toV34.Common.CCommon.ChengeBoolean(source.PublicUserSetting.BwPrint.LimitOn)
                         .IsPrint = v4.DataConvertV401.UnityToUnity.V32toV34.Common.CCommon.ChengeBoolean(source.PublicUserSetting.BwPrint.Print)
-                        '2013/08/26 MOD END (v.4.0.5.4) BMTS#009-058 No.5
+                        '2013/08/26 MOD END (v.4.0.5.4)
                         .Limit = source.PublicUserSetting.BwPrint.Limit
                     End With
                     'カラー制限
                     With .ColorPrint
-                        '2013/08/26 MOD START (v.4.0.5.4) BMTS#009-058 No.5
+                        '2013/08/26 MOD START (v.4.0.5.4)
                         .IsLimitOn = v4.DataConvertV401.UnityToUnity.V32toV34.Common.CCommon.ChengeBoolean(source.PublicUserSetting.ColorPrint.LimitOn)
                         .IsPrint = v4.DataConvertV401.UnityToUnity.V32toV34.Common.CCommon.ChengeBoolean(source.PublicUserSetting.ColorPrint.Print)
-                        '2013/08/26 MOD END (v.4.0.5.4) BMTS#009-058 No.5
+                        '2013/08/26 MOD END (v.4.0.5.4)
                         .Limit = source.PublicUserSetting.ColorPrint.Limit
                     End With
                     'カラー送信
                     With .ColorSend
-                        '2013/08/26 MOD START (v.4.0.5.4) BMTS#009-058 No.5
+                        '2013/08/26 MOD START (v.4.0.5.4)
                         .IsSend = v4.DataConvertV401.UnityToUnity.V32toV34.Common.CCommon.ChengeBoolean(source.PublicUserSetting.ColorSend.Send)
-                        '2013/08/26 MOD END (v.4.0.5.4) BMTS#009-058 No.5
+                        '2013/08/26 MOD END (v.4.0.5.4)
                     End With
                 End With
             End With

@@ -105,7 +105,6 @@ Namespace V32toV401.Address
                 ' dropped. Only ReferPossibleLevel comes from the source, while UseReferLicence
                 ' and ReferGroupNo get fixed values.
                 .ReferLicence = New v4.DataObjectV401.Device.Address.Parameter.CReferLicence
-                'Bug#11529
                 .ReferLicence.UseReferLicence = "Level"
                 .ReferLicence.ReferPossibleLevel = source.ReferLicence.ReferPossibleLevel
                 .ReferLicence.ReferGroupNo = "0"

@@ -23,7 +23,7 @@ Namespace V34toV401.Address
             Dim collect As New DataObjectV401.Device.Address.CAbbrCollection
             Dim abbr As DataObjectV34.Device.Address.CAbbr
             ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
-            '#17463 Conflict with the function added for 9085( Execute for print key using X number)
+            ' Conflict with the function added for Execute for print key using X number
             ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
             ' Start
 

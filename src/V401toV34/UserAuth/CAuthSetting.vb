@@ -46,7 +46,6 @@ Namespace V401toV34.UserAuth
                         .NdsTree = source.AuthMode.ServerSetting.NdsTree
                         .NdsContext = source.AuthMode.ServerSetting.NdsContext
                         .AuthenticationWithPassword = source.AuthMode.ServerSetting.AuthenticationWithPassword
-                        'Bug #32339
                         .DefaultActiveDirectoryDomain = source.AuthMode.ServerSetting.DefaultActiveDirectoryDomain
                         ' The list is always replaced with a fresh one, so domain entries already
                         ' on dest are not kept. Entries keep the source order.

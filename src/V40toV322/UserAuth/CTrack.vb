@@ -10,7 +10,7 @@ Namespace V40toV322.UserAuth
 
 #Region "Convert Collection"
   ''' <summary>
-  ''' [V40 -> V322] Step 1.1
+  ''' [V40 -> V322] Creates the track list
   ''' </summary>
   Public Shared Function CreateCollection( _
             ByVal sourceList As DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.CTrackInfoCollection _
@@ -25,7 +25,7 @@ Namespace V40toV322.UserAuth
   End Function
 
   ''' <summary>
-  ''' [V40 -> V322] Step 1.2
+  ''' [V40 -> V322] Moves tracks over the flagged entries of destList
   ''' </summary>
   Public Shared Function MoveCollection( _
             ByVal sourceList As DRADEVIO.bt.psa.v4.DataObjectV40.Device.UserAuth.CTrackInfoCollection, _
