@@ -52,19 +52,17 @@ Namespace V401toV34.UserAuth
                     ' written.
                     If intCounter > 0 Then
 						For Each activeObject As DataObjectV401.Device.UserAuth.CTrackInfo In sourceList
+							If intSourceIndex >= intCounter Then Exit For
 							Select Case activeObject.EditFlag
 								Case DataObjectV401.Device.Common.CEnumDefine.EEditFlag.Add
 									' Converts straight into the object that Item returns for the
 									' slot, so nothing is assigned back to the list.
-									If intSourceIndex >= intCounter Then Exit For
 									ConvertItem(activeObject, .Item(intEmptyIndex(intSourceIndex)))
 									intSourceIndex += 1
 								Case DataObjectV401.Device.Common.CEnumDefine.EEditFlag.Modified
-									If intSourceIndex >= intCounter Then Exit For
 									ConvertItem(activeObject, .Item(intEmptyIndex(intSourceIndex)))
 									intSourceIndex += 1
 								Case DataObjectV401.Device.Common.CEnumDefine.EEditFlag.NoModified
-									If intSourceIndex >= intCounter Then Exit For
 									ConvertItem(activeObject, .Item(intEmptyIndex(intSourceIndex)))
 									intSourceIndex += 1
 							End Select
