@@ -12,8 +12,9 @@ Public Class CTransferByReflection
     ''' <remarks></remarks>
     Public Shared Sub Transfer(ByVal inSource As Object, ByRef outTarget As Object)
         ' Copies each readable and writable target property from the source property of the
-        ' same name. Types are not compared, except that String targets get a text form. Both
-        ' arguments must be non-Nothing, because GetType is called on each before any check.
+        ' same name. String targets get a text form, and a value of the same value type (a
+        ' number, Boolean, date or enum) is assigned as it is. Both arguments must be
+        ' non-Nothing, because GetType is called on each before any check.
         Dim oSrcValue As Object, oTgtValue As Object
         Dim oTgtPropInfo() As PropertyInfo, oTgtInfo As PropertyInfo
         Dim oSrcPropInfo As PropertyInfo, strValue As String
@@ -51,7 +52,7 @@ Public Class CTransferByReflection
                             oTgtInfo.SetValue(outTarget, strValue, Nothing)
 
                         Else
-                            ' Non-string values are never assigned here. The existing target
+                            ' Other objects are not assigned here. The existing target
                             ' instance is filled in place by recursion, so the target must
                             ' already hold an object.
                             oSrcValue = oSrcPropInfo.GetValue(inSource, Nothing)
@@ -62,6 +63,8 @@ Public Class CTransferByReflection
                                 ' When either side is Nothing the target property is left as
                                 ' it was.
                                 Continue For
+                            ElseIf oTgtInfo.PropertyType.IsValueType AndAlso oTgtInfo.PropertyType Is oSrcPropInfo.PropertyType Then
+                                oTgtInfo.SetValue(outTarget, oSrcValue, Nothing)
                             Else
 
                                 ' 再帰

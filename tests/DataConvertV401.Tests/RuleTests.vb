@@ -98,12 +98,14 @@ Public Class RuleTests
     Public Class Source
         Public Property Name As String
         Public Property Number As Integer
+        Public Property Count As Integer
         Public Property Nested As New Inner
     End Class
 
     Public Class Target
         Public Property Name As String = "old"
         Public Property Number As String
+        Public Property Count As Integer
         Public Property Nested As New Inner
         Public Property Missing As String = "kept"
     End Class
@@ -113,9 +115,10 @@ Public Class RuleTests
         Dim target As New Target
         Dim nested As Inner = target.Nested
         Dim boxed As Object = target
-        L.CTransferByReflection.Transfer(New Source With {.Name = "new", .Number = 5, .Nested = New Inner With {.Text = "inner"}}, boxed)
+        L.CTransferByReflection.Transfer(New Source With {.Name = "new", .Number = 5, .Count = 7, .Nested = New Inner With {.Text = "inner"}}, boxed)
         Assert.Equal("new", target.Name)
         Assert.Equal("5", target.Number)
+        Assert.Equal(7, target.Count)
         Assert.Same(nested, target.Nested)
         Assert.Equal("inner", target.Nested.Text)
         Assert.Equal("kept", target.Missing)
