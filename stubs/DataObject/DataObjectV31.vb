@@ -562,6 +562,7 @@ Namespace DRADEVIO.bt.psa.v3.DataObjectV31.Device.Common
             NoCheck
             DLT
             DELETED
+            Unchanged
         End Enum
         Public Enum SendModeType
             None

@@ -576,6 +576,7 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV322.Device.Common
             Modified
             EditOnly
             EditAdd
+            Execute
         End Enum
         Public Enum SendModeType
             LDAP

@@ -570,6 +570,8 @@ Namespace DRADEVIO.bt.psa.v4.DataObjectV401.Device.Common
             Unchanged
             NoEdit
             eEdited
+            Origin
+            Append
         End Enum
         Public Enum SendModeType
             none

@@ -1,7 +1,10 @@
 Imports Xunit
 Imports L = DRADEVIO.bt.psa.v4.DataConvertV401.UnityToUnity
+Imports D30 = DRADEVIO.bt.psa.v3.DataObjectV30.Device
+Imports D31 = DRADEVIO.bt.psa.v3.DataObjectV31.Device
 Imports D32 = DRADEVIO.bt.psa.v3.DataObjectV32.Device
 Imports D322 = DRADEVIO.bt.psa.v4.DataObjectV322.Device
+Imports D34 = DRADEVIO.bt.psa.v4.DataObjectV34.Device
 Imports D40 = DRADEVIO.bt.psa.v4.DataObjectV40.Device
 Imports DV401 = DRADEVIO.bt.psa.v4.DataObjectV401
 Imports T = DataConvertV401.Tests.V4toV4Tests
@@ -140,6 +143,31 @@ Public Class V4toV3Tests
         Dim converted As D32.Address.CProgramKeyCollection = L.V40toV32.Address.CProgramKey.Convert(keys)
         Assert.Equal(2, converted.Count)
         Assert.Equal(D32.Common.CEnumDefine.EEditFlag.HIDDEN, converted(1).EditFlag)
+    End Sub
+
+    <Fact>
+    Public Sub V40_Tracks_KeepTheFlagsTheirMoveCollectionTakes()
+        Dim tracks As D40.UserAuth.CTrackInfoCollection = T.Tracks40()
+        tracks(0).EditFlag = D40.Common.CEnumDefine.EEditFlag.Added
+        tracks(1).EditFlag = D40.Common.CEnumDefine.EEditFlag.Unchanged
+        Dim v31 As D31.UserAuth.CTrackInfoCollection = L.V40toV31.UserAuth.CTrack.CreateCollection(tracks)
+        Assert.Equal(D31.Common.CEnumDefine.EEditFlag.Added, v31(0).EditFlag)
+        Assert.Equal(D31.Common.CEnumDefine.EEditFlag.Unchanged, v31(1).EditFlag)
+        tracks(0).EditFlag = D40.Common.CEnumDefine.EEditFlag.Add
+        tracks(1).EditFlag = D40.Common.CEnumDefine.EEditFlag.Modify
+        Dim v32 As D32.UserAuth.CTrackInfoCollection = L.V40toV32.UserAuth.CTrack.CreateCollection(tracks)
+        Assert.Equal(D32.Common.CEnumDefine.EEditFlag.Add, v32(0).EditFlag)
+        Assert.Equal(D32.Common.CEnumDefine.EEditFlag.Modify, v32(1).EditFlag)
+        Assert.Equal(D30.Common.CEnumDefine.EEditFlag.Add, L.V40toV30.UserAuth.CTrack.CreateCollection(tracks)(0).EditFlag)
+        tracks(0).EditFlag = D40.Common.CEnumDefine.EEditFlag.Delete
+        tracks(1).EditFlag = D40.Common.CEnumDefine.EEditFlag.Execute
+        Dim v322 As D322.UserAuth.CTrackInfoCollection = L.V40toV322.UserAuth.CTrack.CreateCollection(tracks)
+        Assert.Equal(D322.Common.CEnumDefine.EEditFlag.Delete, v322(0).EditFlag)
+        Assert.Equal(D322.Common.CEnumDefine.EEditFlag.Execute, v322(1).EditFlag)
+        tracks(0).EditFlag = D40.Common.CEnumDefine.EEditFlag.eAdd
+        tracks(1).EditFlag = D40.Common.CEnumDefine.EEditFlag.Append
+        Assert.Equal(D34.Common.CEnumDefine.EEditFlag.eAdd, L.V40toV34.UserAuth.CTrack.CreateCollection(tracks)(0).EditFlag)
+        Assert.Equal(DV401.Device.Common.CEnumDefine.EEditFlag.Append, L.V40toV401.UserAuth.CTrack.CreateCollection(tracks)(1).EditFlag)
     End Sub
 
     <Fact>

@@ -25,6 +25,12 @@ Namespace V40toV30.Common
                     _Value = DataObjectV30.Device.Common.CEnumDefine.EEditFlag.Edit_flag_none
                 Case DataObjectV40.Device.Common.CEnumDefine.EEditFlag.Edit_flag_add
                     _Value = DataObjectV30.Device.Common.CEnumDefine.EEditFlag.Edit_flag_add
+                Case DataObjectV40.Device.Common.CEnumDefine.EEditFlag.Add
+                    _Value = DataObjectV30.Device.Common.CEnumDefine.EEditFlag.Add
+                Case DataObjectV40.Device.Common.CEnumDefine.EEditFlag.SourceData
+                    _Value = DataObjectV30.Device.Common.CEnumDefine.EEditFlag.SourceData
+                Case DataObjectV40.Device.Common.CEnumDefine.EEditFlag.Updated
+                    _Value = DataObjectV30.Device.Common.CEnumDefine.EEditFlag.Updated
             End Select
             Return _Value
         End Function

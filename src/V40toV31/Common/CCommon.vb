@@ -45,6 +45,12 @@ Namespace V40toV31.Common
 					retFlag = V31.DataObjectV31.Device.Common.CEnumDefine.EEditFlag.EnableLock
                 Case V40.DataObjectV40.Device.Common.CEnumDefine.EEditFlag.DisablePwdLock
 					retFlag = V31.DataObjectV31.Device.Common.CEnumDefine.EEditFlag.DisablePwdLock
+                Case V40.DataObjectV40.Device.Common.CEnumDefine.EEditFlag.Added
+					retFlag = V31.DataObjectV31.Device.Common.CEnumDefine.EEditFlag.Added
+                Case V40.DataObjectV40.Device.Common.CEnumDefine.EEditFlag.Changed
+					retFlag = V31.DataObjectV31.Device.Common.CEnumDefine.EEditFlag.Changed
+                Case V40.DataObjectV40.Device.Common.CEnumDefine.EEditFlag.Unchanged
+					retFlag = V31.DataObjectV31.Device.Common.CEnumDefine.EEditFlag.Unchanged
 
             End Select
             Return retFlag

@@ -34,6 +34,10 @@ Namespace V40toV32.Common
                     pstrsetflg = v3.DataObjectV32.Device.Common.CEnumDefine.EEditFlag.UNEDITABLE_BUT_MODIFYABLE
                 Case DataObjectV40.Device.Common.CEnumDefine.EEditFlag.UNEDITABLE
                     pstrsetflg = v3.DataObjectV32.Device.Common.CEnumDefine.EEditFlag.UNEDITABLE
+                Case DataObjectV40.Device.Common.CEnumDefine.EEditFlag.Add
+                    pstrsetflg = v3.DataObjectV32.Device.Common.CEnumDefine.EEditFlag.Add
+                Case DataObjectV40.Device.Common.CEnumDefine.EEditFlag.Modify
+                    pstrsetflg = v3.DataObjectV32.Device.Common.CEnumDefine.EEditFlag.Modify
             End Select
 
             Return pstrsetflg

@@ -43,6 +43,12 @@ Namespace V40toV322.Common
                 Case V40.Device.Common.CEnumDefine.EEditFlag.Update
                     tmpEditFlag = V322.Device.Common.CEnumDefine.EEditFlag.Update
 
+                Case V40.Device.Common.CEnumDefine.EEditFlag.Delete
+                    tmpEditFlag = V322.Device.Common.CEnumDefine.EEditFlag.Delete
+
+                Case V40.Device.Common.CEnumDefine.EEditFlag.Execute
+                    tmpEditFlag = V322.Device.Common.CEnumDefine.EEditFlag.Execute
+
                 Case Else
 
             End Select

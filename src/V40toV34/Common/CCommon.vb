@@ -39,6 +39,15 @@ Public Class CCommon
 
             Case CEnumDefine.EEditFlag.SWITCH
                 Return dat34.Device.Common.CEnumDefine.EEditFlag.SWITCH
+
+            Case CEnumDefine.EEditFlag.eAdd
+                Return dat34.Device.Common.CEnumDefine.EEditFlag.eAdd
+
+            Case CEnumDefine.EEditFlag.eDelete
+                Return dat34.Device.Common.CEnumDefine.EEditFlag.eDelete
+
+            Case CEnumDefine.EEditFlag.eEdit
+                Return dat34.Device.Common.CEnumDefine.EEditFlag.eEdit
         End Select
     End Function
 
